@@ -1,0 +1,94 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Public Module Procedures_Controls3DEffects
+
+    Public Sub Draw3DRectRidge(ByVal Graphics As Graphics, _
+                        ByVal Rectangle As Rectangle, _
+                        ByVal BorderSize As Integer, _
+                        ByVal BorderColor As Color)
+
+        If BorderSize = 1 Then
+            DrawRect3DUp(Graphics, Rectangle, BorderSize)
+        Else
+            Dim Lato As Integer = BorderSize \ 2
+
+            ControlPaint.DrawBorder(Graphics, Rectangle, BorderColor, Lato, ButtonBorderStyle.Inset, BorderColor, Lato, ButtonBorderStyle.Inset, _
+                            BorderColor, Lato, ButtonBorderStyle.Inset, BorderColor, Lato, ButtonBorderStyle.Inset)
+
+            Rectangle.Inflate(Lato, Lato)
+
+            ControlPaint.DrawBorder(Graphics, Rectangle, BorderColor, Lato, ButtonBorderStyle.Outset, BorderColor, Lato, ButtonBorderStyle.Outset, _
+                            BorderColor, Lato, ButtonBorderStyle.Outset, BorderColor, Lato, ButtonBorderStyle.Outset)
+        End If
+
+    End Sub
+
+
+    Public Sub Draw3DRectGroove(ByVal g As Graphics, _
+                                ByRef Rectangle As Rectangle, _
+                                ByVal BorderSize As Integer, _
+                                ByVal BorderColor As System.Drawing.Color)
+
+        If BorderSize = 1 Then
+            DrawRect3DDown(g, Rectangle, BorderSize)
+        Else
+            Dim Lato As Integer = BorderSize \ 2
+
+            ControlPaint.DrawBorder(g, Rectangle, BorderColor, Lato, ButtonBorderStyle.Outset, BorderColor, Lato, ButtonBorderStyle.Outset, _
+                            BorderColor, Lato, ButtonBorderStyle.Outset, BorderColor, Lato, ButtonBorderStyle.Outset)
+
+            Rectangle.Inflate(Lato, Lato)
+
+            ControlPaint.DrawBorder(g, Rectangle, BorderColor, Lato, ButtonBorderStyle.Inset, BorderColor, Lato, ButtonBorderStyle.Inset, _
+                            BorderColor, Lato, ButtonBorderStyle.Inset, BorderColor, Lato, ButtonBorderStyle.Inset)
+        End If
+
+    End Sub
+
+
+    Public Sub DrawRect3DDown(ByVal g As Graphics, _
+                              ByRef Rectangle As Rectangle, _
+                              ByVal Spessore As Integer)
+
+        With g
+            .DrawLine(New Pen(SystemColors.ControlDark, Spessore), _
+                                     Rectangle.Left, Rectangle.Top, _
+                                     Rectangle.Right - 1, Rectangle.Top)
+            .DrawLine(New Pen(SystemColors.ControlDark, Spessore), _
+                                     Rectangle.Left, Rectangle.Top, _
+                                     Rectangle.Left, Rectangle.Bottom - 1)
+            .DrawLine(New Pen(SystemColors.ControlLight, Spessore), _
+                                     Rectangle.Left, Rectangle.Bottom - 1, _
+                                     Rectangle.Right - 1, Rectangle.Bottom - 1)
+            .DrawLine(New Pen(SystemColors.ControlLight, Spessore), _
+                                     Rectangle.Right - 1, Rectangle.Top, _
+                                     Rectangle.Right - 1, Rectangle.Bottom - 1)
+        End With
+
+    End Sub
+
+
+    Public Sub DrawRect3DUp(ByVal g As Graphics, _
+                            ByRef Rectangle As Rectangle, _
+                            ByVal Spessore As Integer)
+
+        With g
+            .DrawLine(New Pen(SystemColors.ControlLight, Spessore), _
+                             Rectangle.Left, Rectangle.Top, _
+                             Rectangle.Right, Rectangle.Top)
+            .DrawLine(New Pen(SystemColors.ControlLight, Spessore), _
+                             Rectangle.Left, Rectangle.Top, _
+                             Rectangle.Left, Rectangle.Bottom)
+            .DrawLine(New Pen(SystemColors.ControlDark, Spessore), _
+                             Rectangle.Left, Rectangle.Bottom, _
+                             Rectangle.Right, Rectangle.Bottom)
+            .DrawLine(New Pen(SystemColors.ControlDark, Spessore), _
+                             Rectangle.Right, Rectangle.Top, _
+                             Rectangle.Right, Rectangle.Bottom)
+        End With
+
+    End Sub
+
+
+End Module

@@ -1,0 +1,51 @@
+Partial Class ReportFieldPropertyForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ButtonDecimalPlacesApplyAllDimensions As System.Windows.Forms.Button
+    Friend WithEvents GroupBoxUnifyAdjacentCellsWithEqualValues As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonUnifyAdjacentCellsWithEqualValuesApplyAllDimensions As System.Windows.Forms.Button
+    Friend WithEvents CheckBoxUnifyAdjacentCellsWithEqualValues As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox10 As System.Windows.Forms.GroupBox
+    Friend WithEvents PanelAdditionalSymbols As System.Windows.Forms.Panel
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxTextBeforeValue As System.Windows.Forms.TextBox
+    Friend WithEvents TextBoxTextAfterValue As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBoxShowLabelsOfTotals As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonShowLabelsOfTotalsApplyAllFunctionForGrids As System.Windows.Forms.Button
+    Friend WithEvents ButtonShowLabelsOfTotalsApplyAllMeasures As System.Windows.Forms.Button
+    Friend WithEvents CheckBoxShowLabelsOfTotals As System.Windows.Forms.CheckBox
+    Friend WithEvents ButtonHowTo As System.Windows.Forms.Button
+    Friend WithEvents ToolStripStatusLabel_Error As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox15 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBoxUseObjectSpecificStyle As System.Windows.Forms.CheckBox
+    Friend WithEvents PanelObjectStyle As System.Windows.Forms.Panel
+    Friend WithEvents GroupBoxStyleValues As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonDefineStyleValues As System.Windows.Forms.Button
+    Friend WithEvents TextBoxStyleValues As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBoxStyleTotalLabels As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonDefineStyleTotalLabels As System.Windows.Forms.Button
+    Friend WithEvents TextBoxStyleTotalLabels As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBoxUseTotalStyle As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBoxStyleTotals As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonDefineStyleTotals As System.Windows.Forms.Button
+    Friend WithEvents TextBoxStyleTotals As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBoxUseSectionStyle As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxUseTotalLabelStyle As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBoxStyleSections As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonDefineStyleSections As System.Windows.Forms.Button
+    Friend WithEvents TextBoxStyleSections As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBoxUseHeaderStyle As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBoxStyleHeaders As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonDefineStyleHeaders As System.Windows.Forms.Button
+    Friend WithEvents TextBoxStyleHeaders As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBoxUseValueStyle As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBoxNotSetSymbol As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonNotSetSymbolApplyAllFunctionForGrids As System.Windows.Forms.Button
+    Friend WithEvents TextBoxNotSetSymbol As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBoxNothingSymbol As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonNothingSymbolApplyAllFunctionForGrids As System.Windows.Forms.Button
+    Friend WithEvents TextBoxNothingSymbol As System.Windows.Forms.TextBox
+    Friend WithEvents ToolStripStatusLabel_Status As System.Windows.Forms.ToolStripStatusLabel
+End Class
