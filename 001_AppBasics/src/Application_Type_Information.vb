@@ -32,7 +32,7 @@ Public Class ProgramInformation
     ''' The parameters are unused. Keys are collected first so the list is not changed while it is
     ''' enumerated.
     ''' </summary>
-    Public Sub Restore(MessagingSystem As MessagingSystem, RuntimeLinks As Object) Implements IoggettoInteractive.Restore
+    Public Sub Restore_ProgramInformation(MessagingSystem As MessagingSystem, RuntimeLinks As Object) Implements IoggettoInteractive.Restore
         If ListaProjects Is Nothing Then
             ListaProjects = New DictionaryX(Of String, InformationAboutFile)(StringComparer.CurrentCultureIgnoreCase)
         Else

@@ -1,5 +1,5 @@
 <Serializable()> _
-Public Class BrowserSetup : Inherits IoggettoInteractive
+Public Class BrowserSetup : Implements IoggettoInteractive
 
     ''' <summary>
     ''' Not serialized, so false after loading, while _ItsFirstTimeEdit is kept.
@@ -19,7 +19,7 @@ Public Class BrowserSetup : Inherits IoggettoInteractive
     Public PreferredBrowserChoice As PublicEnumerations.PreferredBrowserChoice = PublicEnumerations.PreferredBrowserChoice.Internal
     Public ExternalBrowser As String
 
-    Public Property StatusChanged As Boolean
+    Public Property StatusChanged As Boolean Implements IoggettoInteractive.StatusChanged
         Get
             Return _StatusChanged
         End Get
@@ -27,7 +27,7 @@ Public Class BrowserSetup : Inherits IoggettoInteractive
             _StatusChanged = value
         End Set
     End Property
-    Public Property ItsFirstTimeEdit As Boolean
+    Public Property ItsFirstTimeEdit As Boolean Implements IoggettoInteractive.ItsFirstTimeEdit
         Get
             Return _ItsFirstTimeEdit
         End Get
@@ -52,14 +52,14 @@ Public Class BrowserSetup : Inherits IoggettoInteractive
             End With
         End If
     End Sub
-    Public Sub Backup()
+    Public Sub Backup() Implements IoggettoWithBackupRestore.Backup
 
     End Sub
-    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object)
+    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoWithBackupRestore.Restore
 
     End Sub
 
-    Public ReadOnly Property RestoreLinksType() As Type
+    Public ReadOnly Property RestoreLinksType() As Type Implements IoggettoWithBackupRestore.RestoreLinksType
         Get
             Return GetType(RuntimeLinks_BrowserSetup)
         End Get

@@ -38,12 +38,12 @@
         ' Every node for this category gets the fixed Category_DrawStyles icon.
         TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Icon_Category_DrawStyles, TreeView)
     End Sub
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_Category_DrawStyles As TreeNode, ByVal TreeView As TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_Category_DrawStyles As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         Dim TreeNodeTarget As TreeNode = TreeNode_Category_DrawStyles
         TreeNodeTarget = Nothing
     End Sub
 #End Region
-    Public Function Icon_Category_DrawStyles() As AppBasics.PublicEnumerations.Icone
+    Public Function Icon_Category_DrawStyles() As AppBasics.PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
         Return PublicEnumerations.Icone.Category_DrawStyles
     End Function
 End Class

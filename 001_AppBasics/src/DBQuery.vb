@@ -1,13 +1,13 @@
 <Serializable()> _
 Public Class DBQuery
-    Inherits AppBasics.IoggettoInteractive
+    Implements AppBasics.IoggettoInteractive
 
     ''' <summary>
     ''' Not serialized, so a deserialized query starts with StatusChanged False.
     ''' </summary>
     <NonSerialized()> _
     Private _StatusChanged As Boolean
-    Public Property StatusChanged As Boolean
+    Public Property StatusChanged As Boolean Implements IoggettoInteractive.StatusChanged
         Get
             Return _StatusChanged
         End Get
@@ -17,7 +17,7 @@ Public Class DBQuery
     End Property
 
     Private _ItsFirstTimeEdit As Boolean = True
-    Public Property ItsFirstTimeEdit As Boolean
+    Public Property ItsFirstTimeEdit As Boolean Implements IoggettoInteractive.ItsFirstTimeEdit
         Get
             Return _ItsFirstTimeEdit
         End Get
@@ -34,14 +34,14 @@ Public Class DBQuery
     ''' <summary>
     ''' Does nothing while QueryParameters is Nothing.
     ''' </summary>
-    Public Sub Backup()
+    Public Sub Backup() Implements IoggettoWithBackupRestore.Backup
         If QueryParameters IsNot Nothing Then QueryParameters.Backup_ListX()
     End Sub
     ''' <summary>
     ''' RuntimeLinks must be a RuntimeLinks_DBQuery or Nothing, otherwise CType throws
     ''' InvalidCastException.
     ''' </summary>
-    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object)
+    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoWithBackupRestore.Restore
         Dim SpecificObjectRuntimeLinks As RuntimeLinks_DBQuery = CType(RuntimeLinks, RuntimeLinks_DBQuery)
         With SpecificObjectRuntimeLinks ' nothing
         End With
@@ -70,7 +70,7 @@ Public Class DBQuery
             End If
         End If
     End Function
-    Public ReadOnly Property RestoreLinksType As Type
+    Public ReadOnly Property RestoreLinksType As Type Implements IoggettoWithBackupRestore.RestoreLinksType
         Get
             Return GetType(RuntimeLinks_DBQuery)
         End Get

@@ -91,7 +91,7 @@ Public Class DailyEvent : Inherits ScheduledEvent
     ''' Only UpdateReport and UpdateLoadTask get a typed node; every type gets the file name node,
     ''' which has no Tag.
     ''' </summary>
-    Public Overrides Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_ScheduledEvent As TreeNode, ByVal TreeView As TreeView)
+    Public Overrides Sub CreaRappresentazioneMembriSuTreeNode_ScheduledEvent(ByVal TreeNode_ScheduledEvent As TreeNode, ByVal TreeView As TreeView)
         With TreeNode_ScheduledEvent
 
             '---------------------------------------------------------------------------------------

@@ -1,6 +1,6 @@
 Imports System.Text
 
-<Serializable()> Partial Public Class DrawStyle : Inherits IoggettoInteractive : Implements AppBasics.IObjectWithAssociatedTreeNodes
+<Serializable()> Partial Public Class DrawStyle : Implements IoggettoInteractive : Implements AppBasics.IObjectWithAssociatedTreeNodes
 
 #Region " Stato attuale "
 
@@ -10,7 +10,7 @@ Imports System.Text
     ''' False changes nothing else, so after editing any format field set this to True or drawing
     ''' keeps the old objects.
     ''' </summary>
-    Property StatusChanged() As Boolean
+    Property StatusChanged() As Boolean Implements IoggettoInteractive.StatusChanged
         Get
             Return _StatusChanged
         End Get
@@ -23,7 +23,7 @@ Imports System.Text
     End Property
 
     Private _ItsFirstTimeEdit As Boolean
-    Property ItsFirstTimeEdit() As Boolean
+    Property ItsFirstTimeEdit() As Boolean Implements IoggettoInteractive.ItsFirstTimeEdit
         Get
             Return _ItsFirstTimeEdit
         End Get
@@ -47,7 +47,7 @@ Imports System.Text
 #Region " TreeNodes associati "
 
     <NonSerialized()> Private _TreeNodesAssociated As List(Of TreeNode)
-    Public Property TreeNodesAssociated() As List(Of TreeNode) Implements IObjectWithAssociatedTreeNodes.TreeNodesAssociated
+    Public Property TreeNodesAssociated_DrawStyle() As List(Of TreeNode) Implements IObjectWithAssociatedTreeNodes.TreeNodesAssociated
         Get
             Return _TreeNodesAssociated
         End Get
@@ -117,32 +117,32 @@ Imports System.Text
 
 #Region " TreeNodes "
 
-    Public Sub RefreshAllTreeNodes(ByVal RappresentaMembri As Boolean)
+    Public Sub RefreshAllTreeNodes(ByVal RappresentaMembri As Boolean) Implements IObjectWithAssociatedTreeNodes.RefreshAllTreeNodes
         TreeProcedures.RefreshAllTreeNodes(Me, UserName_DrawStyle, RappresentaMembri)
     End Sub
 
-    Public Sub RemoveAllTreeNodes()
+    Public Sub RemoveAllTreeNodes() Implements IObjectWithAssociatedTreeNodes.RemoveAllTreeNodes
         TreeProcedures.RemoveAllTreeNodes(Me)
     End Sub
 
-    Public Sub RemoveTreeNode(ByVal TreeView As TreeView)
+    Public Sub RemoveTreeNode(ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.RemoveTreeNode
         TreeProcedures.RemoveTreeNode(Me, TreeView)
     End Sub
 
-    Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As TreeNode
-        Return TreeProcedures.TreeNodeAssociato(TreeNodesAssociated, TreeView)
+    Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As TreeNode Implements IObjectWithAssociatedTreeNodes.TreeNodeAssociato
+        Return TreeProcedures.TreeNodeAssociato(TreeNodesAssociated_DrawStyle, TreeView)
     End Function
 
-    Public Sub SetOnTreeNode(ByVal TreeNodeTarget As TreeNode, ByVal TreeView As TreeView)
+    Public Sub SetOnTreeNode(ByVal TreeNodeTarget As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
         TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Icon_DrawStyle(), TreeView)
     End Sub
 
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_DrawStyle As TreeNode, ByVal TreeView As TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_DrawStyle As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         With TreeNode_DrawStyle
         End With
     End Sub
 
-    Public Function Icon_DrawStyle() As PublicEnumerations.Icone
+    Public Function Icon_DrawStyle() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
         Return PublicEnumerations.Icone.DrawStyle
     End Function
 
@@ -189,7 +189,7 @@ Imports System.Text
         Pen_BorderColor = New Pen(BorderColor, CellBorderSize)
     End Sub
 
-    Public Sub Backup()
+    Public Sub Backup_DrawStyle() Implements IoggettoWithBackupRestore.Backup
     End Sub
 
     Public Function CSS_CellProperties() As String
@@ -301,7 +301,7 @@ Imports System.Text
     ''' when the clone cannot be made.
     ''' </summary>
     Public Function CreateCloneSetColors(ByVal MessagingSystem As MessagingSystem, ByVal ForeColor As Color, ByVal BackColor As Color) As DrawStyle
-        Backup()
+        Backup_DrawStyle()
         Dim Copy As DrawStyle = CType(Procedures_Reflection.CloneObjectInMemoryB(Me), DrawStyle)
         If Copy Is Nothing Then
             Return Nothing
@@ -314,7 +314,7 @@ Imports System.Text
         End If
         ' Fields marked NonSerialized are not carried into the copy. Restore is given a links
         ' object whose tree node list is Nothing.
-        Copy.Restore(MessagingSystem, New RuntimeLinks_DrawStyle(Nothing))
+        Copy.Restore_DrawStyle(MessagingSystem, New RuntimeLinks_DrawStyle(Nothing))
         Return Copy
     End Function
 
@@ -505,7 +505,7 @@ Imports System.Text
     ''' <summary>
     ''' The links type that Restore expects for this class.
     ''' </summary>
-    Public ReadOnly Property RestoreLinksType() As Type
+    Public ReadOnly Property RestoreLinksType() As Type Implements IoggettoWithBackupRestore.RestoreLinksType
         Get
             Return GetType(RuntimeLinks_DrawStyle)
         End Get

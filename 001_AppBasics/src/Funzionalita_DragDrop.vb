@@ -7,6 +7,26 @@ Public Class GestioneSelezione_InizioDrag
     Public eMouseDown As MouseEventArgs
     Public Effetti As DragDropEffects
     Public DisabilitaDragDiChild As Boolean
+
+    ''' <summary>
+    ''' On a mouse-down in InfoDragDrop.TreeViewMouseDown: selects the node under the pointer,
+    ''' anchors it for Shift selection when no key is held, and arms the drag box that
+    ''' Treeview_GestioneMouseMove watches (not for child nodes when DisabilitaDragDiChild).
+    ''' </summary>
+    Public Sub Selezione_InizioDrag()
+        Dim TreeView As TreeView = InfoDragDrop.TreeViewMouseDown
+        InfoDragDrop.dragBoxFromMouseDown = Rectangle.Empty
+        If TreeView Is Nothing OrElse eMouseDown Is Nothing Then Exit Sub
+        Dim Nodo As TreeNode = TreeView.GetNodeAt(eMouseDown.X, eMouseDown.Y)
+        If Nodo Is Nothing Then Exit Sub
+        TreeView.SelectedNode = Nodo
+        If Control.ModifierKeys = Keys.None Then InfoDragDrop.SelezioneIniziale = Nodo
+        InfoDragDrop.Effetti = Effetti
+        If Not InizioDragDropAbilitato OrElse eMouseDown.Button <> MouseButtons.Left Then Exit Sub
+        If DisabilitaDragDiChild AndAlso Nodo.Parent IsNot Nothing Then Exit Sub
+        Dim DragSize As Size = SystemInformation.DragSize
+        InfoDragDrop.dragBoxFromMouseDown = New Rectangle(New Point(eMouseDown.X - DragSize.Width \ 2, eMouseDown.Y - DragSize.Height \ 2), DragSize)
+    End Sub
 End Class
 ''' <summary>
 ''' Drag selection state: the highlighted nodes, and one shift range per source tree.

@@ -172,11 +172,11 @@ Imports System.Windows.Forms
         Return TreeProcedures.TreeNodeAssociato(TreeNodesAssociated, TreeView)
     End Function
 
-    Public Sub SetOnTreeNode(TreeNodeTarget As TreeNode, TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
+    Public Sub SetOnTreeNode_ImageProperties(TreeNodeTarget As TreeNode, TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
         TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Icon_ImageProperties, TreeView)
     End Sub
 
-    Sub CreaRappresentazioneMembriSuTreeNode(TreeNode_ImageProperties As TreeNode, TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
+    Sub CreaRappresentazioneMembriSuTreeNode_ImageProperties(TreeNode_ImageProperties As TreeNode, TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         Dim TN_ImageProperties As TreeNode = TreeNode_ImageProperties
 
     End Sub

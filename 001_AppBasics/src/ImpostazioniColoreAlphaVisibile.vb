@@ -48,7 +48,7 @@
 
     Public Sub Backup() Implements IoggettoWithBackupRestore.Backup
         If DrawStyle IsNot Nothing Then
-            DrawStyle.Backup()
+            DrawStyle.Backup_DrawStyle()
         End If
     End Sub
 
@@ -61,7 +61,7 @@
         Dim RuntimeLinks_ImpostazioniColoreAlphaVisibile As RuntimeLinks_ImpostazioniColoreAlphaVisibile = RuntimeLinks
         With RuntimeLinks_ImpostazioniColoreAlphaVisibile
             If DrawStyle IsNot Nothing Then
-                DrawStyle.Restore(MessagingSystem, New RuntimeLinks_DrawStyle(.TreeNodesAssociated_DrawStyle))
+                DrawStyle.Restore_DrawStyle(MessagingSystem, New RuntimeLinks_DrawStyle(.TreeNodesAssociated_DrawStyle))
             End If
         End With
     End Sub

@@ -542,7 +542,7 @@ Imports System.IO
     ''' A missing file always shows the "not exists" icon, whatever the kind. Only five kinds have
     ''' their own icon; all others share the generic one.
     ''' </summary>
-    Public Function Icon_InformationAboutFile() As PublicEnumerations.Icone
+    Public Function Icon_InformationAboutFile() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
 
         If System.IO.File.Exists(Me.NameOfAssociatedFile_InformationAboutFile) Then
             Select Case Me.TypeOfFile

@@ -849,4 +849,18 @@ Public Module Procedures_Application
 
     End Sub
 
+    ''' <summary>
+    ''' Start-up settings: the application, temp and work folders (created when missing), the
+    ''' system date and number formats, the tree-view icons and the built-in licence.
+    ''' </summary>
+    Sub CaricamentoVariabiliGlobali()
+        G_DirectoryApplicazione = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar)
+        G_DirectoryTemp = IO.Path.Combine(IO.Path.GetTempPath(), "TorviRel")
+        IO.Directory.CreateDirectory(G_DirectoryTemp)
+        WorkFolderManager.CreateWorkSubFoldersInto(Nothing)
+        DeterminaSystemCultures()
+        G_ProviderIconeTreeview = New ProviderIconeTreeview
+        CreateHardLicense()
+    End Sub
+
 End Module

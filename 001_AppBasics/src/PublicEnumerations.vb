@@ -2,7 +2,9 @@
 ''' Every enum here takes implicit values from declaration order, starting at 0. Inserting or
 ''' reordering members renumbers every later member, which changes the meaning of any value kept or
 ''' compared as a number. Most enums open with NonImpostato, so a variable or field never assigned
-''' reads as "not set" rather than as a real choice.
+''' reads as "not set" rather than as a real choice. New members go at the end of an enum. A line
+''' "Name = Member" is another name the code uses for that member; such lines stay last, so no
+''' implicit member takes its numbering from them.
 ''' </summary>
 Public Module PublicEnumerations
 
@@ -16,6 +18,12 @@ Public Module PublicEnumerations
     MissingRelationships
     OK_SingleTables
     OK_MultipleTablesWithRelationships
+    NoDBObjectPresent = NoObjectPresent
+    NoDBObjectWithUsedFieldsPresent = NoFieldsSelected
+    IsolatedDBObjectPresent = IsolatedObjectsFound
+    JoinPathClusterAbsent = MissingRelationships
+    ExactlyOneDBObject = OK_SingleTables
+    PathAlreadyPresent = OK_MultipleTablesWithRelationships
   End Enum
 
 #End Region
@@ -27,6 +35,7 @@ Public Module PublicEnumerations
     Linear
     TriangularShape
     SigmaBell
+    Focus
   End Enum
 
   Public Enum ColorMixingMode
@@ -37,6 +46,12 @@ Public Module PublicEnumerations
     ColorMixingMode_NAND
     ColorMixingMode_NOR
     ColorMixingMode_XNOR
+    And1 = ColorMixingMode_AND
+    Or1 = ColorMixingMode_OR
+    Xor1 = ColorMixingMode_XOR
+    AndNot = ColorMixingMode_NAND
+    OrNot = ColorMixingMode_NOR
+    XorNot = ColorMixingMode_XNOR
   End Enum
 
   Public Enum ColorSelectedForEdit
@@ -44,6 +59,9 @@ Public Module PublicEnumerations
     Forecolor
     BackColor
     BorderColor
+    Color
+    PrimaryColor
+    Standard
   End Enum
 
   ''' <summary>
@@ -55,6 +73,10 @@ Public Module PublicEnumerations
     None
     SolidColor
     Gradiente
+    Coerente_SetColor
+    NESSUNA = None
+    COLORAZIONE_SINGOLA = SolidColor
+    SFUMATURA_DA_SINISTRA_A_DESTRA = Gradiente
   End Enum
 
 #End Region
@@ -89,6 +111,13 @@ Public Module PublicEnumerations
     TryInsertInExistingTable
     SkipInsert
     StopProcess
+    AccodaSovrapponendo
+    DoNotChangeExistingTableStructure_Value
+    DoNotTouchTable
+    TruncateTable
+    DropTable = DropExistingTable
+    InsertDoNotCreateTable = TryInsertInExistingTable
+    StopAndWarn = StopProcess
   End Enum
 
   Public Enum MeterLayout
@@ -99,6 +128,15 @@ Public Module PublicEnumerations
     M_T ' Meter affiancato a Label
     T_M ' Label affiancato a Meter
     T ' solo testo
+    FromMinToMaxNumSimboliToRight
+    FromZeroToMaxNumSimboliToRight
+    MeterLayout_Down
+    MeterLayout_Metro
+    MeterLayout_None
+    MeterLayout_Up
+    MeterLayout_VDx
+    MeterLayout_VSx
+    None = MeterLayout_None
   End Enum
 
   Public Enum AlertImageLayout
@@ -109,6 +147,14 @@ Public Module PublicEnumerations
     A_C
     C_A
     C
+    AlertImageLayout_None
+    Down
+    Hdx
+    Hsx
+    OverMetro
+    SingleCenteredAndScaled
+    Up
+    None = AlertImageLayout_None
   End Enum
 
   Public Enum TipoTroncamentoMeter
@@ -116,6 +162,7 @@ Public Module PublicEnumerations
     Esatto
     HalfSymbol
     Symbol
+    Standard
   End Enum
 
   Public Enum NumberFormat
@@ -123,6 +170,11 @@ Public Module PublicEnumerations
     Ita
     Us
     ToAs400Date
+    IT = Ita
+    Italian = Ita
+    Format_Comma = Ita
+    Format_Dot = Us
+    ReportAS400 = ToAs400Date
   End Enum
 
   ''' <summary>
@@ -150,6 +202,9 @@ Public Module PublicEnumerations
     USA
     Asia
     ISO8601
+    ItalianGMA = USA
+    ItalianGMA_WithSlash = Europa
+    Iso8601_WithSlash = Asia
   End Enum
 
   ''' <summary>
@@ -197,6 +252,10 @@ Public Module PublicEnumerations
     NonImpostato
     PerCondizione
     PerOperatore
+    Condizione = PerCondizione
+    ControlloCondizione = PerCondizione
+    Esterno = PerOperatore
+    ControlloOperatore = PerOperatore
   End Enum
 
 #Region "Reporting"
@@ -206,6 +265,12 @@ Public Module PublicEnumerations
     RemeasureHeightContents
     KeepFrameHeightRecomputeInternal
     RecomputeFrameHeightFromInside
+    Adapt_ToKeepGraphicMeasureInGrid
+    Expandable
+    Fixed
+    OKeepTheStartingHeight
+    Restrictive
+    Standard
   End Enum
 
   Public Enum WidthProcessing
@@ -213,6 +278,12 @@ Public Module PublicEnumerations
     RemeasureWidthContents
     KeepFrameWidthRecomputeInternal
     RecomputeFrameWidthFromInside
+    Adapt_ToKeepGraphicMeasureInGrid
+    Expandable
+    Fixed
+    OkeepTheStartingWidth
+    Restrictive
+    Standard
   End Enum
 
   Public Enum StoreAction
@@ -284,6 +355,7 @@ Public Module PublicEnumerations
     Itself
     SaveAs
     CloneTo
+    ToDisk
   End Enum
 
   ''' <summary>
@@ -301,6 +373,17 @@ Public Module PublicEnumerations
     NonImpostato
     StoreToRelinkToItself
     RestoreNewClone
+    Caller
+    CaptureCurrentValues
+    CreaCollegamentiObjectReferencesMode
+    CreaNodes
+    FromChildAskingForRuntimeLinks
+    FromExistingRuntimeLinksFromParent
+    InteractiveControls
+    LinkAllContainerChildBasedOnTreeview
+    ModificaObjectTreeNodes
+    NoLinksInRestored
+    RuntimeLinksRedirectedToFather
   End Enum
 
   Public Enum TypeOfReportDocumentObject
@@ -349,6 +432,18 @@ Public Module PublicEnumerations
     ROLL_UP_this_value
     ROLL_UP_all_values
     ROLL_UP_parent_value
+    DrillDown_All = DRILL_DOWN_ALL
+    DrillDown_IncludeNextSequence = DRILL_DOWN_include_next_dimension
+    DrillDown_IncludeNextSequenceExpanded = DRILL_DOWN_include_following_dimensions
+    DrillDown_ThisValue = DRILL_DOWN_this_value
+    DrillDown_AllValuesThisField = DRILL_DOWN_all_values
+    DrillDown_ParentValue = DRILL_DOWN_parent_value
+    RollUp_All = ROLL_UP_ALL
+    RollUp_ExcludeNextSequence = ROLL_UP_exclude_next_dimension
+    RollUp_ExcludeNextSequenceCollapsed = ROLL_UP_exclude_following_dimensions
+    RollUp_ThisValue = ROLL_UP_this_value
+    RollUp_AllValuesThisField = ROLL_UP_all_values
+    RollUp_ParentValue = ROLL_UP_parent_value
   End Enum
 
   Public Enum AggregateFunctionVersion
@@ -392,6 +487,104 @@ Public Module PublicEnumerations
     AvgOfPositive
     ConcatenateDistinct
     ConcatenateDistinctTrimmed
+    CountDistinctX_Count_Distinct_Number
+    CountDistinctX_Count_Distinct_Number_And_Slash
+    CountDistinctX_Count_Distinct_OnGrouping
+    CountX_Count_Number
+    CountX_Count_Number_And_Slash
+    CountX_Count_Parenthesis_Decimal
+    CountX_Count_Parenthesis_Integer_DecimalsToThousands
+    CountX_Count_Text
+    DateX_Date_Max
+    DateX_Date_Min
+    DateX_Date_Min_And_Max
+    DateX_Interval_Max_Number
+    DateX_Interval_Mean_Number
+    DateX_Interval_Min_And_Max_Number
+    DateX_Interval_Min_Number
+    PopulationVariance
+    QuantileX_Number
+    QuantileX_Number_And_Slash
+    QuantileX_Parentheses_Decimal
+    QuantileX_Parentheses_Integer_DecimalsToThousands
+    QuantileX_Text
+    SampleVariance
+    StatX_Max_Number
+    StatX_Max_Number_And_Slash
+    StatX_Max_Parentheses_Decimal
+    StatX_Max_Parentheses_Integer_DecimalsToThousands
+    StatX_Max_Text
+    StatX_Mean_Number
+    StatX_Mean_Number_And_Slash
+    StatX_Mean_Parentheses_Decimal
+    StatX_Mean_Parentheses_Integer_DecimalsToThousands
+    StatX_Mean_Text
+    StatX_Median_Number
+    StatX_Min_Number
+    StatX_Min_Number_And_Slash
+    StatX_Min_Parentheses_Decimal
+    StatX_Min_Parentheses_Integer_DecimalsToThousands
+    StatX_Min_Text
+    StatX_Mode_Number
+    StatX_Mode_Parentheses_Decimal
+    StatX_Mode_Parentheses_Integer_DecimalsToThousands
+    StatX_Mode_Text
+    StatX_Prod_Number
+    StatX_Prod_Text
+    StatX_Standard_Deviation
+    StatX_Sum_Number
+    StatX_Sum_Number_And_Slash
+    StatX_Sum_Parentheses_Decimal
+    StatX_Sum_Parentheses_Integer_DecimalsToThousands
+    StatX_Sum_Text
+    StatX_Variance
+    VarianceWithoutFactor_N_over_N_minus_1
+    CountNullOverCountNonNull = CountNullSuNonNull100
+    CountNullOverCountAll = CountNullSuCountAll100
+    CountNonNullOverCountAll = CountNonNullSuCountAll100
+    CountDistinctOverCountAll = CountDistinctSuCountAll100
+    CountDistinctOverCountNonNull = CountDistinctSuCountNonNull100
+    CountDistinctOverCountNull = CountDistinctSuCountNull100
+    CountAbsoluteOnRecordsOrderedByEquallySpaced_Not_Null = CountNonNull
+    CountAbsoluteOnRecordsOrderedByEquallySpaced_Null = CountNull
+    CountPercentualOnRecordsOrderedByEquallySpaced_Null_Over_Not_Null = CountNullSuNonNull100
+    CountPercentualOnRecordsOrderedByEquallySpaced_Null_Over_Total = CountNullSuCountAll100
+    CountPercentualOnRecordsOrderedByEquallySpaced_Not_Null_Over_Total = CountNonNullSuCountAll100
+    CountDistinctAbsoluteOnRecordsOrderedByEquallySpaced = CountDistinct
+    CountDistinctPercentualOnRecordsOrderedByEquallySpaced_Over_Total = CountDistinctSuCountAll100
+    CountDistinctPercentualOnRecordsOrderedByEquallySpaced_Over_Not_Null = CountDistinctSuCountNonNull100
+    CountDistinctPercentualOnRecordsOrderedByEquallySpaced_Over_Null = CountDistinctSuCountNull100
+    Mean = Avg
+    MinValue = Min
+    MaxValue = Max
+    Delta = Range
+    MidRange = CenterPoint
+    SumOfSquares = SumQ
+    PopulationStandardDeviation = Std
+    StdOverAvg = StdSuAvg100
+    RelativeStandardDeviationPercentualeOverMean = StdSuAvg100
+    Quartile1 = IQuartile
+    FirstQuartile = IQuartile
+    Quartile3 = IIIQuartile
+    ThirdQuartile = IIIQuartile
+    RangeDays = TotalDays
+    RangeHours = TotalHours
+    RangeMinutes = TotalMinutes
+    RangeSeconds = TotalSeconds
+    RangeMilliseconds = TotalMilliseconds
+    DateDiffDays = TotalDays
+    DateDiffHours = TotalHours
+    DateDiffMinutes = TotalMinutes
+    DateDiffSeconds = TotalSeconds
+    DateDiffMilliseconds = TotalMilliseconds
+    LowerDate = MinDate
+    HigherDate = MaxDate
+    CenterDate = MiddleDate
+    MidRangeDate = MiddleDate
+    AveragePositiveValues = AvgOfPositive
+    AverageOnPositiveValues_Excluding_Zero = AvgOfPositive
+    ConcatenaDistinct_CR = ConcatenateDistinct
+    ConcatenaDistinct_Trimmed_CR = ConcatenateDistinctTrimmed
   End Enum
 
   Public Enum CreateTableFromQueryCommandScheme
@@ -401,6 +594,11 @@ Public Module PublicEnumerations
     CreateTableAs
     CreateTable
     InsertInto
+    WithSubQueryInFromInSelectStarInto = SelectInto
+    SelectStarToTable = SelectIntoTable
+    AsSubQueryInCreateTable = CreateTableAs
+    AsQueryInBlockInCreateTable = CreateTable
+    AsQueryInInsertInto = InsertInto
   End Enum
 
   ''' <summary>
@@ -427,6 +625,10 @@ Public Module PublicEnumerations
     NonImpostato
     SelectField
     FromObject
+    InFromOnly
+    InSELECTHeterogeneous
+    Queries
+    InFROM = FromObject
   End Enum
 
   Public Enum SchemaNameUsage
@@ -450,6 +652,12 @@ Public Module PublicEnumerations
     TotaleRigaCross
     TotaleColonnaCross
     TotaleCrossCross
+    COLONNA
+    COLONNATOTALERIGHE
+    INCROCIO
+    INCROCIOVALORI
+    RIGA
+    RIGATOTALECOLONNE
   End Enum
 
   ''' <summary>
@@ -462,6 +670,14 @@ Public Module PublicEnumerations
     VariabiliStringa
     VariabiliNumeriche
     VariabiliData
+    AggregationOverGridCells
+    All
+    BidimensionalGridAndCard
+    Grid
+    NonNumericTutti
+    NumericNessuno
+    NumericTutti
+    Tutti = QualunqueDBField
   End Enum
 
   ''' <summary>
@@ -483,6 +699,7 @@ Public Module PublicEnumerations
     NonImpostato
     Orizzontale
     Verticale
+    SlidingRiquadroAutoScroll
   End Enum
 
   Public Enum DimensioneLabelChart
@@ -490,6 +707,10 @@ Public Module PublicEnumerations
     Riga
     Colonna
     AltraMisuraOFunzione
+    SezioneVerticale
+    Row = Riga
+    Col = Colonna
+    Measure = AltraMisuraOFunzione
   End Enum
 
   Public Enum TipoLabelChart
@@ -497,6 +718,15 @@ Public Module PublicEnumerations
     BloccoCombinazione
     Misura
     FunctionForGrid
+    ColOfFunction
+    Colonna
+    Riga
+    RowOfMeasure
+    Series
+    SezioneVerticale
+    Block = BloccoCombinazione
+    Value = Misura
+    Funzione = FunctionForGrid
   End Enum
 
   Public Enum DisposizioneReportField
@@ -506,6 +736,12 @@ Public Module PublicEnumerations
     Cross
     VerticalSection
     HorizontalSection
+    NonInGrid
+    ColonnaOSezioneVerticale = Colonna
+    RigaOSezioneOrizzontale = Riga
+    ReportGridRow = Riga
+    SezioneVerticale = VerticalSection
+    SezioneOrizzontale = HorizontalSection
   End Enum
 
   Public Enum DisposizioneLabelCross
@@ -523,6 +759,30 @@ Public Module PublicEnumerations
     ValueStack
     ReportFieldSpacer
     GridFunction
+    CustomField
+    DerivedIntervalBand
+    DimensionCustomGrouping
+    ExistingField
+    Expression
+    IntervalBand
+    ReportBlock
+    ROOT
+    SubTotalDimension
+    Dimension = ReportDimension
+    ReportGridRowOrColumn = ReportDimension
+    DimensionField = ReportDimension
+    Measure = ReportMeasure
+    IsMeasure = ReportMeasure
+    ReportGridXYMeasure = ReportMeasure
+    Optional_MeasureField = ReportMeasure
+    FieldStack = ValueStack
+    Stack = ValueStack
+    STACKED = ValueStack
+    ReportGridFieldStack = ValueStack
+    Function_ = GridFunction
+    Funzione = GridFunction
+    StratificatoreGrid = GridFunction
+    Spacing = ReportFieldSpacer
   End Enum
 
   Public Enum CellRole
@@ -569,6 +829,60 @@ Public Module PublicEnumerations
     CellColBlockSpace
     CellSpacerObjectCol_Header
     CellSpacerObjectRow_Header
+    COLONNATOTALENOMETOTALE
+    ColonnaTotaleRigheOTotaleInNomeColonnaTotaleRigheRoleRiga
+    GradientBlockText
+    GradientBlockValue
+    MeasureFormula
+    MeasureValue
+    RIGANOMETOTALE
+    RigaTotaleColonneOTotaleInNomeRigaTotaleRole
+    WhiteBlockText
+    NoRoleForError = NonImpostato
+    NotSet = NonImpostato
+    ColumnDimensionHeader = CellHeaderColumnDimension
+    RowDimensionHeader = CellHeaderRowDimension
+    ColumnDimensionHeaderIfCrossComponentExists = CellHeaderColumnDimensionForCross
+    RowDimensionHeaderIfCrossExists = CellHeaderRowDimensionForCross
+    ColumnMeasureHeader = CellHeaderColumnMeasure
+    RowMeasureHeader = CellHeaderRowMeasure
+    ColumnMeasureHeaderInCrossComponent = CellColumnHeaderCrossMeasure
+    RowMeasureHeaderInCrossComponent = CellRowHeaderCrossMeasure
+    ColumnFunctionForGridHeader = CellHeaderColumnFunctionForGrid
+    RowFunctionForGridHeader = CellHeaderRowFunctionForGrid
+    ColumnFunctionForGridHeaderInCrossComponent = CellColumnHeaderCrossFunctionForGrid
+    RowFunctionForGridHeaderInCrossComponent = CellRowHeaderCrossFunctionForGrid
+    ColumnDimensionValue = CellColumnDimension
+    RowDimensionValue = CellRowDimension
+    ColumnMeasureValue = CellColumnMeasure
+    RowMeasureValue = CellRowMeasure
+    CrossMeasureValue = CellCrossMeasure
+    ColumnFunctionForGridValue = CellColumnFunctionForGrid
+    RowFunctionForGridValue = CellRowFunctionForGrid
+    CrossFunctionForGridValue = CellCrossFunctionForGrid
+    RowTotal = CellRowTotal
+    RowTotalInCrossComponent = CellRowTotalForCross
+    ColumnTotal = CellColumnTotal
+    ColumnTotalInCrossComponent = CellColumnTotalForCross
+    CrossTotal = CellTotalCross
+    TotaleRiga = CellRowTotal
+    TotaleColonna = CellColumnTotal
+    RowTotalLabel = CellLabelRowTotal
+    RowTotalLabelInCrossComponent = CellLabelRowTotalForCross
+    ColumnTotalLabel = CellLabelColumnTotal
+    ColumnTotalLabelInCrossComponent = CellLabelColumnTotalForCross
+    VerticalSectionHeader = CellHeadersVerticalSections
+    HorizontalSectionHeader = CellHeadersHorizontalSections
+    HeaderSectionVert = CellHeadersVerticalSections
+    HeaderSectionHoriz = CellHeadersHorizontalSections
+    CellSpacerObjectRowHeader = CellSpacerObjectRow_Header
+    CellSpacerObjectColHeader = CellSpacerObjectCol_Header
+    RowSpacingFieldHeader = CellSpacerObjectRow_Header
+    ColumnSpacingFieldHeader = CellSpacerObjectCol_Header
+    RowSpace = CellRowBlockSpace
+    RowSpacing = CellRowBlockSpace
+    ColSpace = CellColBlockSpace
+    ColSpacing = CellColBlockSpace
   End Enum
 
   Public Enum TypeStyleInEdit
@@ -581,6 +895,11 @@ Public Module PublicEnumerations
     Section
     Total
     TotalLabel
+    ValueCellAndEffect_StyleWithAlternatesSR = Value
+    HeaderCellAndEffect_StyleWithAlternatesSR = Header
+    SectionCellAndEffect_StyleWithAlternatesSR = Section
+    TotalCellAndEffect_StyleWithAlternatesSR = Total
+    TotalLabelCellAndEffect_StyleWithAlternatesSR = TotalLabel
   End Enum
 
   ''' <summary>
@@ -710,6 +1029,11 @@ Public Module PublicEnumerations
     NonImpostato
     Histogram2D
     Lines2D
+    Bands2D
+    Histogram = Histogram2D
+    ISTOGRAMMAASOLO = Histogram2D
+    Lines = Lines2D
+    LINEEPUNTI = Lines2D
   End Enum
 
   Public Enum TipoAlternanza
@@ -717,6 +1041,10 @@ Public Module PublicEnumerations
     AlternanzaOR
     AlternanzaAND
     AlternanzaXOR
+    RigheEColonne
+    Both = AlternanzaAND
+    Either_or = AlternanzaOR
+    Exclusive = AlternanzaXOR
   End Enum
 
   Public Enum ModalitaFileExport
@@ -735,12 +1063,16 @@ Public Module PublicEnumerations
     NonImpostato
     CSV
     SpacedColumns
+    CSV_Speciale
   End Enum
 
   Public Enum TextTreatment
     NonImpostato
     LeaveTextUnchanged
     UseThisText
+    Unchanged = LeaveTextUnchanged
+    UserText = UseThisText
+    UseAlternativeText = UseThisText
   End Enum
 
   Public Enum SubsettingType
@@ -807,12 +1139,15 @@ Public Module PublicEnumerations
     QuickReporting
     FullReporting
     FullIntegration
+    ClientVersion
+    Trial = UniversalDemo
   End Enum
 
   Public Enum ImpostazioneReplicazione
     NonImpostato
     Allowed
     Forbidden
+    AllowDuplication = Allowed
   End Enum
 
   Public Enum PreferredBrowserChoice
@@ -822,6 +1157,10 @@ Public Module PublicEnumerations
     Internal
     WindowsDefault
     Other
+    InternetExplorer = MSIE
+    InternalBrowser = Internal
+    [Default] = WindowsDefault
+    External = Other
   End Enum
 
   Public Enum OracleAuthentication
@@ -861,6 +1200,23 @@ Public Module PublicEnumerations
     ''' </summary>
     SQLServer2005
     SQLServer2005mdf
+    AccessOdbc
+    dBase
+    dBase3
+    dBase4
+    dBase5
+    MSExcel92
+    MySQLOledb
+    OracleODBC
+    OracleOledb
+    OracleOledbLegacy
+    OracleSQLClientDotNet
+    PostgreSQLNpgsqlDotNET
+    PostgreSQLOledb
+    SQLServerDotNet
+    SqlServerOdbc
+    SQLServerOleDB
+    SQLServerOleDBWithUser
   End Enum
 
   Public Enum CellValueType
@@ -901,6 +1257,43 @@ Public Module PublicEnumerations
     DummyFieldHeaderValue
     'contenuto valore infinity o NaN
     CellValueTypeInfinityOrNaN
+    BlankWithNoText
+    BlockText
+    BlockValue
+    CellaFusioneFormulaInConstruction
+    CellaFusioneHeaderSectionInConstruction
+    CellDensity
+    Empty
+    Errore
+    ErrorInCalc
+    ErrorInFunction
+    EvaluationError
+    FormatError
+    HeaderFusion
+    HeaderSection
+    Infinito
+    InfinitoNonDefinito
+    NoData
+    NoneOfTheAbove
+    NotANumber
+    NoValue
+    Numerico
+    OK
+    Total
+    TotalName
+    TotalNameGridFunction
+    Value
+    DatoDiDimensione = ValueDimension
+    DatoDiMeasure = ValueMeasure
+    DatoDiGridFunction = ValueFunctionForGrid
+    DatoDiMeasureTotal = TotalMeasure
+    DatoDiGridFunctionTotal = TotalFunctionForGrid
+    ReportFieldHeader = HeaderOfReportField
+    DatoDiSezione = HeaderValueOfSection
+    TotalLabelsOnMeasure = TotalReportLabel_Measure
+    TotalLabelsOnGridFunction = TotalReportLabel_GridFunction
+    InfinityOrNaN = CellValueTypeInfinityOrNaN
+    Null = NullValue
   End Enum
 
   Public Enum PositionRole
@@ -921,6 +1314,38 @@ Public Module PublicEnumerations
     RowBlockSpace_Nothing
     Nothing_ColBlockSpace
     TotalLabel
+    Cell_Template
+    Cell_Template_TransposedInHeaderSection
+    ColSpacing
+    ColumnCell
+    Detail
+    Detail_CrossTab
+    Detail_TransposedInHeaderSection
+    Dimension
+    DimensionTotal
+    HeaderSectionValueInDetail
+    HeaderSectionValueInDetail_CellTemplate
+    HeaderSectionValueInDetail_CellTemplate_TransposedInHeaderSection
+    HeaderSectionValueInDetail_TransposedInHeaderSection
+    HeaderSectionValueInTotal
+    HeaderSectionValueInTotal_TransposedInHeaderSection
+    LabelHorizontalTotalOnRowCell
+    LabelHorizontalTotalOnTwoAxes
+    LabelVerticalTotalOnColumnCell
+    MeasureOnTwoAxes
+    NotAMember
+    RowCell
+    RowSpacing
+    TitleHorizontalColumnCell
+    TitleSectionHoriz
+    TitleSectionVert
+    TitleVerticalRowCell
+    Total_Group
+    Total_Group_CrossTab
+    Total_Group_TransposedInHeaderSection
+    TotalLabelOnColumnCell
+    TotalLabelOnRowCell
+    TotalLabelOnTwoAxes
   End Enum
 
   Public Enum RemoteRealTimeEffectType
@@ -948,6 +1373,9 @@ Public Module PublicEnumerations
     NonImpostato
     SuPuntoESizePrestabiliti
     SuAlberoDBObjects
+    None
+    OnPanel
+    Table
   End Enum
 
   Public Enum ModalitaPannelloRelazioni
@@ -957,6 +1385,14 @@ Public Module PublicEnumerations
     DesignerLoadTask
     JoinPathDisplayerInDesignerQuery
     JoinPathDisplayerInDesignerLoadTask
+    OnModuleActivation
+    SelezionePath_SpecificDBObject
+    SelezionePath_Universe
+    UniverseOfDBItems_Viewer
+    NonSpecificata = NonImpostato
+    Query = DesignerQuery
+    DBDesigner = DesignerQuery
+    LoadTask = DesignerLoadTask
   End Enum
 
   Public Enum WorkingModeDBReader
@@ -966,6 +1402,14 @@ Public Module PublicEnumerations
     OutputArrayInvokeEvents
     OutputDataTable
     OutputDataTableQuickPreview
+    AsArrayslist
+    DataGrid_Ram
+    DataGrid_Ram_CacheFast
+    DBReader
+    FromDBObject
+    QuickPreview
+    Reader
+    UploadNativeCapacity
   End Enum
 
   Public Enum TipoDiEntitaAssociateALabel
@@ -1062,6 +1506,52 @@ Public Module PublicEnumerations
     ObjectInReportDocument
     Chart
     AlarmEffect
+    AllarmeDelTOTALE
+    Column_Header_16X16
+    Custom21_19_Grid_CellBlock_Settings
+    DailyTask
+    Doubt
+    EditPaste_Custom
+    Formula2
+    GeoLatLong
+    Help
+    LongoObject
+    RADAR
+    ReportOpened
+    RowHeader_16X16
+    Segnalatore
+    SetVariable
+    TXT
+    GemmazioneDaDBObjectForbidDuplication = Gemmazione
+    ReportDocuments = ReportDocument
+    ReportField_Dimension = ReportFieldDimension
+    ReportField_Measure = ReportFieldMeasure
+    ReportField_Spacing = ReportFieldSpacer
+    ReportField_StackField = ReportFieldValueStack
+    ReportField_GridProperty = ReportFieldGridFunction
+    TotalMeasure = TotalForMeasure
+    TotaleComeFunctionForGrid = TotalForGridFunction
+    gSpherical = SphericGlaze
+    gText = TextLayer
+    GaugeSemiCircularo = ScalaGraduata
+    Database_Schema = DBSchema
+    ReportVisual = ObjectInReportDocument
+    Formula4 = FunctionForGrid
+    GeneralCalendar = DBFieldDateTime
+    GeneralText = DBFieldTrattabileComeStringa
+    GeneralNumber = DBFieldTrattabileComeNumero
+    NonInterpretato = DBFieldTipoDatoUnknown
+    GeneriObjects = DBFieldGeneric
+  End Enum
+
+  ''' <summary>
+  ''' Image indexes for tree nodes set through ImpostaIconaNodo, each the Icone image of the same
+  ''' meaning in the shared tree image list.
+  ''' </summary>
+  Public Enum IconID
+    ConditionalFormatOrange = Icone.RootAlarms
+    NewFunctionTriangle = Icone.FunctionForGrid
+    Totals = Icone.RootTotals
   End Enum
 
   Public Enum DBObjectTypeCategory
@@ -1092,6 +1582,27 @@ Public Module PublicEnumerations
     DateTime
     DatoBinario
     Unknown
+    Altro
+    Enumerativo
+    Generico
+    GeoLatLong
+    LongObject
+    OLE
+    Numero = TrattabileComeNumero
+    Numerico = TrattabileComeNumero
+    Number = TrattabileComeNumero
+    Numeric = TrattabileComeNumero
+    Stringa = TrattabileComeStringa
+    Testuale = TrattabileComeStringa
+    text = TrattabileComeStringa
+    Character = TrattabileComeStringa
+    TestoBreve = TrattabileComeStringa
+    TestoMemo = TrattabileComeStringa
+    Data = DateTime
+    Bool = Booleano
+    flag = Booleano
+    Binario = DatoBinario
+    binary = DatoBinario
   End Enum
 
   Public Enum TipoKeyTable
@@ -1118,6 +1629,9 @@ Public Module PublicEnumerations
     NonImpostato
     OperatoreAND
     OperatoreOR
+    NonDefinito = NonImpostato
+    AND_Sql = OperatoreAND
+    OR_Sql = OperatoreOR
   End Enum
 
   Public Enum UseOfCustomQuery
@@ -1126,6 +1640,10 @@ Public Module PublicEnumerations
     Use_ForOrdering
     Use_ForFiltering
     Use_ForGrouping
+    ExtractValuesForOrdering = Use_ForOrdering
+    ExtractValuesForFiltering = Use_ForFiltering
+    ExtractValuesForGrouping = Use_ForGrouping
+    UseStandardQuery = DoNotUse_UseAutomatic
   End Enum
 
   Public Enum TipoDiOrdinamento
@@ -1133,6 +1651,9 @@ Public Module PublicEnumerations
     OrdineAZ
     OrdineZA
     OnoraListaOrdinatrice
+    Ascending = OrdineAZ
+    Crescente = OrdineAZ
+    Descending = OrdineZA
   End Enum
 
   Public Enum TipoDiDatoContinuo
@@ -1163,6 +1684,19 @@ Public Module PublicEnumerations
     Gauge
     ReportTextBox_SmallText
     ReportTextBox_BigText
+    NewDataTable
+    NewTitrolo
+    NuovoBoxGrafico
+    NuovoTesto
+    ReportGrid = ReportGridVisual
+    NuovoGrid = ReportGridVisual
+    Immagine = ReportImageBox
+    NuovoPic = ReportImageBox
+    GridMultichart = MultichartLinkedToGrid
+    NuovoMultiChart = MultichartLinkedToGrid
+    NuovoMultiGauge = Gauge
+    TextBox = NuovoTesto
+    ScritteGraphic = NuovoBoxGrafico
   End Enum
 
   ''' <summary>
@@ -1175,6 +1709,13 @@ Public Module PublicEnumerations
     Quadrant
     SphericGlaze
     TextLayer
+    NumeratedScaleGauge = ScalaGraduata
+    Gauge = ScalaGraduata
+    QuadrantGauge = Quadrant
+    SphericGlazeGauge = SphericGlaze
+    Spherical = SphericGlaze
+    FreeTextGauge = TextLayer
+    Text = TextLayer
   End Enum
 
   ''' <summary>
@@ -1185,12 +1726,15 @@ Public Module PublicEnumerations
     NonImpostato
     Pie
     Arc
+    ArcFill = Pie
+    ArcLine = Arc
   End Enum
 
   Public Enum SphericGlazeType
     NonImpostato
     Pie
     Arc
+    Centrale
   End Enum
 
   Public Enum TipoMultiGauge
@@ -1237,6 +1781,13 @@ Public Module PublicEnumerations
     MixMisuraRiga
     MixMisuraColonna
     MixMisuraRigaColonna
+    PerBlocco = UsaColoriRiga
+    PerSerie = UsaColoriColonna
+    PerMisura_o_Funzione = UsaColoriMisura
+    PerBloccoRigaColonna = MixRigaColonna
+    PerMisuraOFunzionePerBloccoRiga = MixMisuraRiga
+    PerMisuraOFunzionePerBloccoColonna = MixMisuraColonna
+    PerMisuraOFunzioneXBlocchi_RigaColonna = MixMisuraRigaColonna
   End Enum
 
   Public Enum TipoBlockIdentifier
@@ -1250,6 +1801,11 @@ Public Module PublicEnumerations
     ChildRiga
     BloccoChildColonna
     Cross
+    BlocRiga = ChildRiga
+    OGGETTOREPORT_RIGA = ChildRiga
+    BlocColonna = BloccoChildColonna
+    OGGETTOREPORT_COLONNA = BloccoChildColonna
+    OGGETTOPIVOT_CELL = Cross
   End Enum
 
   Public Enum TipoMultichartLinkedToGrid
@@ -1262,6 +1818,7 @@ Public Module PublicEnumerations
     Lines2D
     Pie2D
     Legenda
+    Legend = Legenda
   End Enum
 
   Public Enum PosizioneValoreSuIstogramma
@@ -1271,6 +1828,15 @@ Public Module PublicEnumerations
     TopInner
     Middle
     Bottom
+    SuBarraLabel_InterniAdAssenonAllineati
+    SuCilindroSotto
+    SuOttimoPercoloSuNode
+    SuSferaInterno_CilindroInterno_AssenonAllineati
+    SuSferaSotto
+    TOP = TopLine
+    INSIDE_TOP = TopOuter
+    INSIDE_BOTTOM = TopInner
+    INSIDE_CENTERED = Middle
   End Enum
 
   Public Enum TipoDiRappresentazioneGrafica
@@ -1318,12 +1884,19 @@ Public Module PublicEnumerations
     Relativa
     PerCento
     PerMille
+    ColumnPercentage
+    ColumnPercentage_Decimal
+    RowPercentage
   End Enum
 
   Public Enum TipoDiDisplayRelazioni
     NonImpostato
     EvidenziatoNonEvidenziato
     Multicolore
+    CollegamentiTra_Tabella
+    ColoreGrassettoDistinto
+    LinesOfSelectedType
+    UnoSpessorePerTutti
   End Enum
 
   Public Enum TipoProiezione3D
@@ -1353,6 +1926,16 @@ Public Module PublicEnumerations
     ShearingZ
     TraslazioneXYZ
     ScalingXYZ
+    RotazioneIntornoAssex = RotazioneX
+    RotazioneIntornoAssey = RotazioneY
+    RotazioneIntornoAssez = RotazioneZ
+    TaglioX3D = ShearingX
+    TaglioY3D = ShearingY
+    TaglioZ3D = ShearingZ
+    Traslazione3D = TraslazioneXYZ
+    TrasformazioneTraslazione = TraslazioneXYZ
+    TRASLAZIONESolido3DTraslaOrigineInBasso = TraslazioneXYZ
+    Scalamento3D = ScalingXYZ
   End Enum
 
   Public Enum TipoFaccia
@@ -1360,6 +1943,9 @@ Public Module PublicEnumerations
     Laterale
     Superiore
     Inferiore
+    FacciaLaterale = Laterale
+    FacciaSuperiore = Superiore
+    FacciaInferiore = Inferiore
   End Enum
 
   Public Enum TipoPosizioneAppiglio
@@ -1369,6 +1955,12 @@ Public Module PublicEnumerations
     PrimoDiPortionOfReportGridVisual
     UltimoDiPortionOfReportGridVisual
     InternoAPortionOfReportGridVisual
+    Iniziale
+    EstremoIniziale = PrimoDiReportGrid
+    EstremoFinale = UltimoDiReportGrid
+    InternoIniziale = PrimoDiPortionOfReportGridVisual
+    InternoFinale = UltimoDiPortionOfReportGridVisual
+    Intermedio = InternoAPortionOfReportGridVisual
   End Enum
 
   Public Enum StyleCategory
@@ -1383,6 +1975,21 @@ Public Module PublicEnumerations
     RowSpacing
     ColSpacing
     UserDefined
+    DimensionSpacing
+    ECISpacer
+    NoRole
+    StratificatoreGrid
+    HeaderColumnGroup = Headers
+    ValueColumnGroup = ValuesDimensions
+    ValueColumnFact = ValuesMeasures
+    ValueColumnFunction = ValuesFunctionForGrids
+    TotalColumnGroup = Totals
+    HeaderTotal = TotalLabels
+    Section = Sections
+    SectionHeaders = Sections
+    User = UserDefined
+    Dimension = ValuesDimensions
+    Measure = ValuesMeasures
   End Enum
 
   Public Enum TypeOfCellBorder
@@ -1390,6 +1997,13 @@ Public Module PublicEnumerations
     Solido
     TreDUp
     TreDDown
+    Full
+    Rectangular = Solido
+    Box_Flat = Solido
+    Ridge = TreDUp
+    Box_3D_Raise = TreDUp
+    Groove = TreDDown
+    Box_3D_Lower = TreDDown
   End Enum
 
   Public Enum TipoOrdinamentoSolidi
@@ -1397,6 +2011,10 @@ Public Module PublicEnumerations
     Assente
     OrdinamentoFacce
     OrdinamentoSolidi
+    Altezza
+    Area
+    OrdinamentoFacceSecondoDistanzaDelCentroDallaVisuale = OrdinamentoFacce
+    OrdinamentoSolidiSecondoDistanzaDelCentroDallaVisuale = OrdinamentoSolidi
   End Enum
 
   Public Enum TipoDragging
@@ -1414,6 +2032,18 @@ Public Module PublicEnumerations
     DraggingMoveGrafico2D
     DraggingResizeGrafico2D
     DragLinkGauge
+    AppiglioOrizzontaleInEditing
+    AppiglioVerticaleInEditing
+    MoveLTInEditing
+    PaddingOrizzontaleInEditing
+    PaddingVerticaleInEditing
+    pLinkDrawing_in_corso
+    pLinkEnded
+    ResizeInEditing_ended
+    ResizeInEditing_in_corso
+    SelectionOnMouseDown
+    SelectionRectangle_in_corso
+    No = NessunDragging
   End Enum
 
   Public Enum TipoOggettoSelezionatoSuPorzioneReportGrid
@@ -1437,6 +2067,8 @@ Public Module PublicEnumerations
 
     AutomaticRowRefit
 
+    _2_Word_Wrap = EnlargeIfNecessary
+    _3_Auto = AutomaticRowRefit
   End Enum
 
 #End Region
@@ -1482,6 +2114,21 @@ Public Module PublicEnumerations
     Multigauge
     MDFSqlServer
     EventSettings
+    ReportingDumpFile
+    services
+    UnspecifiedDocument
+    XMLTextFile
+    All = Any
+    HTM = Html
+    HTML_FILE_ReportDocumentation = Html
+    DBDataSource = Datasource
+    ImageFile = Immagine
+    Cfg = TorvirelCfgFile
+    ProjectDefinition = TorviRelProjects
+    ProjectSettings = TorviRelProjects
+    ProjectReportDefinition = ReportDocument
+    DTM = ReportDocument
+    BinaryReport = ReportDocument
   End Enum
 
   Public Enum TipoDiPeriodo
@@ -1519,6 +2166,8 @@ Public Module PublicEnumerations
     NonImpostato
     UpdateReport
     UpdateLoadTask
+    Report = UpdateReport
+    LoadTask = UpdateLoadTask
   End Enum
 
   Public Enum CategoriaKPI
@@ -1603,6 +2252,7 @@ Public Module PublicEnumerations
     StartUpAndCreateNewProject_htm
     UniversalEditionLicense_htm
     WhatIsTorviRel_htm
+    programmatic_transformation = ProgrammaticTransform_htm
   End Enum
 
 #End Region

@@ -80,6 +80,8 @@ Public Class ReteGrafica
         Auto_GraduaLarghezzaInBaseForzaUsando1Colore
         Auto_GraduaLarghezzaInBaseForzaUsando2ColoriSecondoSegno
         Manual_UsaProprietaImpostata
+        ColoreGrassettoInEvidenzaMTO
+        SpessoreUnicoBlu
     End Enum
 
 

@@ -187,13 +187,13 @@ Public Class ScheduledEvent
     Public Function TreeNodeAssociato(ByVal TreeView As System.Windows.Forms.TreeView) As System.Windows.Forms.TreeNode Implements IObjectWithAssociatedTreeNodes.TreeNodeAssociato
         Return TreeProcedures.TreeNodeAssociato(TreeNodesAssociated, TreeView)
     End Function
-    Public Sub SetOnTreeNode(ByVal TreeNodeTarget As System.Windows.Forms.TreeNode, ByVal TreeView As System.Windows.Forms.TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
+    Public Sub SetOnTreeNode_DailyEvent(ByVal TreeNodeTarget As System.Windows.Forms.TreeNode, ByVal TreeView As System.Windows.Forms.TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
         Call TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Icon_ScheduledEvent, TreeView)
     End Sub
-    Public Overridable Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_ScheduledEvent As TreeNode, ByVal TreeView As System.Windows.Forms.TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
+    Public Overridable Sub CreaRappresentazioneMembriSuTreeNode_ScheduledEvent(ByVal TreeNode_ScheduledEvent As TreeNode, ByVal TreeView As System.Windows.Forms.TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         '      Routine virtuale
     End Sub
-    Public Overridable Function Icon_ScheduledEvent() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon_ScheduledEvent
+    Public Overridable Function Icon_ScheduledEvent() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
         '      Routine virtuale
         Icon_ScheduledEvent = Nothing
     End Function

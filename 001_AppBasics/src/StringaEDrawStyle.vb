@@ -21,7 +21,7 @@ Imports System.Drawing
 
     Public Sub Backup_StringaEDrawStyle()
         If DrawStyle IsNot Nothing Then
-            DrawStyle.Backup()
+            DrawStyle.Backup_DrawStyle()
         End If
     End Sub
 
@@ -32,7 +32,7 @@ Imports System.Drawing
         Dim RuntimeLinks_StringaEDrawStyle As RuntimeLinks_StringaEDrawStyle = RuntimeLinks
         With RuntimeLinks_StringaEDrawStyle
             If DrawStyle IsNot Nothing Then
-                DrawStyle.Restore(MessagingSystem, New RuntimeLinks_DrawStyle(.TreeNodesAssociated_DrawStyle))
+                DrawStyle.Restore_DrawStyle(MessagingSystem, New RuntimeLinks_DrawStyle(.TreeNodesAssociated_DrawStyle))
             End If
         End With
     End Sub

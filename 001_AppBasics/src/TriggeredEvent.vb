@@ -118,7 +118,7 @@ Public Class TriggeredEvent
     ''' For reports and load tasks, adds a type node tagged with the file info. The node with the
     ''' associated file name is added for every type.
     ''' </summary>
-    Overrides Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_ScheduledEvent As TreeNode, ByVal TreeView As System.Windows.Forms.TreeView)
+    Overrides Sub CreaRappresentazioneMembriSuTreeNode_ScheduledEvent(ByVal TreeNode_ScheduledEvent As TreeNode, ByVal TreeView As System.Windows.Forms.TreeView)
         With TreeNode_ScheduledEvent
             Dim TreeNode_MembroLatoSinistro As System.Windows.Forms.TreeNode
             Dim TreeNode_Watcher As System.Windows.Forms.TreeNode

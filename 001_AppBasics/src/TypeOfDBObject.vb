@@ -62,7 +62,7 @@
         ByVal TreeView As System.Windows.Forms.TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
 
     End Sub
-    Public Function Icon_TypeOfDBObject() As PublicEnumerations.Icone
+    Public Function Icon_TypeOfDBObject() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
 
         Return PublicEnumerations.Icone.DBObjectType
 

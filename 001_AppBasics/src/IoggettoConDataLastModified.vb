@@ -1,0 +1,3 @@
+Public Interface IoggettoConDataLastModified
+    Property DataLastModified() As DateTime
+End Interface
