@@ -35,7 +35,7 @@ Public Module PublicEnumerations
     Linear
     TriangularShape
     SigmaBell
-    Focus
+    Focus = SigmaBell
   End Enum
 
   Public Enum ColorMixingMode
@@ -829,14 +829,10 @@ Public Module PublicEnumerations
     CellColBlockSpace
     CellSpacerObjectCol_Header
     CellSpacerObjectRow_Header
-    COLONNATOTALENOMETOTALE
-    ColonnaTotaleRigheOTotaleInNomeColonnaTotaleRigheRoleRiga
     GradientBlockText
     GradientBlockValue
     MeasureFormula
     MeasureValue
-    RIGANOMETOTALE
-    RigaTotaleColonneOTotaleInNomeRigaTotaleRole
     WhiteBlockText
     NoRoleForError = NonImpostato
     NotSet = NonImpostato
@@ -883,6 +879,10 @@ Public Module PublicEnumerations
     RowSpacing = CellRowBlockSpace
     ColSpace = CellColBlockSpace
     ColSpacing = CellColBlockSpace
+    COLONNATOTALENOMETOTALE = CellLabelRowTotal
+    ColonnaTotaleRigheOTotaleInNomeColonnaTotaleRigheRoleRiga = CellLabelRowTotalForCross
+    RIGANOMETOTALE = CellLabelColumnTotal
+    RigaTotaleColonneOTotaleInNomeRigaTotaleRole = CellLabelColumnTotalForCross
   End Enum
 
   Public Enum TypeStyleInEdit
@@ -1373,9 +1373,9 @@ Public Module PublicEnumerations
     NonImpostato
     SuPuntoESizePrestabiliti
     SuAlberoDBObjects
-    None
-    OnPanel
-    Table
+    None = SuAlberoDBObjects
+    OnPanel = SuPuntoESizePrestabiliti
+    Table = SuPuntoESizePrestabiliti
   End Enum
 
   Public Enum ModalitaPannelloRelazioni

@@ -19,6 +19,14 @@ Public Class UserLicense
 
     <System.NonSerialized()> Public CompanyImage As Bitmap
 
+    ''' <summary>
+    ''' A licence read back from a file gets the empty serial a new one has, so the comparison in
+    ''' MatchesWithHardLicense refuses it instead of failing on Nothing.
+    ''' </summary>
+    <System.Runtime.Serialization.OnDeserialized()> Private Sub UserLicense_OnDeserialized(ByVal Context As System.Runtime.Serialization.StreamingContext)
+        SerialCode = String.Empty
+    End Sub
+
     <System.NonSerialized()> Dim _StatusChanged As Boolean
     Public Property StatusChanged() As Boolean _
     Implements IoggettoInteractive.StatusChanged

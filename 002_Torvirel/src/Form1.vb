@@ -660,7 +660,7 @@ Public Class Form1
                     Dim DBLoadTask As ReportingEngine.DBLoadTask = DirectCast(ObjectLoaded, ReportingEngine.DBLoadTask)
                     With DBLoadTask
                         .InformationAboutFile = ScheduledEvent.InformationAboutFile
-                        .Restore_DBDataSource(Me.MessagingSystemForWinforms, New ReportingEngine.RuntimeLinks_DBDataSource(Nothing, Nothing))
+                        .Restore(Me.MessagingSystemForWinforms, New ReportingEngine.RuntimeLinks_DBDataSource(Nothing, Nothing))
                         .ExecutionSchedulerEvent(Me.MessagingSystemForWinforms, ScheduledEvent)
                     End With
             End Select

@@ -75,6 +75,75 @@ Public Class ActivityScheduler
         End With
     End Sub
 
+    ''' <summary>
+    ''' Builds the grid that DisegnaActivityScheduler paints: one row per weekday (Monday first),
+    ''' each with 24 hours split into NumeroPorzioniOre cells, below the hour axis drawn at Y 50.
+    ''' The cells are as wide as the area allows, at most as high as a row. A cell is selected when
+    ''' a daily event of InformationAboutFile falls on its day, hour and minutes. Graphics is used
+    ''' to measure the labels; when RettangoloContenitore is empty the whole drawing surface is the
+    ''' area.
+    ''' </summary>
+    Public Sub CreaActivityScheduler(ByVal Graphics As Graphics, ByVal RettangoloContenitore As Rectangle)
+        Dim Area As Rectangle = RettangoloContenitore
+        If Area.Width <= 0 OrElse Area.Height <= 0 Then Area = Rectangle.Round(Graphics.VisibleClipBounds)
+
+        Dim LarghezzaMassimaLabel As Single = 0
+        For Giorno As Integer = 1 To 7
+            LarghezzaMassimaLabel = Math.Max(LarghezzaMassimaLabel, Graphics.MeasureString(WeekdayName(Giorno, False, FirstDayOfWeek.Monday), DrawStyleComune.Font).Width)
+        Next
+        LarghezzaAreaNomiGiornate = RientroLabels + CInt(Math.Ceiling(LarghezzaMassimaLabel)) + DistanzaLabelGrafico
+
+        Dim AltezzaUtileRiga As Integer = AltezzaSingolaRiga - 2 * BordoInternoGiornate
+        Dim LarghezzaDisponibileOra As Integer = (Area.Width - LarghezzaAreaNomiGiornate - BordoInternoGiornate) \ 24
+        DimensioneElemento = Math.Max(1, Math.Min(AltezzaUtileRiga, (LarghezzaDisponibileOra - SpaziaturaOre) \ NumeroPorzioniOre))
+        Dim LarghezzaOra As Integer = NumeroPorzioniOre * DimensioneElemento + SpaziaturaOre
+        Dim MinutiPorzione As Integer = 60 \ NumeroPorzioniOre
+
+        ' The first row starts below the hour labels.
+        Dim AltezzaLabelOre As Integer = CInt(Math.Ceiling(Graphics.MeasureString("00", DrawStyleComune.Font).Height))
+        Dim YPrimaRiga As Integer = 50 + AltezzaLabelOre + SpaziaturaRighe
+
+        ProgrammazioniGiorni = New List(Of ProgrammazioneGiorno)
+        For Giorno As Integer = 1 To 7
+            Dim ProgrammazioneGiorno As New ProgrammazioneGiorno
+            With ProgrammazioneGiorno
+                .Giorno = Giorno
+                .XLeft = Area.X
+                .YTop = YPrimaRiga + (Giorno - 1) * (AltezzaSingolaRiga + SpaziaturaRighe)
+                .SizeLabel = Graphics.MeasureString(.Giornata, DrawStyleComune.Font)
+                .ContenitoreGiorno = New Rectangle(.XLeft, .YTop, LarghezzaAreaNomiGiornate + 24 * LarghezzaOra + BordoInternoGiornate, AltezzaSingolaRiga)
+                .ProgrammazioniOre = New List(Of ProgrammazioneOra)
+                For Ora As Integer = 0 To 23
+                    Dim ProgrammazioneOra As New ProgrammazioneOra
+                    With ProgrammazioneOra
+                        .ProgrammazioneGiorno = ProgrammazioneGiorno
+                        .Ora = Ora
+                        .XLeft = ProgrammazioneGiorno.XLeft + LarghezzaAreaNomiGiornate + Ora * LarghezzaOra
+                        .ProgrammazioniPorzioniOra = New List(Of ProgrammazionePorzioneOra)
+                        For Porzione As Integer = 0 To NumeroPorzioniOre - 1
+                            Dim ProgrammazionePorzioneOra As New ProgrammazionePorzioneOra
+                            With ProgrammazionePorzioneOra
+                                .ProgrammazioneOra = ProgrammazioneOra
+                                .Minuti = Porzione * MinutiPorzione
+                                .XLeft = ProgrammazioneOra.XLeft + Porzione * DimensioneElemento
+                                .ContenitorePorzioneOra = New Rectangle(.XLeft, ProgrammazioneGiorno.YTop + BordoInternoGiornate, Math.Max(1, DimensioneElemento - 2), AltezzaUtileRiga - 1)
+                                For Each DailyEvent As DailyEvent In InformationAboutFile.DailyEvents
+                                    If DailyEvent.Giorno = Giorno AndAlso DailyEvent.Ora = Ora AndAlso DailyEvent.Minuti >= .Minuti AndAlso DailyEvent.Minuti < .Minuti + MinutiPorzione Then
+                                        .Selezionata = True
+                                        Exit For
+                                    End If
+                                Next
+                            End With
+                            .ProgrammazioniPorzioniOra.Add(ProgrammazionePorzioneOra)
+                        Next
+                    End With
+                    .ProgrammazioniOre.Add(ProgrammazioneOra)
+                Next
+            End With
+            ProgrammazioniGiorni.Add(ProgrammazioneGiorno)
+        Next
+    End Sub
+
     Public Sub DisegnaActivityScheduler(ByVal Graphics As Graphics)
 
         ' Cells go first so the hour axis drawn afterwards sits on top of them.

@@ -48,12 +48,15 @@ Public Class AlarmEffect
     Public Sub RemoveTreeNode(ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.RemoveTreeNode
         TreeProcedures.RemoveTreeNode(Me, TreeView)
     End Sub
-    Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As TreeNode
+    Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As TreeNode Implements IObjectWithAssociatedTreeNodes.TreeNodeAssociato
         Return TreeProcedures.TreeNodeAssociato(Me.TreeNodesAssociated, TreeView)
     End Function
     Public Sub SetOnTreeNode(ByVal TreeNodeTarget As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
         TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, PublicEnumerations.Icone.AlarmEffect, TreeView)
     End Sub
+    Public Function Icon_AlarmEffect() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
+        Return PublicEnumerations.Icone.AlarmEffect
+    End Function
     Private _AlarmEffectKeyName As String
     Public Property AlarmEffectKeyName() As String Implements IObjectWithAlarmEffectKeyName.AlarmEffectKeyName
         Get
@@ -76,7 +79,7 @@ Public Class AlarmEffect
     ''' Rebuilds the children from scratch. Existing child nodes are cleared, then three nodes are
     ''' added in a fixed order: style, text treatment, image.
     ''' </summary>
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreenodeAlarmEffect As TreeNode, ByVal TreeView As TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreenodeAlarmEffect As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         With TreenodeAlarmEffect
             .Nodes.Clear()
             Dim TreeNodeDrawStyle As New TreeNode

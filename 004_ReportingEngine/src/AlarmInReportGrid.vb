@@ -60,6 +60,9 @@ Public Class AlarmInReportGrid
     Public Sub SetOnTreeNode(ByVal TreeNodeTarget As System.Windows.Forms.TreeNode, ByVal TreeView As System.Windows.Forms.TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
         TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, PublicEnumerations.Icone.AlarmInReportGrid, TreeView)
     End Sub
+    Public Function Icon_AlarmInReportGrid() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
+        Return PublicEnumerations.Icone.AlarmInReportGrid
+    End Function
     ''' <summary>
     ''' Rebuilds the children from scratch: always exactly two nodes, Condition and Effect. A
     ''' missing one shows "Nothing" with the Doubt icon.

@@ -431,7 +431,7 @@ Public Module ProgramObjectsManagement
         End With
         ' Restore runs after the file entry is assigned. The new designer form is handed to the
         ' document, which does the owner association.
-        ReportDocument.Restore(MessagingSystem, New RuntimeLinks_ReportDocument(Nothing))
+        ReportDocument.Restore_ReportDocument(MessagingSystem, New RuntimeLinks_ReportDocument(Nothing))
         Dim ReportDesignerForm As New ReportDesignerForm
         'Associazione a owner
         ReportDocument.EditReportDocumentInComposer(MessagingSystem, ReportDesignerForm, ProjectSettings, OwnerForm)
@@ -592,7 +592,7 @@ End Module
         If Not Me.DBLoadTaskList Is Nothing Then Me.DBLoadTaskList.Backup_DictionaryX()
         If Not Me.ReportDocumentList Is Nothing Then Me.ReportDocumentList.Backup_DictionaryX()
     End Sub
-    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoInteractive.Restore
+    Public Sub Restore_ProjectSettings(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoInteractive.Restore
         ' RuntimeLinks must be a RuntimeLinks_ProjectSettings, or DirectCast throws
         ' InvalidCastException. All four lists are restored with one shared
         ' RuntimeLinks_InformationAboutFile built from the same tree node list.

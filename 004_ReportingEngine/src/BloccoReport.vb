@@ -115,7 +115,7 @@ Public Class BloccoReport
     ''' taken from DBDataSource.Records.
     ''' </summary>
     Public Sub PrimaLetturaDaDBMS(ByVal MessagingSystem As MessagingSystem, ByVal ReadIsBounded As Boolean, ByVal ReadBound As Integer, ByVal ReadRandom As Boolean, ByVal SamplingRate As Integer, ByVal QueryParametersOverride As ListX(Of QueryParameter))
-        Dim DBDataSourceRecordProvider As New AppBasics.DBDataSourceRecordProvider
+        Dim DBDataSourceRecordProvider As New DBDataSourceRecordProvider
         With DBDataSourceRecordProvider
             .WorkingMode = PublicEnumerations.WorkingModeDBReader.Reader
             .DBObject_QueryResult = Me.ReportGridVisual.ReportGridEngine.DBDataSource.DBObjectResultingFromQueryOrETL

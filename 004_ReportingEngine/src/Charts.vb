@@ -57,12 +57,12 @@ Partial Public Class Chart
         AppBasics.TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Me.Icon_Chart, TreeView)
     End Sub
 
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_Chart As System.Windows.Forms.TreeNode, ByVal TreeView As System.Windows.Forms.TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_Chart As System.Windows.Forms.TreeNode, ByVal TreeView As System.Windows.Forms.TreeView) Implements AppBasics.IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         Dim TN As System.Windows.Forms.TreeNode = TreeNode_Chart
         TN = Nothing
     End Sub
 
-    Public Function Icon_Chart() As AppBasics.PublicEnumerations.Icone
+    Public Function Icon_Chart() As AppBasics.PublicEnumerations.Icone Implements AppBasics.IObjectWithAssociatedTreeNodes.Icon
         Return PublicEnumerations.Icone.Chart
     End Function
 
@@ -85,14 +85,14 @@ Partial Public Class Chart
 
 #End Region
 
-    Public Overridable Sub Backup()
+    Public Overridable Sub Backup() Implements AppBasics.IoggettoWithBackupRestore.Backup
 
         If Not (DrawStyleBoundingBox Is Nothing) Then DrawStyleBoundingBox.Backup_DrawStyle()
 
 
     End Sub
 
-    Public Overridable Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object)
+    Public Overridable Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object) Implements AppBasics.IoggettoWithBackupRestore.Restore
         ' RuntimeLinks must be a RuntimeLinks_Chart or a subclass of it. Another type fails the
         ' conversion, and Nothing fails at the first member access in the With block.
         Dim RT As RuntimeLinks_Chart = RuntimeLinks
@@ -182,7 +182,7 @@ Partial Public Class Chart
     ''' This tells callers which links type Restore expects. Each subclass overrides it so it
     ''' matches its own Restore cast.
     ''' </summary>
-    Public Overridable ReadOnly Property RestoreLinksType() As System.Type
+    Public Overridable ReadOnly Property RestoreLinksType() As System.Type Implements AppBasics.IoggettoWithBackupRestore.RestoreLinksType
         Get
             Return GetType(RuntimeLinks_Chart)
         End Get

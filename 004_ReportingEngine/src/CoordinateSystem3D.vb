@@ -115,6 +115,46 @@ Public Class CoordinateSystem3D
 		End With
 	End Sub
 
+	''' <summary>
+	''' Builds the three planes for an XY extent of LunghezzaAsseX by LunghezzaAsseY: the floor
+	''' under the XY plane (below z = 0), the XZ wall before y = 0 and the YZ wall before x = 0,
+	''' both AltezzaPianiVerticali high. Each plane is as thick as its Spessore setting and
+	''' takes colour and alpha from its ImpostazioniColoreAlphaVisibile. Like the solids of the
+	''' chart, the planes are moved by half the XY extent, so rotation turns them about the
+	''' centre of the floor.
+	''' </summary>
+	Public Sub CreaPiani(ByVal LunghezzaAsseX As Integer, ByVal LunghezzaAsseY As Integer, ByVal AltezzaPianiVerticali As Double)
+		With ImpostazioniCoordinateSystem3D
+			.SizePianoXY = New Size(LunghezzaAsseX, LunghezzaAsseY)
+			PianoXY = CreaPiano(New Rectangle(0, 0, LunghezzaAsseX, LunghezzaAsseY), -.SpessorePianoXY, .SpessorePianoXY, .ImpostazioniColoreAlphaVisibilePianoXY)
+			PianoXZ = CreaPiano(New Rectangle(0, -.SpessorePianoXZ, LunghezzaAsseX, .SpessorePianoXZ), 0, AltezzaPianiVerticali, .ImpostazioniColoreAlphaVisibilePianoXZ)
+			PianoYZ = CreaPiano(New Rectangle(-.SpessorePianoYZ, 0, .SpessorePianoYZ, LunghezzaAsseY), 0, AltezzaPianiVerticali, .ImpostazioniColoreAlphaVisibilePianoYZ)
+		End With
+	End Sub
+
+	Private Function CreaPiano(ByVal RettangoloDelimiter As Rectangle, ByVal QuotaSuperficieInferiore As Double, ByVal Altezza As Double, ByVal ImpostazioniColoreAlphaVisibile As ImpostazioniColoreAlphaVisibile) As Piano
+		Dim NuovoPiano As New Piano(LinkedChart3DAssociato)
+		With NuovoPiano
+			.RettangoloDelimiter = RettangoloDelimiter
+			.QuotaSuperficieInferiore = QuotaSuperficieInferiore
+			' A plane always has some thickness, so its faces have a normal.
+			.Altezza = Math.Max(1, Altezza)
+			.FacesProperties = New FacesProperties
+			With .FacesProperties
+				.ColoreBaseFacce = ImpostazioniColoreAlphaVisibile.DrawStyle.Forecolor
+				.FacesOpacity = ImpostazioniColoreAlphaVisibile.LivelloAlpha
+				.EdgesOpacity = ImpostazioniColoreAlphaVisibile.LivelloAlpha
+				.BackFacesOpacity = ImpostazioniColoreAlphaVisibile.LivelloAlpha
+				.EnableDrawBackFaces = True
+			End With
+			.CalcolaListeVerticiPiano()
+
+			Dim MatriceTrasl As Matrice = Procedures_3D.Operatore3D(New Double() {-ImpostazioniCoordinateSystem3D.SizePianoXY.Width / 2, -ImpostazioniCoordinateSystem3D.SizePianoXY.Height / 2, 0}, PublicEnumerations.TipoTrasformazione3D.Traslazione3D)
+			.MatriceVerticiInCoordinateOmogeneeOriginale = MatriceTrasl.Premoltiplica(.MatriceVerticiInCoordinateOmogeneeOriginale)
+		End With
+		Return NuovoPiano
+	End Function
+
 	Public Overrides ReadOnly Property RestoreLinksType() As System.Type
 		Get
 			Return GetType(RuntimeLinks_CoordinateSystem3D)

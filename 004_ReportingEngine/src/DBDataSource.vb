@@ -44,7 +44,7 @@ Partial Public Class DBDataSource
     ''' This field is not serialized, so a loaded data source starts as unchanged.
     ''' </summary>
     <NonSerialized()> Private _StatusChanged As Boolean
-    Public Property StatusChanged As Boolean
+    Public Property StatusChanged As Boolean Implements IoggettoInteractive.StatusChanged
         Get
             Return _StatusChanged
         End Get
@@ -52,7 +52,7 @@ Partial Public Class DBDataSource
             _StatusChanged = value
         End Set
     End Property
-    Public Property ItsFirstTimeEdit As Boolean = True
+    Public Property ItsFirstTimeEdit As Boolean = True Implements IoggettoInteractive.ItsFirstTimeEdit
 
 
     ''' <summary>
@@ -67,7 +67,7 @@ Partial Public Class DBDataSource
             .TypeOfFile = PublicEnumerations.TypeOfFile.XMLTextFile
         End With
     End Sub
-    Public Sub Backup()
+    Public Sub Backup() Implements IoggettoInteractive.Backup
         If DBConnection IsNot Nothing Then DBConnection.Backup()
         If DBObjectVirtual IsNot Nothing Then DBObjectVirtual.Backup()
         If DBObject_QueryResultWithETL IsNot Nothing Then DBObject_QueryResultWithETL.Backup()

@@ -112,13 +112,13 @@ Public Class DBDataSourceRecordProvider
             ' Any WorkingMode not listed reads nothing, but the progress indicator is still
             ' closed.
             Select Case WorkingMode
-                Case WorkingModeDBReader.QuickPreview
+                Case WorkingModeDBReader.QuickPreview, WorkingModeDBReader.DBReader
                     InvokeEventOnly(MessagingSystem, TestoQueryDaEseguire)
 
-                Case WorkingModeDBReader.UploadNativeCapacity
+                Case WorkingModeDBReader.UploadNativeCapacity, WorkingModeDBReader.FromDBObject
                     OutputOnUploadedDBTable(MessagingSystem, TestoQueryDaEseguire, BufferedTextWriter)
 
-                Case WorkingModeDBReader.AsArrayslist
+                Case WorkingModeDBReader.AsArrayslist, WorkingModeDBReader.Reader
                     OutputArrayInvokeEvents(MessagingSystem, TestoQueryDaEseguire)
 
                 Case WorkingModeDBReader.DataGrid_Ram, WorkingModeDBReader.DataGrid_Ram_CacheFast

@@ -392,16 +392,16 @@ Imports System.Text
         End Set
     End Property
 
-    Public Sub RefreshAllTreeNodes(RappresentaMembri As Boolean)
+    Public Sub RefreshAllTreeNodes(RappresentaMembri As Boolean) Implements IObjectWithAssociatedTreeNodes.RefreshAllTreeNodes
         TreeProcedures.RefreshAllTreeNodes(Me, NameInObjectFieldList_DBField, RappresentaMembri)
     End Sub
-    Public Sub RemoveAllTreeNodes()
+    Public Sub RemoveAllTreeNodes() Implements IObjectWithAssociatedTreeNodes.RemoveAllTreeNodes
         TreeProcedures.RemoveAllTreeNodes(Me)
     End Sub
-    Public Sub RemoveTreeNode(TreeView As System.Windows.Forms.TreeView)
+    Public Sub RemoveTreeNode(TreeView As System.Windows.Forms.TreeView) Implements IObjectWithAssociatedTreeNodes.RemoveTreeNode
         TreeProcedures.RemoveTreeNode(Me, TreeView)
     End Sub
-    Public Function TreeNodeAssociato(TreeView As System.Windows.Forms.TreeView) As TreeNode
+    Public Function TreeNodeAssociato(TreeView As System.Windows.Forms.TreeView) As TreeNode Implements IObjectWithAssociatedTreeNodes.TreeNodeAssociato
         Return TreeProcedures.TreeNodeAssociato(Me.TreeNodesAssociated, TreeView)
     End Function
 
@@ -409,11 +409,11 @@ Imports System.Text
         TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Icon_DBField, TreeView)
     End Sub
 
-    Public Sub CreaRappresentazioneMembriSuTreeNode(TreeNodeOggettoField As TreeNode, TreeView As System.Windows.Forms.TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(TreeNodeOggettoField As TreeNode, TreeView As System.Windows.Forms.TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
 
     End Sub
 
-    Public Function Icon_DBField() As PublicEnumerations.Icone
+    Public Function Icon_DBField() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
         Select Case TipoSintetico
             Case PublicEnumerations.TipoSintetico.Datetime
                 Return PublicEnumerations.Icone.GeneralCalendar

@@ -247,7 +247,7 @@ Public Class DBRelationship
 
         End With
     End Sub
-    Public Function Icon_DBRelationship() As AppBasics.PublicEnumerations.Icone Implements AppBasics.IObjectWithAssociatedTreeNodes.Icon_Object
+    Public Function Icon_DBRelationship() As AppBasics.PublicEnumerations.Icone Implements AppBasics.IObjectWithAssociatedTreeNodes.Icon
         Return PublicEnumerations.Icone.DBRelationship
     End Function
 

@@ -391,7 +391,7 @@ Partial Public Class DocumentEditor
                                 With New GaugeLinkerForm()
                                     .LinkedCellInfo = New LinkedCellInfo(MessagingSystemForWinforms, CurrentStateOfDocumentEditor.CellaCorrente)
                                     .MultiGauge = ObjectInReportDocument_DraggedGauge
-                                    .MultiGauge_RemoteNotificationStatusChanged = AddressOf ObjectInReportDocument_RemoteNotificationStatusChanged
+                                    .MultiGauge_RemoteNotificationStatusChanged = ObjectInReportDocument_RemoteNotificationStatusChanged
                                     .Cell_Associated = CurrentStateOfDocumentEditor.CellaCorrente
                                     .Owner = FindForm()
                                     ' The linker form is shown modeless with this form as owner,

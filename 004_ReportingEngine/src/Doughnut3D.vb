@@ -63,6 +63,97 @@ Public Class Doughnut3D
 		Application.DoEvents()
 	End Sub
 
+	''' <summary>
+	''' One ring sector (a Toro swept about its axis) per numeric cell, laid round the ring as the
+	''' slices of a pie: blocks from MakeBlocksByColumn, sweeps proportional to the values, or each
+	''' block filling the same angle with EqualizeBlockSectors, and gaps between sectors and blocks as
+	''' a percentage of the represented total. The section is LunghezzaSezioneX by LunghezzaSezioneY
+	''' with NumeroFacceSuSezione sides and starts RaggioInterno from the axis; each sector takes the
+	''' colour of its cell. The ring is built about the X axis and turned a quarter about Y, so it lies
+	''' on the XY plane like the pie. Without both active label sets nothing is rebuilt.
+	''' </summary>
+	Public Overrides Sub CreaSolidiComponenti(ByVal MessagingSystem As MessagingSystem)
+		With MultichartLinkedToGrid
+			If .LabelReplicatedColActive Is Nothing OrElse .LabelReplicatedRowActive Is Nothing Then Exit Sub
+
+			Dim LabelsBlocchi, LabelsSettori As SortedListX(Of Integer, LabelReplicata)
+			If MakeBlocksByColumn Then
+				LabelsBlocchi = .LabelReplicatedColActive
+				LabelsSettori = .LabelReplicatedRowActive
+			Else
+				LabelsBlocchi = .LabelReplicatedRowActive
+				LabelsSettori = .LabelReplicatedColActive
+			End If
+
+			Dim DistanzaTraSettori As Double = DistanzaTraSettori_Percentuale * .SommaValoriRappresentati / 100
+			Dim DistanzaTraBlocchi As Double = DistanzaTraBlocchi_Percentuale * .SommaValoriRappresentati / 100
+			Dim NumeroSpaziatoriBlocchi, NumeroSpaziatoriSettori As Integer
+			Dim SpazioTraBlocchi, SpazioTraSettori, SpazioResiduoPerBlocco, Coefficiente, SweepCostante As Double
+			AppBasics.Procedures_Graphics.Compute(.InsiemeDiCelleInChartSezionato.Count, LabelsBlocchi.Count, .SommaValoriRappresentati, DistanzaTraSettori, DistanzaTraBlocchi, TotalSweepAngle, 2 * Math.PI, _
+												  NumeroSpaziatoriBlocchi, NumeroSpaziatoriSettori, SpazioTraBlocchi, SpazioTraSettori, SpazioResiduoPerBlocco, Coefficiente, SweepCostante)
+			Dim MatriceRotazioneY As Matrice = Procedures_3D.Operatore3D(New Double() {90}, PublicEnumerations.TipoTrasformazione3D.RotazioneIntornoAssey)
+
+			ListaSolidiInScena3D = New List(Of Solido3D)
+			Dim AngoloStart As Double = AngoloInizioDoughnut
+			For Each LabelBlocco As LabelReplicata In LabelsBlocchi.Values
+				Dim CoefficienteBlocco As Double = Coefficiente
+				If EqualizeBlockSectors Then
+					LabelBlocco.TotaleDiGruppo = 0
+					For Each LabelSettore As LabelReplicata In LabelsSettori.Values
+						Dim Cella As Cell = CellaDelSettore(LabelBlocco, LabelSettore)
+						If Cella IsNot Nothing Then LabelBlocco.TotaleDiGruppo += CDbl(Cella.Value)
+					Next
+					AppBasics.Procedures_Graphics.ComputeLocal(NumeroSpaziatoriBlocchi, LabelsSettori.Count, TotalSweepAngle, LabelBlocco.TotaleDiGruppo, 2 * Math.PI, SpazioResiduoPerBlocco, SpazioTraSettori, CoefficienteBlocco)
+				End If
+
+				For Each LabelSettore As LabelReplicata In LabelsSettori.Values
+					Dim Cella As Cell = CellaDelSettore(LabelBlocco, LabelSettore)
+					If Cella Is Nothing Then Continue For
+					Dim Sweep As Double = CDbl(Cella.Value) * CoefficienteBlocco
+					If Sweep > 0 Then
+						Dim Settore As New Toro(Me)
+						With Settore
+							.CentroEllisseGeneratrice = New PointF(0, CSng(RaggioInterno + LunghezzaSezioneY / 2))
+							.SizeEllisseGeneratrice = New SizeF(LunghezzaSezioneX, LunghezzaSezioneY)
+							.NumeroFacceLateraliPoliedri = NumeroFacceSuSezione
+							' The sides of the whole ring are shared out by sweep.
+							.AmpiezzaPreferitaSuddivisioneInRadianti = 2 * Math.PI / Math.Max(1, TotaleFacceLaterali)
+							.AngoloRadiantiStartRivoluzione = AngoloStart
+							.AngoloRadiantiSweepRivoluzione = Sweep
+							.OmettiFacceTopBottom = False
+							.FacesProperties = DirectCast(Procedure.CloneObjectInMemory(FacesProperties), FacesProperties)
+							If .FacesProperties Is Nothing Then Continue For
+							.FacesProperties.ColoreBaseFacce = Cella.ColoreRisultanteComposizioneColoriLabels
+							.CalcolaListeVerticiFacceToro()
+							.MatriceVerticiInCoordinateOmogeneeOriginale = MatriceRotazioneY.Premoltiplica(.MatriceVerticiInCoordinateOmogeneeOriginale)
+						End With
+						ListaSolidiInScena3D.Add(Settore)
+					End If
+					AngoloStart += Sweep + SpazioTraSettori
+				Next
+				' Blocks are parted by the block gap alone.
+				AngoloStart += SpazioTraBlocchi - SpazioTraSettori
+			Next
+		End With
+	End Sub
+
+	''' <summary>
+	''' The cell at the crossing of a block label and a sector label, when it is in the chart and
+	''' holds a number; Nothing otherwise.
+	''' </summary>
+	Private Function CellaDelSettore(ByVal LabelBlocco As LabelReplicata, ByVal LabelSettore As LabelReplicata) As Cell
+		Dim Coordinate As RowColCoordinate
+		If MakeBlocksByColumn Then
+			Coordinate = New RowColCoordinate(LabelSettore.PosizioneAssolutaInGridPerBloccoCorrente, LabelBlocco.PosizioneAssolutaInGridPerBloccoCorrente)
+		Else
+			Coordinate = New RowColCoordinate(LabelBlocco.PosizioneAssolutaInGridPerBloccoCorrente, LabelSettore.PosizioneAssolutaInGridPerBloccoCorrente)
+		End If
+		If Not MultichartLinkedToGrid.InsiemeDiCelleInChartSezionato.ContainsKey(Coordinate) Then Return Nothing
+		Dim Cella As Cell = MultichartLinkedToGrid.InsiemeDiCelleInChartSezionato.ValueFromKey(Coordinate)
+		If Cella.Value Is Nothing OrElse Not IsNumeric(Cella.Value) Then Return Nothing
+		Return Cella
+	End Function
+
 	Public Overrides ReadOnly Property RestoreLinksType() As System.Type
 		Get
 			Return GetType(RuntimeLinks_Doughnut3D)

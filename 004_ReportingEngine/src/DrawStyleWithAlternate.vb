@@ -67,27 +67,27 @@ Public Class DrawStyleWithAlternate
 
 #End Region
 #Region "Tree"
-    Public Sub RefreshAllTreeNodes(ByVal RappresentaMembri As Boolean)
+    Public Sub RefreshAllTreeNodes(ByVal RappresentaMembri As Boolean) Implements AppBasics.IObjectWithAssociatedTreeNodes.RefreshAllTreeNodes
         AppBasics.TreeProcedures.RefreshAllTreeNodes(Me, UserName_DrawStyleWithAlternate, RappresentaMembri)
     End Sub
-    Public Sub RemoveAllTreeNodes()
+    Public Sub RemoveAllTreeNodes() Implements AppBasics.IObjectWithAssociatedTreeNodes.RemoveAllTreeNodes
         AppBasics.TreeProcedures.RemoveAllTreeNodes(Me)
     End Sub
-    Public Sub RemoveTreeNode(ByVal TreeView As TreeView)
+    Public Sub RemoveTreeNode(ByVal TreeView As TreeView) Implements AppBasics.IObjectWithAssociatedTreeNodes.RemoveTreeNode
         AppBasics.TreeProcedures.RemoveTreeNode(Me, TreeView)
     End Sub
-    Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As TreeNode
+    Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As TreeNode Implements AppBasics.IObjectWithAssociatedTreeNodes.TreeNodeAssociato
         Return AppBasics.TreeProcedures.TreeNodeAssociato(TreeNodesAssociated, TreeView)
     End Function
-    Public Sub SetOnTreeNode(ByVal TreeNodeTarget As TreeNode, ByVal TreeView As TreeView)
+    Public Sub SetOnTreeNode(ByVal TreeNodeTarget As TreeNode, ByVal TreeView As TreeView) Implements AppBasics.IObjectWithAssociatedTreeNodes.SetOnTreeNode
         AppBasics.TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Icon_DrawStyleWithAlternate, TreeView)
     End Sub
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_DrawStyleWithAlternate As TreeNode, ByVal TreeView As TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_DrawStyleWithAlternate As TreeNode, ByVal TreeView As TreeView) Implements AppBasics.IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         Dim NodeToBePopulated As TreeNode = TreeNode_DrawStyleWithAlternate
         NodeToBePopulated = Nothing
     End Sub
 
-    Public Function Icon_DrawStyleWithAlternate() As AppBasics.PublicEnumerations.Icone
+    Public Function Icon_DrawStyleWithAlternate() As AppBasics.PublicEnumerations.Icone Implements AppBasics.IObjectWithAssociatedTreeNodes.Icon
         Return AppBasics.PublicEnumerations.Icone.DrawStyleWithAlternate
     End Function
 
@@ -99,7 +99,7 @@ Public Class DrawStyleWithAlternate
     ''' <summary>
     ''' Either inner style may be Nothing; missing ones are skipped.
     ''' </summary>
-    Public Sub Backup()
+    Public Sub Backup() Implements AppBasics.IoggettoWithBackupRestore.Backup
         If Not DrawStyleMain Is Nothing Then
             DrawStyleMain.Backup_DrawStyle()
         End If
@@ -107,7 +107,7 @@ Public Class DrawStyleWithAlternate
             DrawStyleAlternate.Backup_DrawStyle()
         End If
     End Sub
-    Public Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object)
+    Public Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object) Implements AppBasics.IoggettoWithBackupRestore.Restore
         ' RuntimeLinks must be a RuntimeLinks_DrawStyleWithAlternate, the type that
         ' RestoreLinksType reports. Any other type makes DirectCast throw.
         With DirectCast(RuntimeLinks, RuntimeLinks_DrawStyleWithAlternate)

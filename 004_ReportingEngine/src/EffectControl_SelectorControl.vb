@@ -107,6 +107,36 @@ Public Class EffectControl_SelectorControl
     End Sub
 
 
+    ''' <summary>
+    ''' Adds a new effect with a unique key and title, checks it and opens its editor. As in
+    ''' FunctionForGrid_SelectorControl, the host hears of it before the editor opens.
+    ''' </summary>
+    Public Sub ButtonAddNewFunction_Click_IC()
+        Dim DictionaryOfTitlesBeingUsed As New Dictionary(Of String, Boolean)(System.StringComparer.InvariantCultureIgnoreCase)
+        For Each ExistingAlarmEffect As AlarmEffect In ReportGridVisual.ReportGridPreferences.AlarmEffectCollection.Values
+            DictionaryOfTitlesBeingUsed.Add(ExistingAlarmEffect.UserName_AlarmEffect, False)
+        Next
+
+        Dim NewAlarmEffect As New AlarmEffect
+        With NewAlarmEffect
+            .ReportGridVisual = ReportGridVisual
+            .AlarmEffectKeyName = Procedures_Application.GeneraNuovoNome("EF", ReportGridVisual.ReportGridPreferences.AlarmEffectCollection.DictionaryOfKeys, True)
+            .UserName_AlarmEffect = Procedures_Application.GeneraNuovoNome("Effect", DictionaryOfTitlesBeingUsed, True)
+            If Not ReportGridVisual.ReportGridPreferences.AlarmEffectCollection.ContainsKey(.AlarmEffectKeyName) Then
+                ReportGridVisual.ReportGridPreferences.AlarmEffectCollection.Add(.AlarmEffectKeyName, NewAlarmEffect)
+            End If
+
+            Dim NewTreeNode As New TreeNode(.UserName_AlarmEffect)
+            .SetOnTreeNode(NewTreeNode, TreeViewAlarmEffects)
+            TreeViewAlarmEffects.Nodes.Add(NewTreeNode)
+            TreeViewAlarmEffects.SelectedNode = NewTreeNode
+            NewTreeNode.Checked = True
+        End With
+
+        AlarmEffect_Added.Invoke(NewAlarmEffect, EventArgs.Empty)
+        EditaAlarmEffect(NewAlarmEffect)
+    End Sub
+
     Private Sub ButtonViewEditCondition_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonViewEditEffect.Click
         If MessagingSystemForWinforms IsNot Nothing Then
             MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonViewEditCondition_Click_IC, Initialized)
@@ -239,7 +269,7 @@ Public Class EffectControl_SelectorControl
 
             .RemoveAllTreeNodes()
 
-            FormProcedures.DistruggiOggettoSeEsiste(.AlarmEffectEditorForm)
+            FormProcedures.DistruggiOggettoSeEsiste(CType(.AlarmEffectEditorForm, Form))
         End With
 
         AlarmEffect_Removed.Invoke(AlarmEffect, EventArgs.Empty)

@@ -248,6 +248,10 @@ Public Class EmbeddedDataSourceManager
             .Restore(MessagingSystemForWinforms, New RuntimeLinks_DBDataSource(Nothing, Nothing))
         End With
         ProgramObjectsManagement.OpenDBDataSourceWizard_RestoreDBDataSource(MessagingSystemForWinforms, DBDataSource_ForDBDataSourceWizard, ProjectSettings, Me, True, 5, True)
+        ' The wizard just opened (owned by this form) is the one whose DataSource_Saved is handled.
+        For Each OwnedForm As Form In Me.OwnedForms
+            If TypeOf OwnedForm Is DBDataSourceWizardForm AndAlso DirectCast(OwnedForm, DBDataSourceWizardForm).DBDataSource Is DBDataSource_ForDBDataSourceWizard Then DBDataSourceWizardForm = DirectCast(OwnedForm, DBDataSourceWizardForm)
+        Next
     End Sub
 
     Private Sub DataSource_Saved(ByVal sender As Object, ByVal e As System.EventArgs) Handles DBDataSourceWizardForm.DataSource_Saved

@@ -17,4 +17,16 @@ Public Class Faccia
 		Return Procedures_3D.MediaVettori3D(VectorA, VectorB)
 	End Function
 
+	''' <summary>
+	''' Fills Punti2DFaccia with the projected X and Y of the face vertices, in vertex order. Needs
+	''' MatriceVerticiInCoordinate3D of the parent already computed by the projection.
+	''' </summary>
+	Public Sub CreaVettorePunti2DFaccia()
+		Punti2DFaccia = New PointF(IndiceVerticiDellaFacciaInMatriceVertici.Count - 1) {}
+		For K As Integer = 0 To IndiceVerticiDellaFacciaInMatriceVertici.Count - 1
+			Dim Vertice() As Double = Solido3DParent.MatriceVerticiInCoordinate3D.Colonna(IndiceVerticiDellaFacciaInMatriceVertici(K))
+			Punti2DFaccia(K) = New PointF(CSng(Vertice(0)), CSng(Vertice(1)))
+		Next
+	End Sub
+
 End Class

@@ -294,7 +294,7 @@ Public Class FunForAggrGridValues_Slc
         ' have been removed.
         Me.ReportGridVisual.ReportGridPreferences.RemoveUserDefinedFunctionForAggregationAnywhere(FunctionForAggregationOfGridValues.KeyName_FunctionForAggregation)
         ' Closes the function's editor form if one exists.
-        Call DistruggiOggettoSeEsiste(FunctionForAggregationOfControl.FunctionForAggregationEditorForm)
+        Call DistruggiOggettoSeEsiste(CType(FunctionForAggregationOfControl.FunctionForAggregationEditorForm, Form))
 
         FunctionForAggregation_Removed.Invoke(FunctionForAggregationOfGridValues, EventArgs.Empty)
 

@@ -276,7 +276,7 @@ Public Class FunForAggr_Slc
         ' raised last.
         OriginalFunction.RemoveAllTreeNodes()
         Me.ReportGridVisual.ReportGridPreferences.RemoveUserDefinedFunctionForAggregationAnywhere(gf.KeyName_FunctionForAggregation)
-        DistruggiOggettoSeEsiste(OriginalFunction.FunctionForAggregationEditorForm)
+        DistruggiOggettoSeEsiste(CType(OriginalFunction.FunctionForAggregationEditorForm, Form))
 
         Me.FunctionForAggregation_Removed.Invoke(gf, EventArgs.Empty)
     End Sub

@@ -128,7 +128,7 @@ Public Class FunctionForAggregation
             End If
         Next
 
-        If Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountAbsoluteOnRecordsOrderedByEquallySpaced_Not_Null Then
+        If Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountAbsoluteOnRecordsOrderedByEquallySpaced_Not_Null OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountX_Count_Number Then
             Return NumerototaleRecordsConValore
         ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountAbsoluteOnRecordsOrderedByEquallySpaced_Null Then
             Return NumerototaleRecordsSenzaValore
@@ -204,7 +204,7 @@ Public Class FunctionForAggregation
             End If
         Next
 
-        If Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountDistinctAbsoluteOnRecordsOrderedByEquallySpaced Then
+        If Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountDistinctAbsoluteOnRecordsOrderedByEquallySpaced OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountDistinctX_Count_Distinct_Number Then
             Return TabhashValuesDist.Count
         ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountDistinctPercentualOnRecordsOrderedByEquallySpaced_Over_Total Then
             Return 100 * TabhashValuesDist.Count / Records.Count
@@ -257,15 +257,15 @@ Public Class FunctionForAggregation
         ' Variance,RelativeStandardVariancePerc,
         ' PopulationVariance, Population Variance, PopulationRelativeStandardVariancePerc
 
-        If Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.Sum Then
+        If Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.Sum OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.StatX_Sum_Number Then
             Return Sum
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.Mean Then
+        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.Mean OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.StatX_Mean_Number Then
             ' With no numeric values N is 0 and Sum is 0, so this Double division gives NaN rather
             ' than an exception.
             Return (Sum / N)
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.MinValue Then
+        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.MinValue OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.StatX_Min_Number Then
             Return Min
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.MaxValue Then
+        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.MaxValue OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.StatX_Max_Number Then
             Return Max
         ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.Delta Then
             Return Max - Min
@@ -331,9 +331,9 @@ Public Class FunctionForAggregation
         ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.DateDiffMilliseconds Then
             Return span.TotalMilliseconds
 
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.LowerDate Then
+        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.LowerDate OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.DateX_Date_Min Then
             Return LowerDate
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.HigherDate Then
+        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.HigherDate OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.DateX_Date_Max Then
             Return HigherDate
 
         ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.MidRangeDate Then

@@ -64,10 +64,10 @@ Public Class FunctionForAggregationOfGridValues
             End If
         Next
         Select Case AggregateFunctionVersion
-            Case AggregateFunctionVersion.Sum : Return dblSum
-            Case AggregateFunctionVersion.Avg : Return dblSum / n
-            Case AggregateFunctionVersion.Min : Return DblMin
-            Case AggregateFunctionVersion.Max : Return DblMax
+            Case AggregateFunctionVersion.Sum, AggregateFunctionVersion.StatX_Sum_Number : Return dblSum
+            Case AggregateFunctionVersion.Avg, AggregateFunctionVersion.StatX_Mean_Number : Return dblSum / n
+            Case AggregateFunctionVersion.Min, AggregateFunctionVersion.StatX_Min_Number : Return DblMin
+            Case AggregateFunctionVersion.Max, AggregateFunctionVersion.StatX_Max_Number : Return DblMax
             Case AggregateFunctionVersion.Range : Return DblMax - DblMin
             Case AggregateFunctionVersion.CenterPoint : Return DblMin + (DblMax - DblMin) / 2
             Case AggregateFunctionVersion.SumOfSquares : Return dblSumSQ
@@ -76,8 +76,8 @@ Public Class FunctionForAggregationOfGridValues
             Case AggregateFunctionVersion.Dev : Return dblSumSQ - dblSum * dblSum / n
             ' Population variance, divided by n and not n - 1. For 1, 2, 3: (14 * 3 - 36) / 9 ≈
             ' 0.667.
-            Case AggregateFunctionVersion.Var : Return (dblSumSQ * n - dblSum * dblSum) / (n * n)
-            Case AggregateFunctionVersion.Std : Return Math.Sqrt((dblSumSQ * n - dblSum * dblSum) / (n * n))
+            Case AggregateFunctionVersion.Var, AggregateFunctionVersion.StatX_Variance : Return (dblSumSQ * n - dblSum * dblSum) / (n * n)
+            Case AggregateFunctionVersion.Std, AggregateFunctionVersion.StatX_Standard_Deviation : Return Math.Sqrt((dblSumSQ * n - dblSum * dblSum) / (n * n))
             ' Std as a percentage of the mean. For 1, 2, 3: 100 * 0.816 / 2 ≈ 40.8.
             Case AggregateFunctionVersion.StdOverAvg : Return 100 * Math.Sqrt((dblSumSQ * n - dblSum * dblSum) / (n * n)) / (dblSum / n)
             Case AggregateFunctionVersion.AveragePositiveValues : Return dblSumPos / nPos

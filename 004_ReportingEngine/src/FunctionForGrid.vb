@@ -122,7 +122,11 @@ Public Class FunctionForGrid
         AppBasics.TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, AppBasics.PublicEnumerations.Icone.Formula4, TreeView)
     End Sub
 
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode As System.Windows.Forms.TreeNode, ByVal TreeView As System.Windows.Forms.TreeView)
+    Public Function Icon_FunctionForGrid() As AppBasics.PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
+        Return AppBasics.PublicEnumerations.Icone.Formula4
+    End Function
+
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode As System.Windows.Forms.TreeNode, ByVal TreeView As System.Windows.Forms.TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         ' Children are cleared first so that repeated refreshes replace the preview node instead
         ' of adding another one.
         With TreeNode
@@ -155,7 +159,7 @@ Public Class FunctionForGrid
     ''' ReportFieldDimensionPercentuali is Nothing the stored KeyName stays Nothing, so Restore
     ''' leaves the field unset.
     ''' </summary>
-    Public Sub Backup()
+    Public Sub Backup() Implements IoggettoWithBackupRestore.Backup
         Me.RuntimeRetrievalInfo_FunctionForGrid = New RuntimeRetrievalInfo_FunctionForGrid
         With Me.RuntimeRetrievalInfo_FunctionForGrid
 
@@ -170,7 +174,7 @@ Public Class FunctionForGrid
     ''' ReportGridVisual is assigned first because the key lookup below goes through its
     ''' ReportGridEngine.
     ''' </summary>
-    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object)
+    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoWithBackupRestore.Restore
         With CType(RuntimeLinks, RuntimeLinks_FunctionForGrid)
             Me.ReportGridVisual = .ReportGridVisual
             Me.TreeNodesAssociated = .TreeNodesAssociated_FunctionForGrid
@@ -677,7 +681,7 @@ Public Class FunctionForGrid
     ''' <summary>
     ''' The type Restore casts its RuntimeLinks argument to.
     ''' </summary>
-    Public ReadOnly Property RestoreLinksType() As Type
+    Public ReadOnly Property RestoreLinksType() As Type Implements IoggettoWithBackupRestore.RestoreLinksType
         Get
             Return GetType(RuntimeLinks_FunctionForGrid)
         End Get

@@ -74,6 +74,8 @@ Public Class FunzionalitaWizard
 
 
         Dim DoRestoreWhilePassingUp As Boolean
+        ' A level past the last step (a caller asking "at least" that level) shows the last step.
+        LivelloRichiesto = Math.Min(LivelloRichiesto, WizardSteps.Count - 1)
         If LivelloRichiesto <> LivelloVisibile Then
 
             DoRestoreWhilePassingUp = False
@@ -143,6 +145,7 @@ Public Class FunzionalitaWizard
             End If
             Return MaxWizardStepIniziato
         End If
+        Return MaxWizardStepIniziato
     End Function
 #End Region
 

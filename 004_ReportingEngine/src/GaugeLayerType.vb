@@ -107,21 +107,21 @@ Imports AppBasics
     ''' </summary>
     Public MustOverride Sub DisegnaLayer_Needle(ByVal Graphics As Graphics, ByRef RettangoloRiferimento As Rectangle)
     Public MustOverride Sub DisegnaLayer_Linear(ByVal Graphics As Graphics, ByRef RettangoloRiferimento As Rectangle, ByVal PosizioneX As Double, ByVal ParentLinearGauge As LinearGauge2D)
-    Public MustOverride Function Icon_Layer() As PublicEnumerations.Icone
+    Public MustOverride Function Icon_Layer() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
     Public MustOverride Function NewLayerName() As String
     Public MustOverride Sub ActivateForm()
     Public MustOverride Sub EditLayer(ByVal OwnerForm As System.Windows.Forms.Form, ByRef LayerGauge_RemoteNotificationStatusChanged As Delegates_AppBasics.HandlerRealTimeInteraction)
 
 #Region " Backup - Restore "
 
-    Public Overridable Sub Backup()
+    Public Overridable Sub Backup() Implements IoggettoWithBackupRestore.Backup
     End Sub
 
     ''' <summary>
     ''' RuntimeLinks must be a RuntimeLinks_LayerGauge or a subclass. Another type fails the
     ''' conversion, and Nothing fails on the first member access inside the With block.
     ''' </summary>
-    Public Overridable Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object)
+    Public Overridable Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoWithBackupRestore.Restore
         Dim Dummy As RuntimeLinks_LayerGauge = RuntimeLinks
         With Dummy
             Me.MultiGauge = .MultiGauge
@@ -222,7 +222,7 @@ Imports AppBasics
     ''' <summary>
     ''' Subclasses override this to name the links class their Restore expects.
     ''' </summary>
-    Public Overridable ReadOnly Property RestoreLinksType() As Type
+    Public Overridable ReadOnly Property RestoreLinksType() As Type Implements IoggettoWithBackupRestore.RestoreLinksType
         Get
             Return GetType(RuntimeLinks_LayerGauge)
         End Get

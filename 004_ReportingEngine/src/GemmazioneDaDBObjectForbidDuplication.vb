@@ -70,7 +70,7 @@ Public Class GemmazioneDaDBObjectForbidDuplication
         With TreeNode_GemmazioneDaDBObjectForbidDuplication
         End With
     End Sub
-    Public Function Icon_GemmazioneDaDBObjectForbidDuplication() As AppBasics.PublicEnumerations.Icone Implements AppBasics.IObjectWithAssociatedTreeNodes.Icon_Object
+    Public Function Icon_GemmazioneDaDBObjectForbidDuplication() As AppBasics.PublicEnumerations.Icone Implements AppBasics.IObjectWithAssociatedTreeNodes.Icon
         Return PublicEnumerations.Icone.GemmazioneDaDBObjectForbidDuplication
     End Function
 End Class

@@ -20,6 +20,13 @@ Public Class GenericAggregateFunction
     Implements IObjectWithAssociatedTreeNodes
 
     ''' <summary>
+    ''' Names of the methods a compiled user function must expose: the FunAggr_Template and
+    ''' FunAggr_Grid_Template resources declare them with these names.
+    ''' </summary>
+    Public Const G_NameFunction_Aggregate As String = "Aggregate"
+    Public Const G_NameFunction_AggregateOverGrid As String = "AggregateOverGrid"
+
+    ''' <summary>
     ''' Tree nodes belong to the live UI. After loading they are set again from RuntimeLinks in
     ''' Restore.
     ''' </summary>
@@ -49,11 +56,14 @@ Public Class GenericAggregateFunction
     Public Sub SetOnTreeNode(ByVal TreeNodeTarget As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
         TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Icone.FunctionForAggregation, TreeView)
     End Sub
+    Public Function Icon_GenericAggregateFunction() As Icone Implements IObjectWithAssociatedTreeNodes.Icon
+        Return Icone.FunctionForAggregation
+    End Function
     ''' <summary>
     ''' Only user functions get a child node. Any existing children are cleared first, so repeated
     ''' calls do not add duplicates. Built-in functions are left unchanged.
     ''' </summary>
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode As TreeNode, ByVal TreeView As TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         With TreeNode
             If IsAUserFunction Then
                 .Nodes.Clear()
@@ -117,8 +127,11 @@ Public Class GenericAggregateFunction
         End With
     End Sub
     ''' <summary>
-    ''' Display name for each version. The "* 100" names are ratios shown as percentages. Versions
-    ''' not listed give an empty string.
+    ''' Display name for each version. The "* 100" names are ratios shown as percentages. The
+    ''' registered lists of ReportGridPreferences key their entries by this name, so each version
+    ''' they register has its own; a "_Number" version takes the plain name ("Sum" for
+    ''' StatX_Sum_Number, the key new measures and totals use). Versions not listed give an empty
+    ''' string.
     ''' </summary>
     Public Function NomeFunctionForAggregationDaVersione() As String
         Select Case AggregateFunctionVersion
@@ -158,6 +171,55 @@ Public Class GenericAggregateFunction
             Case AggregateFunctionVersion.AveragePositiveValues : Return "Average of positive values"
             Case AggregateFunctionVersion.ConcatenateDistinct : Return "Concatenate distinct"
             Case AggregateFunctionVersion.ConcatenateDistinctTrimmed : Return "Concatenate distinct trimmed"
+            Case AggregateFunctionVersion.CountX_Count_Number : Return "Count"
+            Case AggregateFunctionVersion.CountX_Count_Text : Return "Count (text)"
+            Case AggregateFunctionVersion.CountX_Count_Number_And_Slash : Return "Count (number and slash)"
+            Case AggregateFunctionVersion.CountX_Count_Parenthesis_Decimal : Return "Count (parentheses, decimal)"
+            Case AggregateFunctionVersion.CountX_Count_Parenthesis_Integer_DecimalsToThousands : Return "Count (parentheses, integer, decimals to thousands)"
+            Case AggregateFunctionVersion.CountDistinctX_Count_Distinct_Number : Return "Count Distinct"
+            Case AggregateFunctionVersion.CountDistinctX_Count_Distinct_Number_And_Slash : Return "Count Distinct (number and slash)"
+            Case AggregateFunctionVersion.CountDistinctX_Count_Distinct_OnGrouping : Return "Count Distinct (on grouping)"
+            Case AggregateFunctionVersion.StatX_Max_Number : Return "Max"
+            Case AggregateFunctionVersion.StatX_Max_Text : Return "Max (text)"
+            Case AggregateFunctionVersion.StatX_Max_Number_And_Slash : Return "Max (number and slash)"
+            Case AggregateFunctionVersion.StatX_Max_Parentheses_Decimal : Return "Max (parentheses, decimal)"
+            Case AggregateFunctionVersion.StatX_Max_Parentheses_Integer_DecimalsToThousands : Return "Max (parentheses, integer, decimals to thousands)"
+            Case AggregateFunctionVersion.StatX_Min_Number : Return "Min"
+            Case AggregateFunctionVersion.StatX_Min_Text : Return "Min (text)"
+            Case AggregateFunctionVersion.StatX_Min_Number_And_Slash : Return "Min (number and slash)"
+            Case AggregateFunctionVersion.StatX_Min_Parentheses_Decimal : Return "Min (parentheses, decimal)"
+            Case AggregateFunctionVersion.StatX_Min_Parentheses_Integer_DecimalsToThousands : Return "Min (parentheses, integer, decimals to thousands)"
+            Case AggregateFunctionVersion.StatX_Sum_Number : Return "Sum"
+            Case AggregateFunctionVersion.StatX_Sum_Text : Return "Sum (text)"
+            Case AggregateFunctionVersion.StatX_Sum_Number_And_Slash : Return "Sum (number and slash)"
+            Case AggregateFunctionVersion.StatX_Sum_Parentheses_Decimal : Return "Sum (parentheses, decimal)"
+            Case AggregateFunctionVersion.StatX_Sum_Parentheses_Integer_DecimalsToThousands : Return "Sum (parentheses, integer, decimals to thousands)"
+            Case AggregateFunctionVersion.StatX_Prod_Number : Return "Product"
+            Case AggregateFunctionVersion.StatX_Prod_Text : Return "Product (text)"
+            Case AggregateFunctionVersion.StatX_Mean_Number : Return "Mean"
+            Case AggregateFunctionVersion.StatX_Mean_Text : Return "Mean (text)"
+            Case AggregateFunctionVersion.StatX_Mean_Number_And_Slash : Return "Mean (number and slash)"
+            Case AggregateFunctionVersion.StatX_Mean_Parentheses_Decimal : Return "Mean (parentheses, decimal)"
+            Case AggregateFunctionVersion.StatX_Mean_Parentheses_Integer_DecimalsToThousands : Return "Mean (parentheses, integer, decimals to thousands)"
+            Case AggregateFunctionVersion.StatX_Mode_Number : Return "Mode"
+            Case AggregateFunctionVersion.StatX_Mode_Text : Return "Mode (text)"
+            Case AggregateFunctionVersion.StatX_Mode_Parentheses_Decimal : Return "Mode (parentheses, decimal)"
+            Case AggregateFunctionVersion.StatX_Mode_Parentheses_Integer_DecimalsToThousands : Return "Mode (parentheses, integer, decimals to thousands)"
+            Case AggregateFunctionVersion.StatX_Median_Number : Return "Median"
+            Case AggregateFunctionVersion.StatX_Standard_Deviation : Return "Standard Deviation"
+            Case AggregateFunctionVersion.StatX_Variance : Return "Variance"
+            Case AggregateFunctionVersion.QuantileX_Number : Return "Quantile"
+            Case AggregateFunctionVersion.QuantileX_Text : Return "Quantile (text)"
+            Case AggregateFunctionVersion.QuantileX_Number_And_Slash : Return "Quantile (number and slash)"
+            Case AggregateFunctionVersion.QuantileX_Parentheses_Decimal : Return "Quantile (parentheses, decimal)"
+            Case AggregateFunctionVersion.QuantileX_Parentheses_Integer_DecimalsToThousands : Return "Quantile (parentheses, integer, decimals to thousands)"
+            Case AggregateFunctionVersion.DateX_Date_Min : Return "Date Min"
+            Case AggregateFunctionVersion.DateX_Date_Max : Return "Date Max"
+            Case AggregateFunctionVersion.DateX_Date_Min_And_Max : Return "Date Min and Max"
+            Case AggregateFunctionVersion.DateX_Interval_Min_Number : Return "Interval Min"
+            Case AggregateFunctionVersion.DateX_Interval_Max_Number : Return "Interval Max"
+            Case AggregateFunctionVersion.DateX_Interval_Min_And_Max_Number : Return "Interval Min and Max"
+            Case AggregateFunctionVersion.DateX_Interval_Mean_Number : Return "Interval Mean"
             Case Else : Return String.Empty
         End Select
     End Function

@@ -261,6 +261,54 @@ Public Class GraphicElement2D
         End With
 
     End Sub
+
+    ''' <summary>
+    ''' Draws the near label in the label area beside the base of the chart. Upright charts hang
+    ''' the label below PosizioneArrivoLabels from the centre of the element's slot, turned by
+    ''' LabelAngle, so at 90 degrees it reads downward. Rotated charts end the label at
+    ''' PosizioneArrivoLabels, centred across the slot. OrigineStringa keeps the anchor used.
+    ''' </summary>
+    Public Sub DisegnaLabel_Vicina(ByVal Graphics As Graphics)
+
+        With Me.SequenzaElementiGrafici.LinesOrHistogram2D
+
+            If Not .ShowLabels Then Exit Sub
+            If Me.StringaLabel_Vicina Is Nothing Then Exit Sub
+
+            .ImpostaTextPerLabel(Graphics)
+
+            If Not .Ruotato Then
+
+                Me.OrigineStringa = New Point(Me.PosizioneNearAssiale + Me.AmpiezzaAssialeRettangolo \ 2, .PosizioneArrivoLabels)
+
+                Dim StatoGrafico As Drawing2D.GraphicsState = Graphics.Save()
+                Graphics.TranslateTransform(Me.OrigineStringa.X, Me.OrigineStringa.Y)
+                Graphics.RotateTransform(.LabelAngle)
+                ' The text starts at the anchor and is centred on the line through it, the same
+                ' placement CreaLinesOrHistogram2D measured the label area for.
+                Dim RettangoloLabel As New RectangleF(0, -Me.SizeLabel_Vicina.Height / 2, Me.SizeLabel_Vicina.Width, Me.SizeLabel_Vicina.Height)
+                If .DrawStyleLabels.ShowBackColor Then
+                    Graphics.FillRectangle(.DrawStyleLabels.Brush_BackColor, RettangoloLabel)
+                End If
+                Graphics.DrawString(Me.StringaLabel_Vicina, .DrawStyleLabels.Font, .DrawStyleLabels.Brush_Forecolor, RettangoloLabel, .DrawStyleLabels.StringFormat)
+                Graphics.Restore(StatoGrafico)
+
+            Else 'RUOTATO
+
+                Me.OrigineStringa = New Point(.PosizioneArrivoLabels - CInt(Math.Ceiling(Me.SizeLabel_Vicina.Width)), Me.PosizioneNearAssiale + CInt((Me.AmpiezzaAssialeRettangolo - Me.SizeLabel_Vicina.Height) / 2))
+                Me.RightEndPointStringa = New Point(.PosizioneArrivoLabels, Me.OrigineStringa.Y)
+
+                Dim RettangoloLabel As New RectangleF(Me.OrigineStringa.X, Me.OrigineStringa.Y, Me.SizeLabel_Vicina.Width, Me.SizeLabel_Vicina.Height)
+                If .DrawStyleLabels.ShowBackColor Then
+                    Graphics.FillRectangle(.DrawStyleLabels.Brush_BackColor, RettangoloLabel)
+                End If
+                Graphics.DrawString(Me.StringaLabel_Vicina, .DrawStyleLabels.Font, .DrawStyleLabels.Brush_Forecolor, RettangoloLabel, .DrawStyleLabels.StringFormat)
+
+            End If
+
+        End With
+
+    End Sub
 #End Region
 
 End Class

@@ -14,6 +14,24 @@ Public Class Histogram3D
     Public MapColumnsToX As Boolean, MakeBlocksByColumn As Boolean
     <NonSerialized()> Public Histogram3DPropertiesForm As Histogram3DDesignerForm
 
+    ''' <summary>
+    ''' A bar chart over its own coordinate system: square bars (four sides turned by 45 degrees)
+    ''' ordered by height, one block per column.
+    ''' </summary>
+    Public Sub New(ByVal MultichartLinkedToGrid As MultichartLinkedToGrid)
+        MyBase.New(MultichartLinkedToGrid, True)
+
+        Me.ImpostazioniLinkedChart3DConCoordinateSystem = New ImpostazioniLinkedChart3DConCoordinateSystem
+        Me.SizeBasePoliedri = New Size(50, 50)
+        Me.NumeroFacceLateraliPoliedri = 4
+        Me.AngoloRadiantiStart = Math.PI / 4
+        Me.AngoloRadiantiSweep = 2 * Math.PI
+        Me.MakeBlocksByColumn = True
+        Me.MapColumnsToX = True
+        Me.TipoOrdinamentoSolidi = PublicEnumerations.TipoOrdinamentoSolidi.Altezza
+        AssignDefaults()
+    End Sub
+
     Public Overrides Sub AssignDefaults()
         MyBase.AssignDefaults()
     End Sub
@@ -195,6 +213,17 @@ Public Class Histogram3D
 			' Series position restarts for each group.
 			SequenzialeRiga = 0
 		Next
+	End Sub
+
+	''' <summary>
+	''' Rebuilds the planes of this chart's own coordinate system over the bar grid. The walls are
+	''' AltezzaRiferimentoCartesianoRispettoMaxAbsoluteHeight percent of MaxAbsoluteHeight high.
+	''' </summary>
+	Private Sub CreaCoordinateSystem3DPrivato(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal LunghezzaAsseX As Integer, ByVal LunghezzaAsseY As Integer)
+		If Me.CoordinateSystem3D Is Nothing Then Me.CoordinateSystem3D = New CoordinateSystem3D(Me)
+		With ImpostazioniLinkedChart3DConCoordinateSystem
+			Me.CoordinateSystem3D.CreaPiani(LunghezzaAsseX, LunghezzaAsseY, .MaxAbsoluteHeight * .AltezzaRiferimentoCartesianoRispettoMaxAbsoluteHeight / 100)
+		End With
 	End Sub
 
 	Public Overrides ReadOnly Property RestoreLinksType() As System.Type

@@ -59,7 +59,7 @@ Public Class ReportFieldMeasure
     ''' Reads and writes the name of whichever function UseUserFunction selects. When no function
     ''' resolves, the getter returns Nothing and the setter discards the value.
     ''' </summary>
-    Public Property FunctionForAggregationUserName As String
+    Public Property FunctionForAggregationUserName As String Implements IObjectWithFunctionForAggregationKeyName.FunctionForAggregationUserName
         Get
             If FunctionForAggregation_PredefiniedOrUserDefined() IsNot Nothing Then
                 Return FunctionForAggregation_PredefiniedOrUserDefined().UserName_FunctionForAggregation
@@ -107,7 +107,7 @@ Public Class ReportFieldMeasure
     ''' No fallback: if the selected side does not resolve, this returns Nothing even when the other
     ''' side would.
     ''' </summary>
-    Public Function FunctionForAggregation_PredefiniedOrUserDefined() As FunctionForAggregation
+    Public Function FunctionForAggregation_PredefiniedOrUserDefined() As FunctionForAggregation Implements IObjectWithFunctionForAggregationKeyName.FunctionForAggregation_PredefiniedOrUserDefined
         If UseUserFunction Then
             Return FunctionForAggregation_UserDefined
         End If
@@ -202,7 +202,7 @@ Public Class ReportFieldMeasure
                 ' The Conditional Formats node is appended after the field, function and totals
                 ' nodes, and only when value alarms exist.
                 ImpostaIconaNodo(TotalNode, 65)
-                CreaRappresentazioneInsiemeSegnalatoriSuTreeNode(GerarchiaSegnalatori.OrderedSequence, TotalNode, TreeView)
+                Segnalatori.CreaRappresentazioneInsiemeSegnalatoriSuTreeNode(GerarchiaSegnalatori.OrderedSequence, TotalNode, TreeView)
 
                 TreeNode.Nodes.Add(TotalNode)
             End With
@@ -319,6 +319,22 @@ Public Class ReportFieldMeasure
                 End With
             End If
         End With
+    End Sub
+
+    ''' <summary>
+    ''' Clears the root, then builds one node per total in list order, each with its members, and
+    ''' loads them all in one call (as Segnalatori does for alarms).
+    ''' </summary>
+    Private Sub CreaRappresentazioneInsiemeProprietaTotalForMeasureSuTreeNode(ByVal ListTotals As List(Of TotalForMeasure), ByVal TreenodeRootTotals As TreeNode, ByVal TreeView As TreeView)
+        TreenodeRootTotals.Nodes.Clear()
+        Dim ListaNodiTotali As New List(Of TreeNode)
+        For Each Total As TotalForMeasure In ListTotals
+            Dim TreeNodeTotale As New TreeNode(Total.UserName_TotalForMeasure)
+            Total.SetOnTreeNode(TreeNodeTotale, TreeView)
+            Total.CreaRappresentazioneMembriSuTreeNode(TreeNodeTotale, TreeView)
+            ListaNodiTotali.Add(TreeNodeTotale)
+        Next
+        Procedures_ArrayList.CaricaListaNodiSuNodo(ListaNodiTotali, TreenodeRootTotals, False, False)
     End Sub
 #End Region
 

@@ -47,7 +47,7 @@ End Class
     Public RuntimeRetrievalInfo_LabelChart As RuntimeRetrievalInfo_LabelChart
 
 
-    Public Sub RefreshAllTreeNodes(ByVal RappresentaMembri As Boolean)
+    Public Sub RefreshAllTreeNodes(ByVal RappresentaMembri As Boolean) Implements IObjectWithAssociatedTreeNodes.RefreshAllTreeNodes
         Dim TestoDaVisualizzare As String
         ' The tree text shows the custom string with the default name in brackets only when
         ' they differ. For example, custom "Sales" with default "Total" gives "Sales [Total]".
@@ -61,17 +61,17 @@ End Class
         TreeProcedures.RefreshAllTreeNodes(Me, TestoDaVisualizzare, RappresentaMembri)
     End Sub
 
-    Public Sub RemoveAllTreeNodes()
+    Public Sub RemoveAllTreeNodes() Implements IObjectWithAssociatedTreeNodes.RemoveAllTreeNodes
         TreeProcedures.RemoveAllTreeNodes(Me)
     End Sub
-    Public Sub RemoveTreeNode(ByVal TreeView As TreeView)
+    Public Sub RemoveTreeNode(ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.RemoveTreeNode
         TreeProcedures.RemoveTreeNode(Me, TreeView)
     End Sub
-    Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As TreeNode
+    Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As TreeNode Implements IObjectWithAssociatedTreeNodes.TreeNodeAssociato
         Return TreeProcedures.TreeNodeAssociato(TreeNodesAssociated, TreeView)
     End Function
 
-    Public Sub SetOnTreeNode(ByVal TreeNodeTarget As TreeNode, ByVal TreeView As TreeView)
+    Public Sub SetOnTreeNode(ByVal TreeNodeTarget As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
         TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Icon_LabelChart, TreeView)
 
         With TreeNodeTarget
@@ -90,7 +90,7 @@ End Class
 
     End Sub
 
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_LabelChart As TreeNode, ByVal TreeView As TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_LabelChart As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
 
         With TreeNode_LabelChart
         End With
@@ -99,7 +99,7 @@ End Class
     ''' <summary>
     ''' Any TipoLabelChart outside the three known values gets the paste icon.
     ''' </summary>
-    Function Icon_LabelChart() As AppBasics.PublicEnumerations.Icone
+    Function Icon_LabelChart() As AppBasics.PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
         Select Case TipoLabelChart
             Case AppBasics.PublicEnumerations.TipoLabelChart.Riga
                 Return AppBasics.PublicEnumerations.Icone.Custom21_19_Grid_CellBlock_Settings

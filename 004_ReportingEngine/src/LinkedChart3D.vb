@@ -174,6 +174,37 @@ Imports System.Windows.Forms
 
     End Sub
 
+    ''' <summary>
+    ''' 3D charts have no rectangle to draw into: the solids are built when CreaSolidiComponenti
+    ''' is True, the scene is computed, and BoundingBox becomes the extent of the projected scene
+    ''' plus the margins, placed at Posizione. The frame, the fill and the scene are then drawn as
+    ''' they fall. A missing or empty cell set is handled by the base chart.
+    ''' </summary>
+    Public Overrides Sub TracciaChart(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal g As Graphics, ByVal InsiemeDiCelleInChartSezionato As AppBasics.SubsetOfDictionaryX(Of RowColCoordinate, Cell), ByVal Posizione As System.Drawing.Point, ByVal CreaSolidiComponenti As Boolean)
+        If InsiemeDiCelleInChartSezionato Is Nothing OrElse InsiemeDiCelleInChartSezionato.Count = 0 Then
+            MyBase.TracciaChart(MessagingSystem, g, InsiemeDiCelleInChartSezionato, Posizione, CreaSolidiComponenti)
+            Exit Sub
+        End If
+
+        If CreaSolidiComponenti Then Me.CreaSolidiComponenti(MessagingSystem)
+        If ListaSolidiInScena3D Is Nothing Then Exit Sub
+        ' The rotation matrix is rebuilt from the quaternions when a new chart has none yet.
+        If MatriceRotazione Is Nothing Then MatriceRotazione = Quaternione.Prodotto(QuatNow, QuatStart).ConversioneMatrice()
+
+        If Not CalcolaScena() Then Exit Sub
+        Me.BoundingBox = New Rectangle(Posizione.X, Posizione.Y, _
+                                       Math.Max(1, MaxX - MinX + 1) + BoundingBoxLeftMargin + BoundingBoxRightMargin, _
+                                       Math.Max(1, MaxY - MinY + 1) + BoundingBoxTopMargin + BoundingBoxBottomMargin)
+
+        If Me.ShowBoundingBox Then
+            Procedures_Controls3DEffects.DrawRect3DUp(g, Me.BoundingBox, 1)
+        End If
+        If Me.FillBoundingBox Then
+            g.FillRectangle(Me.DrawStyleBoundingBox.Brush_BackColor, Me.BoundingBox)
+        End If
+        DisegnaScena(g)
+    End Sub
+
     Public Overrides ReadOnly Property RestoreLinksType() As System.Type
         Get
             Return GetType(RuntimeLinks_LinkedChart3D)

@@ -139,6 +139,20 @@ Public Class LoadAndJoinProcessControl
 
     End Sub
 
+    Public Sub StoreSettingsOfControlsUserChoice() Implements IWizardStepControl.StoreSettingsOfControlsUserChoice
+        If Not Initialized Then Exit Sub
+        If InteractiveControls_SR Then Exit Sub
+        InteractiveControls_SR = True
+        SaveAllStuff_InteractionRealTime()
+        InteractiveControls_SR = False
+    End Sub
+
+    ''' <summary>
+    ''' Every control of this step changes what the step shows, so none is stored without refresh.
+    ''' </summary>
+    Public Sub StoreSettingsOfControlsDoNotWantRefresh() Implements IWizardStepControl.StoreSettingsOfControlsDoNotWantRefresh
+    End Sub
+
     Private Sub StringaEDrawStyle_RemoteNotificationStatusChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not Initialized Then Exit Sub
 

@@ -31,7 +31,7 @@ Public Class LoadTaskDesignControl
 
 
 #Region "Properties"
-    Public Property Initialized() As Boolean
+    Public Property Initialized() As Boolean Implements IWizardStepControl.Initialized
         Get
             Return _Initialized
         End Get
@@ -60,8 +60,8 @@ Public Class LoadTaskDesignControl
             MessagingSystemForWinforms.StartMessagingLoop()
 			With PannelloRelationshipsControl1
 				.ModalitaPannelloRelazioni = ModalitaPannelloRelazioni.OnModuleActivation
-				AddHandler .Status_RemoteNotificationStatusChanged, AddressOf Status_RemoteNotificationStatusChanged
-                AddHandler .RequestResetDBObjectListControl, AddressOf Mid_RequestResetDBObjectListControl
+				.Status_RemoteNotificationStatusChanged = AddressOf Status_RemoteNotificationStatusChanged
+                .RequestResetDBObjectListControl = AddressOf Mid_RequestResetDBObjectListControl
 				.TipoDisplayRelazioni = TipoDiDisplayRelazioni.CollegamentiTra_Tabella
 				.SpessoreUnico = 2
 				.UniverseOfDBItemsComplete = DBLoadTask.QueryBuildingInfo.UniverseOfDBItemsComplete
@@ -112,6 +112,16 @@ Public Class LoadTaskDesignControl
 	Public Sub ResetStep() Implements IWizardStepControl.ResetStep
 
 	End Sub
+	''' <summary>
+	''' The panel writes every change into the load task as it happens; only the list's roll state
+	''' is kept by the step.
+	''' </summary>
+	Public Sub StoreSettingsOfControlsUserChoice() Implements IWizardStepControl.StoreSettingsOfControlsUserChoice
+		If Not Initialized Then Exit Sub
+		BackupStatoCorrente()
+	End Sub
+	Public Sub StoreSettingsOfControlsDoNotWantRefresh() Implements IWizardStepControl.StoreSettingsOfControlsDoNotWantRefresh
+	End Sub
 	Public Sub RicreaMiniatureRicarica()
 		With PannelloRelationshipsControl1
 			.DistruggiVecchieMiniatureRendiVisibiliRicoloraTutteMiniature(SystemColors.Control)
@@ -124,6 +134,62 @@ Public Class LoadTaskDesignControl
         ' Without a messaging system the click does nothing.
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonAddNewDatasource_Click_IC, Initialized)
     End Sub
+	''' <summary>
+	''' Adds saved data sources to the load task: each one's query result object joins the load
+	''' task's objects (in the object list), with the data source as its origin. A data source whose
+	''' object key is already present is reported and skipped.
+	''' </summary>
+	Public Sub ButtonAddNewDatasource_Click_IC()
+		Dim InformationAboutFileDataSources As New InformationAboutFile
+		With InformationAboutFileDataSources
+			.TypeOfFile = PublicEnumerations.TypeOfFile.DBDataSource
+			.NameOfAssociatedFile_InformationAboutFile = Nothing
+		End With
+		ApriDialogLoadFileOggetto(MessagingSystemForWinforms, InformationAboutFileDataSources, True, False, Nothing)
+		If InformationAboutFileDataSources.NameOfAssociatedFile_InformationAboutFile Is Nothing Then Exit Sub
+
+		Dim Aggiunti As Integer = 0
+		For Each NomeFile As String In InformationAboutFileDataSources.ListaFileLoad
+			Dim InformationAboutFile As New InformationAboutFile
+			With InformationAboutFile
+				.TypeOfFile = PublicEnumerations.TypeOfFile.DBDataSource
+				.NameOfAssociatedFile_InformationAboutFile = NomeFile
+			End With
+			Dim Oggetto As Object = Nothing
+			If Not CentralizzatoreIO.LoadTorviRelObject(MessagingSystemForWinforms, InformationAboutFile, Oggetto) Then Continue For
+			If Not TypeOf Oggetto Is DBDataSource OrElse TypeOf Oggetto Is DBLoadTask Then
+				MessagingSystemForWinforms.StoreMultilineErrorText(NomeFile & ": not a data source (" & Oggetto.GetType.FullName & ")")
+				Continue For
+			End If
+			Dim DBDataSource As DBDataSource = DirectCast(Oggetto, DBDataSource)
+			With DBDataSource
+				.InformationAboutFile = InformationAboutFile
+				.Restore(MessagingSystemForWinforms, New RuntimeLinks_DBDataSource(Nothing, Nothing))
+				If .DBQuery.QueryText.Trim = String.Empty Then
+					MessagingSystemForWinforms.StoreMultilineErrorText(NomeFile & ": the data source has no query")
+					Continue For
+				End If
+				If Not .CreateDBObjectQueryAndFieldsIfNecessary(MessagingSystemForWinforms) OrElse .DBObjectResultingFromQueryOrETL Is Nothing Then
+					MessagingSystemForWinforms.StoreMultilineErrorText(NomeFile & ": the data source provides no data")
+					Continue For
+				End If
+			End With
+			Dim DBObjectDataSource As DBObject_QueryResult = DBDataSource.DBObjectResultingFromQueryOrETL
+			DBObjectDataSource.VirtualDBObjectProperties.DBDataSourceRemota = DBDataSource
+			With DBLoadTask.QueryBuildingInfo.UniverseOfDBItemsComplete
+				If .DBObjects.ContainsKey(DBObjectDataSource.KeyDBObject) Then
+					MessagingSystemForWinforms.StoreMultilineErrorText(NomeFile & ": an object named " & DBObjectDataSource.KeyDBObject & " is already in the load task")
+					Continue For
+				End If
+				DBObjectDataSource.DBObjectRoleInDesigner = PublicEnumerations.DBObjectRoleInDesigner.None
+				.DBObjects.Add(DBObjectDataSource.KeyDBObject, DBObjectDataSource)
+			End With
+			Aggiunti += 1
+		Next
+		If Aggiunti = 0 Then Exit Sub
+		RicreaMiniatureRicarica()
+		DBLoadTask.SegnalaModificatoImpostaStepEProgresso()
+	End Sub
 	Private Sub Status_RemoteNotificationStatusChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 		If Not Initialized Then Exit Sub
 		DBLoadTask.SegnalaModificatoImpostaStepEProgresso()
@@ -141,7 +207,7 @@ Public Class LoadTaskDesignControl
 	Public Sub CreaDBObjectListPerLoadTaskForm()
 		Dim Margine As Integer
 		' Dispose of any earlier list so a restart leaves only one floating list.
-		DistruggiOggettoSeEsiste(DBObjectListPerLoadTaskForm)
+		DistruggiOggettoSeEsiste(CType(DBObjectListPerLoadTaskForm, Form))
 
         DBObjectListPerLoadTaskForm = New DBObjectListPerLoadTaskForm
 		With DBObjectListPerLoadTaskForm

@@ -143,7 +143,7 @@ Public MustInherit Class ObjectInReportDocument
 
     Public Overridable Sub EditOggetto(ByVal OwnerForm As System.Windows.Forms.Form _
                              , ByVal ObjectInReportDocument_RemoteNotificationStatusChanged As Delegates_AppBasics.HandlerRealTimeInteraction _
-                             ) Implements IoggettoInteractive.EditOggetto
+                             )
     End Sub
 
     ''' <summary>
@@ -191,7 +191,7 @@ Public MustInherit Class ObjectInReportDocument
             ' Nessun membro con funzione nodale da rappresentare su albero per GridVisual
         End With
     End Sub
-    Public Function Icon_ObjectInReportDocument() As PublicEnumerations.Icone
+    Public Function Icon_ObjectInReportDocument() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
         Return PublicEnumerations.Icone.ReportVisual
     End Function
 

@@ -13,7 +13,7 @@ Public Class OperandoQueryField
     Public DBField As DBField
     Public StringaIdOperando As String
 
-    Public Sub Backup()
+    Public Sub Backup() Implements IoggettoInteractive.Backup
         If DBField IsNot Nothing Then DBField.Backup()
     End Sub
     Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoInteractive.Restore

@@ -171,6 +171,50 @@ Public Class PannelloRelationshipsControl
     End Sub
 
     ''' <summary>
+    ''' Places the OnPanel objects, in alphabetical order of name, clockwise on an ellipse inscribed
+    ''' in the panel, the first at the top. Only MiniatureInfo is changed; RiposizionaMiniatureSuPannello
+    ''' applies it to existing miniatures. Objects with no size yet get the default miniature size.
+    ''' </summary>
+    Public Sub PosizionaAlfabeticamenteSecondoEllisse()
+        Dim ListaOnPanel As New List(Of DBObject)
+        For Each DBObject As DBObject In Me.UniverseOfDBItemsComplete.DBObjects.Values
+            If DBObject.DBObjectRoleInDesigner = PublicEnumerations.DBObjectRoleInDesigner.OnPanel Then ListaOnPanel.Add(DBObject)
+        Next
+        If ListaOnPanel.Count = 0 Then Exit Sub
+        ListaOnPanel.Sort(New Comparatore_NomeDBObject)
+
+        Dim Margine As Integer = 10
+        Dim SizeDefault As New Size(160, 150)
+        Dim MaxW As Integer = 0, MaxH As Integer = 0
+        For Each DBObject As DBObject In ListaOnPanel
+            With DBObject.MiniatureInfo
+                If .SizeMiniatura.Width <= 0 OrElse .SizeMiniatura.Height <= 0 Then .SizeMiniatura = SizeDefault
+                MaxW = Math.Max(MaxW, .SizeMiniatura.Width)
+                MaxH = Math.Max(MaxH, .SizeMiniatura.Height)
+            End With
+        Next
+
+        ' The centres of the miniatures run on the ellipse, which is shrunk by half the largest
+        ' miniature so that every miniature stays inside the panel.
+        Dim CentroX As Double = Me.PictureBox1.ClientSize.Width / 2
+        Dim CentroY As Double = Me.PictureBox1.ClientSize.Height / 2
+        Dim RaggioX As Double = Math.Max(0, CentroX - MaxW / 2 - Margine)
+        Dim RaggioY As Double = Math.Max(0, CentroY - MaxH / 2 - Margine)
+        For Indice As Integer = 0 To ListaOnPanel.Count - 1
+            With ListaOnPanel(Indice).MiniatureInfo
+                Dim Angolo As Double = 2 * Math.PI * Indice / ListaOnPanel.Count - Math.PI / 2
+                Dim X As Double = CentroX + RaggioX * Math.Cos(Angolo) - .SizeMiniatura.Width / 2
+                Dim Y As Double = CentroY + RaggioY * Math.Sin(Angolo) - .SizeMiniatura.Height / 2
+                If ListaOnPanel.Count = 1 Then
+                    X = CentroX - .SizeMiniatura.Width / 2
+                    Y = CentroY - .SizeMiniatura.Height / 2
+                End If
+                .LocationMiniatura = New Point(CInt(Math.Max(0, X)), CInt(Math.Max(0, Y)))
+            End With
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Only OnPanel objects go back to None, and other roles are untouched. Miniatures are not
     ''' destroyed here; the next CreaDistruggiMiniature_DeterminaTipiFieldsNewObjects call does
     ''' that.
@@ -1292,8 +1336,12 @@ Public Class PannelloRelationshipsControl
                         .DashStylePenna = DashstyleRelazioneNonEvidenziata
 
                     End If
-                Case PublicEnumerations.TipoDiDisplayRelazioni.UnoSpessorePerTutti
                 Case Else
+                    ' One plain pen for all lines: a new RelazioneGrafica has no colour and would
+                    ' not show.
+                    .ColoreRelazione = Me.ColoreRelazioneNonEvidenziata
+                    .SpessorePen = Math.Max(Me.SpessoreUnico, 1)
+                    .DashStylePenna = Drawing2D.DashStyle.Solid
             End Select
         End With
 
@@ -1591,6 +1639,21 @@ Public Class PannelloRelationshipsControl
             Me.MessagingSystemForWinforms.CloseMessagingLoop()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A miniature starts (or, with Nothing, ends) dragging one of its fields: the field is the PK
+    ''' side of the relationship GestoreDragDropSuLista creates on the drop.
+    ''' </summary>
+    Public Sub GestoreInizioDragSuLista(ByVal MiniaturaInizioDrag As MiniatureDBObjectControl, ByVal DBFieldOrigineDrag As DBField)
+        Me.MiniaturaInizioDrag = MiniaturaInizioDrag
+        Me.DBFieldOrigineDrag = DBFieldOrigineDrag
+    End Sub
+
+    Public ReadOnly Property DragSuListaInCorso As Boolean
+        Get
+            Return Me.DBFieldOrigineDrag IsNot Nothing
+        End Get
+    End Property
 
     ''' <summary>
     ''' Creates a user relationship from DBFieldOrigineDrag, the PK side, to the field dropped on,

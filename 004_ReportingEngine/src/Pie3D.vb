@@ -90,6 +90,97 @@ Imports System.Runtime.Serialization.Formatters.Binary
 
     End Sub
 
+    ''' <summary>
+    ''' One wedge (a Poliedro sector that includes its centre) per numeric cell, laid round the
+    ''' circle as Pie2D lays its slices: blocks from MakeBlocksByColumn, sweeps proportional to the
+    ''' values, or each block filling the same angle with EqualizeBlockSectors, and gaps between
+    ''' sectors and blocks as a percentage of the represented total. The pie lies on the XY plane,
+    ''' Spessore thick, and each wedge takes the colour of its cell. Without both active label sets
+    ''' nothing is rebuilt.
+    ''' </summary>
+    Public Overrides Sub CreaSolidiComponenti(ByVal MessagingSystem As MessagingSystem)
+        With MultichartLinkedToGrid
+            If .LabelReplicatedColActive Is Nothing OrElse .LabelReplicatedRowActive Is Nothing Then Exit Sub
+
+            Dim LabelsBlocchi, LabelsSettori As SortedListX(Of Integer, LabelReplicata)
+            If MakeBlocksByColumn Then
+                LabelsBlocchi = .LabelReplicatedColActive
+                LabelsSettori = .LabelReplicatedRowActive
+            Else
+                LabelsBlocchi = .LabelReplicatedRowActive
+                LabelsSettori = .LabelReplicatedColActive
+            End If
+
+            Dim DistanzaTraSettori As Double = DistanzaTraSettori_Percentuale * .SommaValoriRappresentati / 100
+            Dim DistanzaTraBlocchi As Double = DistanzaTraBlocchi_Percentuale * .SommaValoriRappresentati / 100
+            Dim NumeroSpaziatoriBlocchi, NumeroSpaziatoriSettori As Integer
+            Dim SpazioTraBlocchi, SpazioTraSettori, SpazioResiduoPerBlocco, Coefficiente, SweepCostante As Double
+            AppBasics.Procedures_Graphics.Compute(.InsiemeDiCelleInChartSezionato.Count, LabelsBlocchi.Count, .SommaValoriRappresentati, DistanzaTraSettori, DistanzaTraBlocchi, TotalSweepAngle, 2 * Math.PI, _
+                                                  NumeroSpaziatoriBlocchi, NumeroSpaziatoriSettori, SpazioTraBlocchi, SpazioTraSettori, SpazioResiduoPerBlocco, Coefficiente, SweepCostante)
+
+            ListaSolidiInScena3D = New List(Of Solido3D)
+            Dim AngoloStart As Double = AngoloInizioPie
+            For Each LabelBlocco As LabelReplicata In LabelsBlocchi.Values
+                Dim CoefficienteBlocco As Double = Coefficiente
+                If EqualizeBlockSectors Then
+                    LabelBlocco.TotaleDiGruppo = 0
+                    For Each LabelSettore As LabelReplicata In LabelsSettori.Values
+                        Dim Cella As Cell = CellaDelSettore(LabelBlocco, LabelSettore)
+                        If Cella IsNot Nothing Then LabelBlocco.TotaleDiGruppo += CDbl(Cella.Value)
+                    Next
+                    AppBasics.Procedures_Graphics.ComputeLocal(NumeroSpaziatoriBlocchi, LabelsSettori.Count, TotalSweepAngle, LabelBlocco.TotaleDiGruppo, 2 * Math.PI, SpazioResiduoPerBlocco, SpazioTraSettori, CoefficienteBlocco)
+                End If
+
+                For Each LabelSettore As LabelReplicata In LabelsSettori.Values
+                    Dim Cella As Cell = CellaDelSettore(LabelBlocco, LabelSettore)
+                    If Cella Is Nothing Then Continue For
+                    Dim Sweep As Double = CDbl(Cella.Value) * CoefficienteBlocco
+                    If Sweep > 0 Then
+                        Dim Spicchio As New Poliedro(Me)
+                        With Spicchio
+                            .Centro = Point.Empty
+                            .SizeSezione = New Size(LunghezzaAsseX, LunghezzaAsseY)
+                            .AngoloRadiantiStartSezione = AngoloStart
+                            .AngoloRadiantiSweepSezione = Sweep
+                            ' The sides of the whole circle are shared out by sweep.
+                            .NumeroFacceLateraliPoliedri = Math.Max(1, CInt(Math.Ceiling(TotaleFacceLaterali * Sweep / (2 * Math.PI))))
+                            .DistanzaDaCentro = DistanzaDaCentro
+                            .Quotabase = 0
+                            .Altezza = Spessore
+                            .NumeroSuddivisioniVerticali = 1
+                            .IncludiCentroInGenerazioneFacce = True
+                            .FacesProperties = DirectCast(Procedure.CloneObjectInMemory(FacesProperties), FacesProperties)
+                            If .FacesProperties Is Nothing Then Continue For
+                            .FacesProperties.ColoreBaseFacce = Cella.ColoreRisultanteComposizioneColoriLabels
+                            .CalcolaListeVerticiFaccePoliedro(True)
+                        End With
+                        ListaSolidiInScena3D.Add(Spicchio)
+                    End If
+                    AngoloStart += Sweep + SpazioTraSettori
+                Next
+                ' Blocks are parted by the block gap alone.
+                AngoloStart += SpazioTraBlocchi - SpazioTraSettori
+            Next
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' The cell at the crossing of a block label and a sector label, when it is in the chart and
+    ''' holds a number; Nothing otherwise.
+    ''' </summary>
+    Private Function CellaDelSettore(ByVal LabelBlocco As LabelReplicata, ByVal LabelSettore As LabelReplicata) As Cell
+        Dim Coordinate As RowColCoordinate
+        If MakeBlocksByColumn Then
+            Coordinate = New RowColCoordinate(LabelSettore.PosizioneAssolutaInGridPerBloccoCorrente, LabelBlocco.PosizioneAssolutaInGridPerBloccoCorrente)
+        Else
+            Coordinate = New RowColCoordinate(LabelBlocco.PosizioneAssolutaInGridPerBloccoCorrente, LabelSettore.PosizioneAssolutaInGridPerBloccoCorrente)
+        End If
+        If Not MultichartLinkedToGrid.InsiemeDiCelleInChartSezionato.ContainsKey(Coordinate) Then Return Nothing
+        Dim Cella As Cell = MultichartLinkedToGrid.InsiemeDiCelleInChartSezionato.ValueFromKey(Coordinate)
+        If Cella.Value Is Nothing OrElse Not IsNumeric(Cella.Value) Then Return Nothing
+        Return Cella
+    End Function
+
     Public Overrides ReadOnly Property RestoreLinksType() As System.Type
         Get
             ' This must match the cast in Restore, or CType throws InvalidCastException.

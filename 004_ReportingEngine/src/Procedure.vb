@@ -479,6 +479,45 @@ Public Module ReportingEngine_Globals
     Public G_Comparer_RowColCoordinate_ByRow_ByCol As New Comparer_RowColCoordinate_ByRow_ByCol()
 
     ''' <summary>
+    ''' Names of the two functions of the user's ETL class (DBDataSource.CreateCustomSampleFunction
+    ''' writes them, DBObject_QueryResultWithETL calls them); each differs from the local variable
+    ''' its sample body returns (TransformedRecord, NewFieldNames).
+    ''' </summary>
+    Public Const G_NomeFunzioneTrasformazioneRecord As String = "ComputeTransformedRecord"
+    Public Const G_NomeFunzioneNomiNuoviFields As String = "ListNewFieldNames"
+
+    ''' <summary>
+    ''' Most records a quick preview of a data source reads.
+    ''' </summary>
+    Public Const G_QuickPreviewBound As Integer = 1000
+
+    ''' <summary>
+    ''' The help pages, in the documentation folder: each I_HelpFiles name ending in _htm is the
+    ''' page of that name ending in .htm (CreateAConnection_htm: CreateAConnection.htm).
+    ''' </summary>
+    Public ReadOnly G_HelpFiles As Dictionary(Of I_HelpFiles, String) = CreaHelpFiles()
+
+    Private Function CreaHelpFiles() As Dictionary(Of I_HelpFiles, String)
+        Dim HelpFiles As New Dictionary(Of I_HelpFiles, String)
+        For Each Nome As String In [Enum].GetNames(GetType(I_HelpFiles))
+            If Nome.EndsWith("_htm") Then
+                Dim Chiave As I_HelpFiles = DirectCast([Enum].Parse(GetType(I_HelpFiles), Nome), I_HelpFiles)
+                If Not HelpFiles.ContainsKey(Chiave) Then HelpFiles.Add(Chiave, Nome.Substring(0, Nome.Length - 4) & ".htm")
+            End If
+        Next
+        Return HelpFiles
+    End Function
+
+    ''' <summary>
+    ''' The documentation folder, beside the program.
+    ''' </summary>
+    Public ReadOnly Property G_DirectoryDocumentazione As String
+        Get
+            Return Path.Combine(G_DirectoryApplicazione, "Documentation")
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Opens a local HTML file in the preferred browser. Returns False when the file is missing or
     ''' nothing could be started.
     ''' </summary>

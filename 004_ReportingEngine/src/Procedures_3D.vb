@@ -2,6 +2,11 @@ Imports System.Drawing.Drawing2D
 Imports System.Runtime.CompilerServices
 Public Module Procedures_3D
     Private PuntoOsservazione As Double() = New Double() {0, 0, 100000}
+    ''' <summary>
+    ''' Unit vector from the scene towards the observer (the projection looks along -Z), so a
+    ''' face whose normal has a positive cosine with it faces the viewer.
+    ''' </summary>
+    Public ReadOnly G_VettoreVisuale As Double() = Procedures_Vettori.Normalizza(PuntoOsservazione)
 
     ''' <summary>
     ''' Stores one normal per face in column IndiceFacciaCorrente. Rows 0-2 hold the unit vector and

@@ -21,7 +21,7 @@ Public Class ProgrammaticETLControl
 
     Public Property AbilitaRiversamentoSuClasse As Boolean
 
-    Public Property Initialized As Boolean
+    Public Property Initialized As Boolean Implements IWizardStepControl.Initialized
 
     Public ProjectSettings As ProjectSettings
     Public DBDataSource As DBDataSource
@@ -46,7 +46,7 @@ Public Class ProgrammaticETLControl
 
     End Sub
 
-    Private Sub BeginWizardStep(RestoreMode As Boolean)
+    Private Sub BeginWizardStep(RestoreMode As Boolean) Implements IWizardStepControl.BeginWizardStep
 
         Try
 
@@ -137,6 +137,26 @@ Public Class ProgrammaticETLControl
                 Me.DBDataSource.DBObject_QueryResultWithETL.StatusChanged = True
             End If
         End With
+
+    End Sub
+
+    Public Sub StoreSettingsOfControlsUserChoice() Implements IWizardStepControl.StoreSettingsOfControlsUserChoice
+
+        If Initialized = False Then Exit Sub
+        If InteractiveControls_SR = True Then Exit Sub
+        InteractiveControls_SR = True
+
+        Call SaveAllStuff_InteractionRealTime()
+
+        InteractiveControls_SR = False
+
+    End Sub
+
+    ''' <summary>
+    ''' The code editor stores its text through Stringa_RemoteNotificationStatusChanged; the only
+    ''' other control, the ETL switch, needs a refresh.
+    ''' </summary>
+    Public Sub StoreSettingsOfControlsDoNotWantRefresh() Implements IWizardStepControl.StoreSettingsOfControlsDoNotWantRefresh
 
     End Sub
 
@@ -266,7 +286,7 @@ Public Class ProgrammaticETLControl
 
         If Initialized = False Then Exit Sub
 
-        Dim TextFileEditControl As TextFileEditControl = DirectCast(sender, TextFileEditControl)
+        Dim TextFileEditControl As TextFileEditControl = Me.TextFileEditControl1
         ' The edited code replaces the stored class code, then ResetStep drops the instance built
         ' from the previous code.
         Me.DBDataSource.DBObject_QueryResultWithETL.CodiceInternoClasse = TextFileEditControl.StringaEDrawStyle.Stringa

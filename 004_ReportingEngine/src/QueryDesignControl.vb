@@ -13,7 +13,7 @@ Public Class QueryDesignControl
 
 
     Public ProjectSettings As ProjectSettings
-    Public Property Initialized As Boolean
+    Public Property Initialized As Boolean Implements IWizardStepControl.Initialized
     Public DBDataSource As DBDataSource
     Public MessagingSystemForWinforms As MessagingSystemForWinforms
     Private DBObjectCorrente As DBObject
@@ -34,7 +34,7 @@ Public Class QueryDesignControl
         BeginWizardStep(True)
     End Sub
 
-    Public Sub BeginWizardStep(ByVal RestoreMode As Boolean)
+    Public Sub BeginWizardStep(ByVal RestoreMode As Boolean) Implements IWizardStepControl.BeginWizardStep
         Dim Primoresettore As Boolean
         Try
             MessagingSystemForWinforms.StartMessagingLoop()
@@ -84,7 +84,7 @@ Public Class QueryDesignControl
     ''' Refreshes thumbnails when the step is shown again without a rebuild. It does nothing if
     ''' initialization never completed.
     ''' </summary>
-    Public Sub OttenutaVisibilitaSenzaRiavvio()
+    Public Sub OttenutaVisibilitaSenzaRiavvio() Implements IWizardStepControl.OttenutaVisibilitaSenzaRiavvio
         If Not Initialized Then Exit Sub
         Try
             MessagingSystemForWinforms.StartMessagingLoop()
@@ -97,6 +97,18 @@ Public Class QueryDesignControl
     End Sub
 
     Public Sub ResetStep() Implements IWizardStepControl.ResetStep
+    End Sub
+
+    ''' <summary>
+    ''' The panel writes every change into the data source as it happens; only the list's roll
+    ''' state is kept by the step.
+    ''' </summary>
+    Public Sub StoreSettingsOfControlsUserChoice() Implements IWizardStepControl.StoreSettingsOfControlsUserChoice
+        If Not Initialized Then Exit Sub
+        BackupStatoCorrente()
+    End Sub
+
+    Public Sub StoreSettingsOfControlsDoNotWantRefresh() Implements IWizardStepControl.StoreSettingsOfControlsDoNotWantRefresh
     End Sub
 
     ''' <summary>
@@ -125,7 +137,7 @@ Public Class QueryDesignControl
 
     Public Sub CreaDBObjectListForm(ByVal MessagingSystemForWinforms As MessagingSystemForWinforms)
         ' Disposes any earlier list form so repeated calls do not stack forms on the panel.
-        DistruggiOggettoSeEsiste(DBObjectListForm)
+        DistruggiOggettoSeEsiste(CType(DBObjectListForm, Form))
         DBObjectListForm = New DBObjectListForm
         With DBObjectListForm
             .Status_RemoteNotificationStatusChanged = AddressOf Status_RemoteNotificationStatusChanged

@@ -21,7 +21,7 @@ Public Class QueryManualRefinementsControl
     End Property
 
     Private _Initialized As Boolean
-    Property Initialized() As Boolean
+    Property Initialized() As Boolean Implements IWizardStepControl.Initialized
         Get
             Return _Initialized
         End Get
@@ -72,7 +72,7 @@ Public Class QueryManualRefinementsControl
     ''' <summary>
     ''' With RestoreMode True the rebuild is skipped, so hand edits survive a restore.
     ''' </summary>
-    Public Sub BeginWizardStep(ByVal RestoreMode As Boolean)
+    Public Sub BeginWizardStep(ByVal RestoreMode As Boolean) Implements IWizardStepControl.BeginWizardStep
         Try
 
 
@@ -204,13 +204,13 @@ Public Class QueryManualRefinementsControl
         CopyObjectMembers(Me.DBDataSource.DBConnection, NewConnectionLoaded)
         MessagingSystemForWinforms.StoreMultiLineInfoText("Connection replaced. New connection:" & vbCrLf & Me.DBDataSource.DBConnection.SintesiDatiConnessione)
     End Sub
-    Public Sub OttenutaVisibilitaSenzaRiavvio()
+    Public Sub OttenutaVisibilitaSenzaRiavvio() Implements IWizardStepControl.OttenutaVisibilitaSenzaRiavvio
         If Not Me.Initialized Then Exit Sub
 
 
     End Sub
 
-    Public Sub ResetStep()
+    Public Sub ResetStep() Implements IWizardStepControl.ResetStep
 
         With DBDataSource
             'This control permits to reset dbObject values to avoit cumulative sums

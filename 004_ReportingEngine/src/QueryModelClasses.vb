@@ -67,13 +67,13 @@ Imports System.Data.SqlClient
     ''' Nothing is backed up or restored at this level. Both methods are Overridable so a
     ''' subclass can add its own state.
     ''' </summary>
-    Public Overridable Sub Backup()
+    Public Overridable Sub Backup() Implements AppBasics.IoggettoInteractive.Backup
     End Sub
 
     ''' <summary>
     ''' The RuntimeLinks argument is ignored here.
     ''' </summary>
-    Public Overridable Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object)
+    Public Overridable Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object) Implements AppBasics.IoggettoInteractive.Restore
     End Sub
     Public Overridable ReadOnly Property RestoreLinksType() As System.Type Implements AppBasics.IoggettoInteractive.RestoreLinksType
         Get

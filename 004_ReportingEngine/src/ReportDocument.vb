@@ -1262,7 +1262,7 @@ Partial Public Class ReportDocument
         Dim MessagingSystem As New MessagingSystem
         ' No designer form is linked. Methods that redraw through ReportDesignerForm cannot run
         ' until one is attached.
-        Restore(MessagingSystem, New RuntimeLinks_ReportDocument(Nothing))
+        Restore_ReportDocument(MessagingSystem, New RuntimeLinks_ReportDocument(Nothing))
         If MessagingSystem.MultiLineTextForInfo.ToString.Trim <> String.Empty Then
             InfoMessages = MessagingSystem.MultiLineTextForInfo.ToString
         Else
@@ -1275,7 +1275,7 @@ Partial Public Class ReportDocument
         End If
     End Sub
 
-    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoWithBackupRestore.Restore
+    Public Sub Restore_ReportDocument(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoWithBackupRestore.Restore
 
         Dim RuntimeLinks_ReportDocument As RuntimeLinks_ReportDocument
 
@@ -1377,12 +1377,12 @@ Partial Public Class ReportDocument
         TreeProcedures.SetOnTreeNode(Me, TreeNodeTarget, Icon_ReportDocument, TreeView)
     End Sub
 
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_ReportDocument As TreeNode, ByVal TreeView As TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_ReportDocument As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         With TreeNode_ReportDocument
         End With
     End Sub
 
-    Public Function Icon_ReportDocument() As Icone
+    Public Function Icon_ReportDocument() As Icone Implements IObjectWithAssociatedTreeNodes.Icon
         Return Icone.ReportDocuments
     End Function
 

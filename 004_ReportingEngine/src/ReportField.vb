@@ -19,7 +19,7 @@ Imports GDIRoutines
   ''' Lets each non-null child object prepare its own state for saving. Restore handles the same
   ''' objects.
   ''' </summary>
-  Public Overridable Sub Backup()
+  Public Overridable Sub Backup() Implements IoggettoWithBackupRestore.Backup
     If SettingsForLabelChart IsNot Nothing Then
       SettingsForLabelChart.Backup_SettingsForLabelChart()
     End If
@@ -39,7 +39,7 @@ Imports GDIRoutines
   ''' <summary>
   ''' RuntimeLinks must be a RuntimeLinks_ReportField or a derived type, or DirectCast throws.
   ''' </summary>
-  Public Overridable Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object)
+  Public Overridable Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoWithBackupRestore.Restore
     ' ReportGridVisual must be set first. The alarm and cell restores below read the grid's alarm
     ' collection and cell dictionary through it.
     With DirectCast(RuntimeLinks, RuntimeLinks_ReportField)
@@ -272,22 +272,22 @@ Imports GDIRoutines
         Throw New Exception("unexpected event")
     End Select
   End Function
-  Public Sub RefreshAllTreeNodes(ByVal RappresentaMembri As Boolean)
+  Public Sub RefreshAllTreeNodes(ByVal RappresentaMembri As Boolean) Implements IObjectWithAssociatedTreeNodes.RefreshAllTreeNodes
     Call TreeProcedures.RefreshAllTreeNodes(Me, UserName, RappresentaMembri)
   End Sub
-  Public Sub RemoveAllTreeNodes()
+  Public Sub RemoveAllTreeNodes() Implements IObjectWithAssociatedTreeNodes.RemoveAllTreeNodes
     Call TreeProcedures.RemoveAllTreeNodes(Me)
   End Sub
-  Public Sub RemoveTreeNode(ByVal TreeView As TreeView)
+  Public Sub RemoveTreeNode(ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.RemoveTreeNode
     Call TreeProcedures.RemoveTreeNode(Me, TreeView)
   End Sub
-  Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As Windows.Forms.TreeNode
+  Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As Windows.Forms.TreeNode Implements IObjectWithAssociatedTreeNodes.TreeNodeAssociato
     Return TreeProcedures.TreeNodeAssociato(TreeNodesAssociated, TreeView)
   End Function
   ''' <summary>
   ''' An unmatched TipoReportField leaves Icona at the enum's default value.
   ''' </summary>
-  Public Sub SetOnTreeNode(ByVal TreeNode As Windows.Forms.TreeNode, ByVal TreeView As TreeView)
+  Public Sub SetOnTreeNode(ByVal TreeNode As Windows.Forms.TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
     Dim Icona As PublicEnumerations.Icone
     Select Case TipoReportField
       Case TipoReportField.Dimension
@@ -303,6 +303,25 @@ Imports GDIRoutines
     End Select
     TreeProcedures.SetOnTreeNode(Me, TreeNode, Icona, TreeView)
   End Sub
+  ''' <summary>
+  ''' The icon of the field's kind, the one SetOnTreeNode puts on its nodes.
+  ''' </summary>
+  Public Function Icon_ReportField() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
+    Dim Icona As PublicEnumerations.Icone
+    Select Case TipoReportField
+      Case TipoReportField.Dimension
+        Icona = PublicEnumerations.Icone.ReportField_Dimension
+      Case TipoReportField.Measure
+        Icona = PublicEnumerations.Icone.ReportField_Measure
+      Case TipoReportField.Spacing
+        Icona = PublicEnumerations.Icone.ReportField_Spacing
+      Case TipoReportField.FieldStack
+        Icona = PublicEnumerations.Icone.ReportField_StackField
+      Case TipoReportField.GridFunction
+        Icona = PublicEnumerations.Icone.ReportField_GridProperty
+    End Select
+    Return Icona
+  End Function
   Public Property TreeNodesAssociated() As System.Collections.Generic.List(Of System.Windows.Forms.TreeNode) Implements IObjectWithAssociatedTreeNodes.TreeNodesAssociated
     Get
       Return _TreeNodesAssociated
@@ -311,12 +330,12 @@ Imports GDIRoutines
       _TreeNodesAssociated = value
     End Set
   End Property
-  Public MustOverride Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode As TreeNode, ByVal TreeView As TreeView)
+  Public MustOverride Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
 
   ''' <summary>
   ''' Subclasses return the links type their Restore casts to.
   ''' </summary>
-  Public Overridable ReadOnly Property RestoreLinksType As System.Type
+  Public Overridable ReadOnly Property RestoreLinksType As System.Type Implements IoggettoWithBackupRestore.RestoreLinksType
     Get
       Return GetType(RuntimeLinks_ReportField)
     End Get

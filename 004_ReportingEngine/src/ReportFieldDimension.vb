@@ -76,8 +76,8 @@ Public Class ReportFieldDimension
             MyBase.Restore(MessagingSystem, New RuntimeLinks_ReportField(.ReportGridVisual, .TreeNodesAssociated_ReportField))
         End With
 
-        If ListOfCollapsedValues IsNot Nothing Then ListOfCollapsedValues.Restore_DictionaryX(MessagingSystem, , )
-        If ListaFiltrati IsNot Nothing Then ListaFiltrati.Restore_DictionaryX(MessagingSystem, , )
+        If ListOfCollapsedValues IsNot Nothing Then ListOfCollapsedValues.Restore_DictionaryX(MessagingSystem, Nothing, Nothing)
+        If ListaFiltrati IsNot Nothing Then ListaFiltrati.Restore_DictionaryX(MessagingSystem, Nothing, Nothing)
 
     End Sub
 

@@ -139,6 +139,22 @@ Public Class ReportFieldGridFunction
         '.........................
     End Sub
     '--------------------------------------------
+    ''' <summary>
+    ''' Clears the root, then builds one node per total in list order, each with its members, and
+    ''' loads them all in one call (as Segnalatori does for alarms).
+    ''' </summary>
+    Private Sub CreaRappresentazioneInsiemeProprietaTotalForGridFunctionSuTreeNode(ByVal ListTotals As List(Of TotalForGridFunction), ByVal TreenodeRootTotals As TreeNode, ByVal TreeView As TreeView)
+        TreenodeRootTotals.Nodes.Clear()
+        Dim ListaNodiTotali As New List(Of TreeNode)
+        For Each Total As TotalForGridFunction In ListTotals
+            Dim TreeNodeTotale As New TreeNode(Total.UserName_TotalForGridFunction)
+            Total.SetOnTreeNode(TreeNodeTotale, TreeView)
+            Total.CreaRappresentazioneMembriSuTreeNode(TreeNodeTotale, TreeView)
+            ListaNodiTotali.Add(TreeNodeTotale)
+        Next
+        Procedures_ArrayList.CaricaListaNodiSuNodo(ListaNodiTotali, TreenodeRootTotals, False, False)
+    End Sub
+    '--------------------------------------------
     Public Function HaSegnalatoriSuAlmenoUnTotale() As Boolean
         ' There is no Nothing check here, unlike in Backup, Restore and the tree build, so
         ' TotalForGridFunctions must be set. The same holds for NumberOfTotalEntities and the

@@ -104,4 +104,35 @@ Partial Public Class ReportGridDesignerControl
         InitializeComponent()
     End Sub
 
+    ''' <summary>
+    ''' Attaches the control to a grid and shows the grid's placement of fields in the tree views,
+    ''' the reverse of ReportGridEngine.AcquisisciSerializzabiliDaInterfaccia: each node carries
+    ''' its field in Tag.
+    ''' </summary>
+    Public Sub Initialize_ReportGridDesignerControl(ByVal MessagingSystemForWinforms As MessagingSystemForWinforms, ByVal ReportGridVisual As ReportGridVisual)
+        Me.MessagingSystemForWinforms = MessagingSystemForWinforms
+        Me.ReportGridVisual = ReportGridVisual
+        With ReportGridVisual.ReportGridEngine
+            CaricaTreeView(TreeViewDimensions, .OggettiFieldReportDimensionsInusate.OrderedSequence)
+            CaricaTreeView(TreeViewMeasures, .OggettiFieldReportMeasuresInusate.OrderedSequence)
+            CaricaTreeView(TreeViewGridFunctions, .OggettiFieldGridFunctionInusate.OrderedSequence)
+            CaricaTreeView(TreeViewValueStacks, .OggettiFieldReportValueStacksInusate.OrderedSequence)
+            CaricaTreeView(TreeViewOggettiFieldReportVerticalSection, .OggettiFieldReportDimensionColonnaSezionanti_Orig.OrderedSequence)
+            CaricaTreeView(TreeViewOggettiFieldReportHorizontalSection, .OggettiFieldReportDimensionRigaSezionanti_Orig.OrderedSequence)
+            CaricaTreeView(TreeViewVariabiliColonne, .OggettiFieldReportColonna_Orig.OrderedSequence)
+            CaricaTreeView(TreeViewVariabiliRighe, .OggettiFieldReportRiga_Orig.OrderedSequence)
+            CaricaTreeView(TreeViewVariabiliCross, .OggettiFieldReportCross.OrderedSequence)
+        End With
+        Initialized = True
+    End Sub
+
+    Private Sub CaricaTreeView(Of T As ReportField)(ByVal TreeView As TreeView, ByVal Fields As IEnumerable(Of T))
+        TreeView.Nodes.Clear()
+        For Each RF As ReportField In Fields
+            Dim TreeNode As New TreeNode(RF.UserName)
+            TreeView.Nodes.Add(TreeNode)
+            RF.SetOnTreeNode(TreeNode, TreeView)
+        Next
+    End Sub
+
 End Class

@@ -13,6 +13,10 @@ Imports AppBasics
   <NonSerialized()> Public StringFormat As StringFormat
   <NonSerialized()> Public ReportTextBoxEditorForm As ReportTextBoxEditorForm
 
+  Public Sub New(ReportDocument As ReportDocument)
+    MyBase.New(ReportDocument)
+  End Sub
+
   Public Overrides Sub Backup()
     MyBase.Backup()
     If Me.StringaEDrawStyle IsNot Nothing Then StringaEDrawStyle.DrawStyle.Backup_DrawStyle()

@@ -8,7 +8,7 @@ Imports System.Math
 ''' </summary>
 <Serializable()> _
 Public Class TotalForGridFunction
-    Implements IoggettoWithBackupRestore,
+    Implements IoggettoInteractive,
                 IObjectWithAssociatedTreeNodes,
                 IObjectWithFunForAggrGridValuesKeyName,
                 IObjectWithFunctionForGridKeyName
@@ -87,7 +87,7 @@ Public Class TotalForGridFunction
         End Set
     End Property
 
-    Public Property TotalReportLabel_Measure As String = String.Empty Implements IoggettoWithBackupRestore.TotalReportLabel_Measure
+    Public Property TotalReportLabel_Measure As String = String.Empty
 
     Public Property UseUserFunction As Boolean Implements IObjectWithFunForAggrGridValuesKeyName.UseUserFunction
         Get
@@ -141,7 +141,7 @@ Public Class TotalForGridFunction
     End Function
 
 
-    Property StatusChanged As Boolean Implements IoggettoWithBackupRestore.StatusChanged
+    Property StatusChanged As Boolean Implements IoggettoInteractive.StatusChanged
         Get
             Return _StatusChanged
         End Get
@@ -150,7 +150,7 @@ Public Class TotalForGridFunction
         End Set
     End Property
 
-    Property ItsFirstTimeEdit As Boolean = True Implements IoggettoWithBackupRestore.ItsFirstTimeEdit
+    Property ItsFirstTimeEdit As Boolean = True Implements IoggettoInteractive.ItsFirstTimeEdit
 
     Public Property TreeNodesAssociated As System.Collections.Generic.List(Of System.Windows.Forms.TreeNode) Implements IObjectWithAssociatedTreeNodes.TreeNodesAssociated
         Get
@@ -196,7 +196,7 @@ Public Class TotalForGridFunction
 
     End Sub
 
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_TotalForGridFunction As TreeNode, ByVal TreeView As TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_TotalForGridFunction As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
 
         With TreeNode_TotalForGridFunction
             Dim TNode_FunctionForGrid As TreeNode
@@ -232,7 +232,7 @@ Public Class TotalForGridFunction
 
     End Sub
 
-    Function Icon_TotalForGridFunction() As PublicEnumerations.Icone
+    Function Icon_TotalForGridFunction() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
         Return PublicEnumerations.Icone.TotaleComeFunctionForGrid
     End Function
 

@@ -234,6 +234,162 @@ Imports AppBasics.P_AppBasics_Constants
         End If
     End Function
 
+    ''' <summary>
+    ''' Sets the range the rulers and the hand use. A scale linked to a numeric cell gets, the first
+    ''' time only, a range from zero to the value rounded up to its leading digit (737 gives 0 to
+    ''' 800, -45 gives -50 to 0), stored in MinValue and MaxValue; afterwards, and for unlinked
+    ''' scales, the range is MinValue to MaxValue.
+    ''' </summary>
+    Private Sub CalcolaRangeUsato()
+        If Not MinMaxComputedOnce AndAlso PossoUsareValoreCellaPerchePresenteENumerico() Then
+            Dim Valore As Double = CDbl(LinkedCellInfo.AssociatedCell.Value)
+            If Valore <> 0 Then
+                Dim Magnitudo As Double = 10 ^ Math.Floor(Math.Log10(Math.Abs(Valore)))
+                Dim Estremo As Double = Math.Ceiling(Math.Abs(Valore) / Magnitudo) * Magnitudo
+                If Valore > 0 Then
+                    MinValue = 0
+                    MaxValue = Estremo
+                Else
+                    MinValue = -Estremo
+                    MaxValue = 0
+                End If
+            End If
+            MinMaxComputedOnce = True
+        End If
+        MinValue_Usato = MinValue
+        MaxValue_Usato = MaxValue
+    End Sub
+
+    ''' <summary>
+    ''' Fraction of the range the hand points at, from 0 to 1: the linked cell value when it can be
+    ''' used, otherwise ValueRepresentedInPercentage. Values outside the range stop at its ends, and
+    ''' an empty range gives 0.
+    ''' </summary>
+    Private Function FrazioneValoreRappresentato() As Double
+        Dim Frazione As Double
+        If PossoUsareValoreCellaPerchePresenteENumerico() Then
+            Frazione = (CDbl(LinkedCellInfo.AssociatedCell.Value) - MinValue_Usato) / (MaxValue_Usato - MinValue_Usato)
+        Else
+            Frazione = ValueRepresentedInPercentage / 100
+        End If
+        If Double.IsNaN(Frazione) OrElse Double.IsInfinity(Frazione) Then Return 0
+        Return Math.Max(0, Math.Min(1, Frazione))
+    End Function
+
+    ''' <summary>
+    ''' Draws the scale as a dial inside the needle gauge's margins: secondary ticks, primary ticks
+    ''' and numbers along the arc from Start over Span degrees (clockwise when IncreaseClockwise),
+    ''' then the hand at the represented value. Shifts are half-percent of the drawing area and a
+    ''' positive ShiftY moves up. The hand is Hand_Length percent of the primary ruler's radius
+    ''' and Hand_BaseWidth percent of the smaller side wide at the hub. The hub becomes
+    ''' RepresentativePoint. As with the other layers, the reference rectangle is given back as it
+    ''' came, even when drawing fails.
+    ''' </summary>
+    Public Overrides Sub DisegnaLayer_Needle(ByVal Graphics As Graphics, ByRef RettangoloRiferimento As Rectangle)
+        If MultiGauge.NeedleGauge2D Is Nothing Then Exit Sub
+        If Not Me.Visible Then Exit Sub
+        Dim R As Rectangle = MultiGauge.NeedleGauge2D.RettangoloDisegnoDaRettangoloRiferimento(RettangoloRiferimento)
+        Try
+            CalcolaRangeUsato()
+            Dim Centro As New Point(R.X + R.Width \ 2, R.Y + R.Height \ 2)
+            ShiftX_p = (Me.ShiftX * R.Width) \ 200
+            ShiftY_p = -(Me.ShiftY * R.Height) \ 200
+            ScaleRuler_Primary.PreparaDisegno(Centro, R.Width, R.Height, ShiftX_p, ShiftY_p)
+            ScaleRuler_Secondary.PreparaDisegno(Centro, R.Width, R.Height, ShiftX_p, ShiftY_p)
+            Dim Verso As Integer = If(IncreaseClockwise, 1, -1)
+
+            ' Secondary ticks split every primary interval into SubdivisionMultiple parts; those
+            ' falling on a primary tick are left to the primary ruler.
+            Dim NumeroPrimarie As Integer = Math.Max(1, ScaleRuler_Primary.Subdivisions)
+            Dim Multiplo As Integer = Math.Max(1, ScaleRuler_Secondary.SubdivisionMultiple)
+            Dim NumeroSecondarie As Integer = NumeroPrimarie * Multiplo
+            For K As Integer = 0 To NumeroSecondarie
+                If K Mod Multiplo <> 0 Then
+                    Dim x As Double = Span * K / NumeroSecondarie
+                    ScaleRuler_Secondary.Disegna(Graphics, x, Start + Verso * x, ScaleRuler_Primary)
+                End If
+            Next
+            For K As Integer = 0 To NumeroPrimarie
+                Dim x As Double = Span * K / NumeroPrimarie
+                ScaleRuler_Primary.Disegna(Graphics, x, Start + Verso * x, ScaleRuler_Primary)
+            Next
+
+            ' Hand
+            Dim Hub As New PointF(Centro.X + ShiftX_p, Centro.Y + ShiftY_p)
+            Dim AngoloRadianti As Double = (Start + Verso * FrazioneValoreRappresentato() * Span) * Math.PI / 180
+            Dim LunghezzaX As Double = Hand_Length / 100 * ScaleRuler_Primary.Lines_OffsetW * R.Width / 200
+            Dim LunghezzaY As Double = Hand_Length / 100 * ScaleRuler_Primary.Lines_OffsetH * R.Height / 200
+            Dim MezzaBase As Double = Math.Max(1, Hand_BaseWidth * Math.Min(R.Width, R.Height) / 200)
+            Dim Coseno As Double = Math.Cos(AngoloRadianti)
+            Dim Seno As Double = Math.Sin(AngoloRadianti)
+            Dim Punta As New PointF(CSng(Hub.X + Coseno * LunghezzaX), CSng(Hub.Y + Seno * LunghezzaY))
+            ' The base runs across the hand at the hub, with a short tail behind it.
+            Dim BaseA As New PointF(CSng(Hub.X - Seno * MezzaBase), CSng(Hub.Y + Coseno * MezzaBase))
+            Dim BaseB As New PointF(CSng(Hub.X + Seno * MezzaBase), CSng(Hub.Y - Coseno * MezzaBase))
+            Dim Coda As New PointF(CSng(Hub.X - Coseno * MezzaBase * 3), CSng(Hub.Y - Seno * MezzaBase * 3))
+            Graphics.FillPolygon(DrawStyleHand.Brush_BackColor, New PointF() {Punta, BaseA, Coda, BaseB})
+            Graphics.FillEllipse(DrawStyleHand.Brush_BackColor, CSng(Hub.X - MezzaBase * 2), CSng(Hub.Y - MezzaBase * 2), CSng(MezzaBase * 4), CSng(MezzaBase * 4))
+            RepresentativePoint = Point.Round(Hub)
+        Catch ex As Exception
+        Finally
+            RettangoloRiferimento = MultiGauge.NeedleGauge2D.RettangoloRiferimentoDaRettangoloDisegno(R)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Draws the scale as one column of a linear gauge, centred on PosizioneX between the parent's
+    ''' Top and Base: the container, the meter filled up to the represented value, the ticks and
+    ''' numbers on the right of the container, and, when the parent shows them, the automatic text
+    ''' centred under the column. The middle of the column becomes RepresentativePoint. The
+    ''' reference rectangle is not changed.
+    ''' </summary>
+    Public Overrides Sub DisegnaLayer_Linear(ByVal Graphics As Graphics, ByRef RettangoloRiferimento As Rectangle, ByVal PosizioneX As Double, ByVal ParentLinearGauge As LinearGauge2D)
+        Try
+            If Not Visible Then Exit Sub
+            CalcolaRangeUsato()
+            With ParentLinearGauge
+                Dim Altezza As Integer = .Base - .Top
+                If Altezza <= 0 Then Exit Sub
+                Dim RettangoloContainer As New Rectangle(CInt(PosizioneX - .Width_Container / 2), .Top, Math.Max(1, CInt(.Width_Container)), Altezza)
+                If .DrawStyle_Containers IsNot Nothing Then
+                    AppBasics.Procedures_Graphics.DrawGradientRectangle(Graphics, RettangoloContainer, .DrawStyle_Containers.BackColor, .DrawStyle_Containers.AlphaLevel_BackColor, .DarkGain_Containers, .LightGain_Containers, False)
+                End If
+
+                Dim AltezzaMeter As Integer = CInt(Altezza * FrazioneValoreRappresentato())
+                If AltezzaMeter > 0 Then
+                    Dim RettangoloMeter As New Rectangle(CInt(PosizioneX - .Width_Meter / 2), .Base - AltezzaMeter, Math.Max(1, CInt(.Width_Meter)), AltezzaMeter)
+                    AppBasics.Procedures_Graphics.DrawGradientRectangle(Graphics, RettangoloMeter, DrawStyleHand.BackColor, .AlphaLevel_KPI, .DarkGain_KPI, .LightGain_KPI, False)
+                End If
+
+                ' Ticks and numbers start at the right edge of the container; with StyleTacche1 the
+                ' ticks start inside it, at the middle of the column.
+                Dim XBordo As Single = If(.StyleTacche1, CSng(PosizioneX), CSng(RettangoloContainer.Right))
+                Dim Centro As New Point(CInt(PosizioneX), .Top + Altezza \ 2)
+                ScaleRuler_Primary.PreparaDisegno(Centro, Altezza, Altezza, 0, 0)
+                ScaleRuler_Secondary.PreparaDisegno(Centro, Altezza, Altezza, 0, 0)
+                Dim NumeroPrimarie As Integer = Math.Max(1, ScaleRuler_Primary.Subdivisions)
+                Dim Multiplo As Integer = Math.Max(1, ScaleRuler_Secondary.SubdivisionMultiple)
+                Dim NumeroSecondarie As Integer = NumeroPrimarie * Multiplo
+                For K As Integer = 0 To NumeroSecondarie
+                    If K Mod Multiplo <> 0 Then
+                        ScaleRuler_Secondary.DisegnaLineare(Graphics, Span * K / NumeroSecondarie, XBordo, CSng(.Base - Altezza * K / NumeroSecondarie))
+                    End If
+                Next
+                For K As Integer = 0 To NumeroPrimarie
+                    ScaleRuler_Primary.DisegnaLineare(Graphics, Span * K / NumeroPrimarie, XBordo, CSng(.Base - Altezza * K / NumeroPrimarie))
+                Next
+
+                If .DisplayAutomaticTextLayers AndAlso AutomaticTextLayer IsNot Nothing AndAlso AutomaticTextLayer.Visible Then
+                    Dim SizeTxt As SizeF = AutomaticTextLayer.SizeStringa(Graphics)
+                    AutomaticTextLayer.DrawAt(Graphics, New Point(CInt(PosizioneX - SizeTxt.Width / 2), .Base + .SharedAutomaticTextDistance), SizeTxt)
+                End If
+
+                RepresentativePoint = Centro
+            End With
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Public Overrides Function Icon_Layer() As AppBasics.PublicEnumerations.Icone
         Return AppBasics.PublicEnumerations.Icone.GaugeSemiCircularo
     End Function

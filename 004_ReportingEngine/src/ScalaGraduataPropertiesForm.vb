@@ -236,6 +236,20 @@ Public Class ScalaGraduataPropertiesForm
 
 #End Region
 
+    Private Sub ButtonSetupAutomaticTextLayer_Click(sender As Object, e As System.EventArgs)
+        If Not InteractiveInterfaceInfo Is Nothing AndAlso Not MessagingSystemForWinforms Is Nothing Then
+            MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonSetupAutomaticTextLayer_Click_IC)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens the editor of the scale's automatic text layer; its changes come back through
+    ''' TextLayer_RemoteNotificationStatusChanged.
+    ''' </summary>
+    Public Sub ButtonSetupAutomaticTextLayer_Click_IC()
+        ScalaGraduata.EditAutomaticTextLayer(Me, AddressOf TextLayer_RemoteNotificationStatusChanged)
+    End Sub
+
     Private Sub ButtonPropagateColor_Click(sender As System.Object, e As System.EventArgs) Handles ButtonPropagateColor.Click
         If Not InteractiveInterfaceInfo Is Nothing AndAlso Not MessagingSystemForWinforms Is Nothing Then
             MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonPropagateColor_Click_IC)

@@ -15,7 +15,7 @@ Imports AppBasics.P_AppBasics_Constants
             _StatusChanged = value
         End Set
     End Property
-    Public Property ItsFirstTimeEdit As Boolean = True
+    Public Property ItsFirstTimeEdit As Boolean = True Implements AppBasics.IoggettoInteractive.ItsFirstTimeEdit
 
     <NonSerialized> Private ScalaGraduata As ScalaGraduata
 
@@ -63,7 +63,7 @@ Imports AppBasics.P_AppBasics_Constants
         Me.ScalaGraduata = ScalaGraduata
     End Sub
 
-    Public Sub Backup()
+    Public Sub Backup() Implements AppBasics.IoggettoWithBackupRestore.Backup
         If DrawStyleNumbers IsNot Nothing Then DrawStyleNumbers.Backup_DrawStyle()
         If DrawStyleLines IsNot Nothing Then DrawStyleLines.Backup_DrawStyle()
     End Sub
@@ -72,7 +72,7 @@ Imports AppBasics.P_AppBasics_Constants
     ''' The owner reference is not serialized, so it is re-bound here from the links before the
     ''' styles are restored.
     ''' </summary>
-    Public Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object)
+    Public Sub Restore(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal RuntimeLinks As Object) Implements AppBasics.IoggettoWithBackupRestore.Restore
         With CType(RuntimeLinks, RuntimeLinks_ScaleRuler)
             Me.ScalaGraduata = .ScalaGraduata
             If DrawStyleNumbers IsNot Nothing Then DrawStyleNumbers.Restore_DrawStyle(MessagingSystem, New AppBasics.RuntimeLinks_DrawStyle(.TreeNodesAssociated_DrawStyleDrawStyleNumbers))
@@ -162,6 +162,61 @@ Imports AppBasics.P_AppBasics_Constants
     End Sub
 
     ''' <summary>
+    ''' Converts the settings into the pixel values Disegna reads, for a gauge centred on Centro
+    ''' whose drawing area is LarghezzaRiferimento by AltezzaRiferimento pixels. Offsets are
+    ''' percentages of the width or height and act as diameters; thickness and length are
+    ''' percentages of the smaller side. The shifts are already in pixels. It also refreshes the
+    ''' number format.
+    ''' </summary>
+    Public Sub PreparaDisegno(ByVal Centro As Point, ByVal LarghezzaRiferimento As Integer, ByVal AltezzaRiferimento As Integer, ByVal ShiftX As Integer, ByVal ShiftY As Integer)
+        Dim LatoMinore As Integer = Math.Min(LarghezzaRiferimento, AltezzaRiferimento)
+        CentroRettangoloRiferimento_p = Centro
+        ShiftX_p = ShiftX
+        ShiftY_p = ShiftY
+        Numbers_OffsetW_p = CInt(Numbers_OffsetW * LarghezzaRiferimento / 100)
+        Numbers_OffsetH_p = CInt(Numbers_OffsetH * AltezzaRiferimento / 100)
+        Lines_OffsetW_p = CInt(Lines_OffsetW * LarghezzaRiferimento / 100)
+        Lines_OffsetH_p = CInt(Lines_OffsetH * AltezzaRiferimento / 100)
+        Lines_Thickness_p = Math.Max(0.1F, CSng(Lines_Thickness * LatoMinore / 100))
+        Lines_Length_p = CSng(Lines_Length * LatoMinore / 100)
+        SetupNumericalFormatString()
+    End Sub
+
+    ''' <summary>
+    ''' Linear version of Disegna: the tick for position x starts at XBordo and runs Lines_Length_p
+    ''' pixels to the right at height Y; the number follows the tick, vertically centred on it.
+    ''' PreparaDisegno must have run.
+    ''' </summary>
+    Public Sub DisegnaLineare(ByVal Graphics As Graphics, ByVal x As Double, ByVal XBordo As Single, ByVal Y As Single)
+        If Lines_Show Then
+            Using LineePennino As New Pen(DrawStyleLines.Forecolor, Lines_Thickness_p)
+                Graphics.DrawLine(LineePennino, XBordo, Y, XBordo + Lines_Length_p, Y)
+            End Using
+        End If
+        If Numbers_Show Then
+            Dim TestoDaVisualizzare As String = TestoNumero(x)
+            Dim SizeFTesto As SizeF = Graphics.MeasureString(TestoDaVisualizzare, DrawStyleNumbers.Font)
+            Graphics.DrawString(TestoDaVisualizzare, DrawStyleNumbers.Font, DrawStyleNumbers.Brush_Forecolor, XBordo + Lines_Length_p + 2, Y - SizeFTesto.Height / 2)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The text Disegna shows for position x: the value of the owner's used range at x, divided by
+    ''' DivideBy, formatted and framed by Prefix and Suffix.
+    ''' </summary>
+    Private Function TestoNumero(ByVal x As Double) As String
+        Dim ValueDaVisualizzare As Double = ScalaGraduata.MinValue_Usato + x / ScalaGraduata.Span * (ScalaGraduata.MaxValue_Usato - ScalaGraduata.MinValue_Usato)
+        Select Case NumberFormat
+            Case AppBasics.PublicEnumerations.NumberFormat.US
+                Return Prefix & (ValueDaVisualizzare / DivideBy).ToString(NumericalFormatString, AppBasics.VariabiliGlobali.G_CultureUS) & Suffix
+            Case AppBasics.PublicEnumerations.NumberFormat.Italian
+                Return Prefix & (ValueDaVisualizzare / DivideBy).ToString(NumericalFormatString, AppBasics.VariabiliGlobali.G_CultureIT) & Suffix
+            Case Else
+                Return String.Empty
+        End Select
+    End Function
+
+    ''' <summary>
     ''' Must run after DecimalPlaces or UseDigitSeparator change, since Disegna reads only the
     ''' cached string. While it is Nothing, Double.ToString uses the general format.
     ''' </summary>
@@ -169,7 +224,7 @@ Imports AppBasics.P_AppBasics_Constants
         NumericalFormatString = AppBasics.Procedures_Application.NumberFormatString(DecimalPlaces, UseDigitSeparator)
     End Sub
 
-    Public ReadOnly Property RestoreLinksType As System.Type
+    Public ReadOnly Property RestoreLinksType As System.Type Implements AppBasics.IoggettoWithBackupRestore.RestoreLinksType
         Get
             RestoreLinksType = GetType(RuntimeLinks_ScaleRuler)
         End Get

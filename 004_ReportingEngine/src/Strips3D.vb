@@ -261,6 +261,17 @@ Imports AppBasics.PublicEnumerations
 
     End Sub
 
+    ''' <summary>
+    ''' Rebuilds the planes of this chart's own coordinate system under the strips. The walls are
+    ''' AltezzaRiferimentoCartesianoRispettoMaxAbsoluteHeight percent of MaxAbsoluteHeight high.
+    ''' </summary>
+    Private Sub CreaCoordinateSystem3DPrivato(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal LunghezzaAsseX As Integer, ByVal LunghezzaAsseY As Integer)
+        If Me.CoordinateSystem3D Is Nothing Then Me.CoordinateSystem3D = New CoordinateSystem3D(Me)
+        With ImpostazioniLinkedChart3DConCoordinateSystem
+            Me.CoordinateSystem3D.CreaPiani(LunghezzaAsseX, LunghezzaAsseY, .MaxAbsoluteHeight * .AltezzaRiferimentoCartesianoRispettoMaxAbsoluteHeight / 100)
+        End With
+    End Sub
+
     Public Overrides ReadOnly Property RestoreLinksType() As System.Type
         Get
             Return GetType(RuntimeLinks_Strips3D)

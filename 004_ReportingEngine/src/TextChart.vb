@@ -24,7 +24,7 @@ Imports AppBasics
             .Stringa = "Graphic Text"
             .DrawStyle = New DrawStyle
 
-            With .DrawStyle()
+            With .DrawStyle
                 .Forecolor = Color.Green
                 .BackColor = Color.Yellow
                 .ShowBackColor = False

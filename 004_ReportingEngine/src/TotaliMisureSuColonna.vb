@@ -10,7 +10,7 @@ Imports AppBasics.PublicEnumerations
 ''' </summary>
 <Serializable()> _
 Public Class TotalForMeasure
-    Implements IObjectWithAssociatedTreeNodes
+    Implements IObjectWithAssociatedTreeNodes, IoggettoInteractive
     Implements IObjectWithFunctionForAggregationKeyName
 
     ''' <summary>
@@ -43,7 +43,7 @@ Public Class TotalForMeasure
     Public CelleTotali As SubsetOfDictionaryX(Of RowColCoordinate, Cell)
 
 #Region " IObjectWithAssociatedTreeNodes "
-    Public Property StatusChanged() As Boolean Implements IObjectWithAssociatedTreeNodes.StatusChanged
+    Public Property StatusChanged() As Boolean Implements IoggettoInteractive.StatusChanged
         Get
             Return _StatusChanged
         End Get
@@ -51,7 +51,7 @@ Public Class TotalForMeasure
             _StatusChanged = value
         End Set
     End Property
-    Public Property ItsFirstTimeEdit() As Boolean Implements IObjectWithAssociatedTreeNodes.ItsFirstTimeEdit
+    Public Property ItsFirstTimeEdit() As Boolean Implements IoggettoInteractive.ItsFirstTimeEdit
         Get
             Return _ItsFirstTimeEdit
         End Get
@@ -89,7 +89,7 @@ Public Class TotalForMeasure
     ''' Children are cleared first, so rebuilding never duplicates nodes. The Alerts child is added
     ''' only when at least one alert is present.
     ''' </summary>
-    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_TotalForMeasure As TreeNode, ByVal TreeView As TreeView)
+    Public Sub CreaRappresentazioneMembriSuTreeNode(ByVal TreeNode_TotalForMeasure As TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.CreaRappresentazioneMembriSuTreeNode
         With TreeNode_TotalForMeasure
             .Nodes.Clear()
             Dim ChildTreeNode_Function As New TreeNode(FunctionForAggregation_PredefiniedOrUserDefined.UserName_FunctionForAggregation)
@@ -107,7 +107,7 @@ Public Class TotalForMeasure
         End With
     End Sub
 
-    Public Function Icon_TotalForMeasure() As Icone
+    Public Function Icon_TotalForMeasure() As Icone Implements IObjectWithAssociatedTreeNodes.Icon
         Return Icone.TotalMeasure
     End Function
 
@@ -204,7 +204,7 @@ Public Class TotalForMeasure
     ''' <summary>
     ''' Only the alert subset is backed up; keys, label and flags are not.
     ''' </summary>
-    Public Sub Backup()
+    Public Sub Backup() Implements IoggettoWithBackupRestore.Backup
         If GerarchiaSegnalatori Is Nothing = False Then
             GerarchiaSegnalatori.Backup_SequentialSubsetOfDictionaryX()
         End If
@@ -214,7 +214,7 @@ Public Class TotalForMeasure
     ''' throws InvalidCastException. ReportFieldMeasure is set first because restoring the alert
     ''' subset reads AlarmCollection through it.
     ''' </summary>
-    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object)
+    Public Sub Restore(ByVal MessagingSystem As MessagingSystem, ByVal RuntimeLinks As Object) Implements IoggettoWithBackupRestore.Restore
         With CType(RuntimeLinks, RuntimeLinks_TotalForMeasure)
             Me.ReportFieldMeasure = .ReportFieldMeasure
             Me.TreeNodesAssociated = .TreeNodesAssociated_TotalForMeasure
@@ -318,7 +318,7 @@ Public Class TotalForMeasure
     ''' <summary>
     ''' Tells the restore logic which links object to build for Restore.
     ''' </summary>
-    Public ReadOnly Property RestoreLinksType() As System.Type Implements AppBasics.IObjectWithAssociatedTreeNodes.RestoreLinksType
+    Public ReadOnly Property RestoreLinksType() As System.Type Implements AppBasics.IoggettoWithBackupRestore.RestoreLinksType
         Get
             Return GetType(RuntimeLinks_TotalForMeasure)
         End Get

@@ -310,6 +310,39 @@ Public Class UniverseOfDBItemsUsed : Inherits UniverseOfDBItems
             Next
         End With
 
+        AggiornaInsiemiInUso()
+
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds the runtime sets derived from the objects and relationships of this universe: the
+    ''' fields checked for the query, the objects having some (with or without a relationship to
+    ''' others), and for each pair of objects the relationships between them.
+    ''' </summary>
+    Public Sub AggiornaInsiemiInUso()
+        AppBasics.DictionaryX(Of String, DBField).NewIfNothingOrElseClear(DBFieldsInUso, StringComparer.InvariantCulture)
+        AppBasics.SubsetOfDictionaryX(Of String, DBObject).NewIfNothingOrElseClear(DBObjectsOnDesignerPanelWithUsedFields, DBObjects)
+        AppBasics.SubsetOfDictionaryX(Of String, DBObject).NewIfNothingOrElseClear(DBObjectsOnDesignerPanelWithUsedFieldsWithoutExternalDBRelationships, DBObjects)
+        AppBasics.DictionaryX(Of String, AppBasics.SubsetOfDictionaryX(Of String, DBRelationship)).NewIfNothingOrElseClear(DBRelationshipsTraCoppieDBObjects, StringComparer.InvariantCulture)
+        For Each DB_Object In DBObjects.Values
+            If DB_Object.DBFields Is Nothing Then Continue For
+            Dim ConCampiInUso As Boolean = False
+            For Each Campo As DBField In DB_Object.DBFields.OrderedSequence
+                If Campo.CheckedForInclusionInQuery Then
+                    DBFieldsInUso.Add(Campo.KeyName_DBField, Campo)
+                    ConCampiInUso = True
+                End If
+            Next
+            If ConCampiInUso Then
+                DBObjectsOnDesignerPanelWithUsedFields.Add(DB_Object.KeyDBObject)
+                If Not DB_Object.HasExternaRelationshipInUsedUniverse Then DBObjectsOnDesignerPanelWithUsedFieldsWithoutExternalDBRelationships.Add(DB_Object.KeyDBObject)
+            End If
+        Next
+        For Each R In DBRelationships.Values
+            Dim ChiaveCoppia As String = AppBasics.Procedures_String.ChiaveSimmetrica(R.DBFieldPK.DBObject.KeyDBObject, R.DBFieldFK.DBObject.KeyDBObject)
+            If Not DBRelationshipsTraCoppieDBObjects.ContainsKey(ChiaveCoppia) Then DBRelationshipsTraCoppieDBObjects.Add(ChiaveCoppia, New AppBasics.SubsetOfDictionaryX(Of String, DBRelationship)(DBRelationships))
+            DBRelationshipsTraCoppieDBObjects(ChiaveCoppia).Add(R.KeyDBRelationship)
+        Next
     End Sub
 
 

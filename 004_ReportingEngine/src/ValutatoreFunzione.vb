@@ -46,8 +46,8 @@ Public Class ValutatoreFunzione
 
         Me.CompilerResults = AppBasics.G_MyVBCodeProvider.CompileAssemblyFromSource(Me.CompilerParameters, CompletedClassCode)
 
-        ' Errors also holds warnings, so any warning sends the code to the error branch.
-        If Me.CompilerResults.Errors.Count = 0 AndAlso Me.CompilerResults.CompiledAssembly IsNot Nothing Then
+        ' Errors also holds warnings; only errors send the code to the error branch.
+        If Not Me.CompilerResults.Errors.HasErrors AndAlso Me.CompilerResults.CompiledAssembly IsNot Nothing Then
 
             Dim ClassType As Type
             ClassType = Me.CompilerResults.CompiledAssembly.GetType(NomeClasse)

@@ -675,7 +675,7 @@ Public Class WebDocument
 
 		' The format choice rests on the pixels after drawing, not on the transparency flags
 		' passed in.
-		ImgUsaAlphaTransparency = ImageUsesAlphaTransparency(BitmapDaPubblicare, True)
+		ImgUsaAlphaTransparency = GDIRoutines.GDIRoutines.ImageUsesAlphaTransparency(BitmapDaPubblicare, True)
 
 		KVPImg = Me.AddNewBitmapToWebDocument( _
 			NomeFileSenzaEstensione, BitmapDaPubblicare, ImgUsaAlphaTransparency, QualityForWebOutput)

@@ -97,6 +97,38 @@ Public Class Pie2D
     End Class
 
 
+    ''' <summary>
+    ''' A full circle from 0 degrees, one block per column with 3% gaps between blocks, labels with
+    ''' values and connectors 10 pixels outside the pie, and wider margins to leave them room.
+    ''' </summary>
+    Public Sub New(ByVal MultichartLinkedToGrid As MultichartLinkedToGrid)
+        MyBase.New(MultichartLinkedToGrid)
+        AssignDefaults()
+        AngoloInizioPie = 0
+        TotalSweepAngle = 360
+        DistanzaTraSettori_Percentuale = 0
+        DistanzaTraBlocchi_Percentuale = 3
+        LabelDistance = 10
+        ShowLabels = True
+        ShowValues = True
+        ShowConnectors = True
+        UniformColorForConnectors = Color.Gray
+        DrawBorder = True
+        MakeBlocksByColumn = True
+        BoundingBoxLeftMargin = 80
+        BoundingBoxRightMargin = 80
+        BoundingBoxTopMargin = 40
+        BoundingBoxBottomMargin = 40
+        DrawStyleLabelsAndValues = New DrawStyle
+        With DrawStyleLabelsAndValues
+            .Forecolor = Color.Black
+            .BackColor = Color.White
+            .ShowBackColor = False
+            .Font = New Font(Drawing.FontFamily.GenericSansSerif, 9, FontStyle.Regular, GraphicsUnit.Pixel)
+            .RecomputeFormatFlags_CreateBrushesAndPens()
+        End With
+    End Sub
+
     Public Overrides Overloads Sub AssignDefaults()
         MyBase.AssignDefaults()
 

@@ -1,0 +1,109 @@
+Option Strict On
+Option Explicit On
+
+Imports System
+
+Namespace My.Resources
+    
+    '''<summary>
+    '''  A strongly-typed resource class, for looking up localized strings, etc.
+    '''</summary>
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "2.0.0.0"),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module Resources
+        
+        Private resourceMan As Global.System.Resources.ResourceManager
+        
+        Private resourceCulture As Global.System.Globalization.CultureInfo
+        
+        '''<summary>
+        '''  Returns the cached ResourceManager instance used by this class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("ReportingEngine.Resources", GetType(Resources).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Overrides the current thread's CurrentUICulture property for all
+        '''  resource lookups using this strongly typed resource class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set(ByVal value As Global.System.Globalization.CultureInfo)
+                resourceCulture = value
+            End Set
+        End Property
+        
+        Friend ReadOnly Property CorporateLogo() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("CorporateLogo", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property Blank() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Blank", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property Upload() As System.IO.UnmanagedMemoryStream
+            Get
+                Return ResourceManager.GetStream("Upload", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property ComputeTransformedRecord() As String
+            Get
+                Return ResourceManager.GetString("ComputeTransformedRecord", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property FunAggr_Template() As String
+            Get
+                Return ResourceManager.GetString("FunAggr_Template", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property FunAggr_Grid_Template() As String
+            Get
+                Return ResourceManager.GetString("FunAggr_Grid_Template", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property ConditionFunction() As String
+            Get
+                Return ResourceManager.GetString("ConditionFunction", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property GridFunction() As String
+            Get
+                Return ResourceManager.GetString("GridFunction", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property Readme_Transparency() As String
+            Get
+                Return ResourceManager.GetString("Readme_Transparency", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property pngbehavior() As String
+            Get
+                Return ResourceManager.GetString("pngbehavior", resourceCulture)
+            End Get
+        End Property
+    End Module
+End Namespace

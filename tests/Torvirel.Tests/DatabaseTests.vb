@@ -1,0 +1,207 @@
+Imports ReportingEngine
+Imports AppBasics.PublicEnumerations
+
+''' <summary>
+''' Databases on PostgreSQL (issue 5): connection, catalogue, reading rows, creating a table and
+''' copying rows into it. Each test builds its own schema, two related tables, on the database the
+''' connection string in TORVIREL_PG names (default: the local test database .ci/run creates), and
+''' drops it at the end.
+''' </summary>
+Public Class DatabaseTests
+    Implements IDisposable
+
+    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
+
+    Private ReadOnly Ms As New MessagingSystem
+    Private ReadOnly Schema As String = "tvtest_" & Guid.NewGuid.ToString("N").Substring(0, 12)
+    Private ReadOnly Connessione As DBConnection
+
+    Public Sub New()
+        Procedures_Application.CaricamentoVariabiliGlobali()
+        Connessione = NuovaConnessione(StringaConnessione)
+        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
+        Esegui("CREATE SCHEMA " & Schema)
+        Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, name varchar(40))")
+        Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), amount numeric(10,2), ordered_on timestamp)")
+        Esegui("INSERT INTO " & Schema & ".customers VALUES (@p0, @p1)", 1, "Rossi")
+        Esegui("INSERT INTO " & Schema & ".customers VALUES (@p0, @p1)", 2, "O'Brien")
+        Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 10, 1, 12.5D, New Date(2024, 3, 5, 9, 5, 7))
+        Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 11, 2, 7.25D, New Date(2024, 11, 20, 18, 30, 0))
+        Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 12, 2, 3D, New Date(2025, 1, 2, 0, 0, 0))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Esegui("DROP SCHEMA " & Schema & " CASCADE")
+        Connessione.CloseConnectionIfApplicable(Ms)
+    End Sub
+
+    Private Shared Function NuovaConnessione(Stringa As String) As DBConnection
+        Dim Connessione As New DBConnection
+        Connessione.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET
+        Connessione.StringaConnessione = Stringa
+        Return Connessione
+    End Function
+
+    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
+        Connessione.ReOPENConnectionSeNecessario(Ms)
+        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
+            Comando.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Function Conta(Tabella As String) As Integer
+        Connessione.ReOPENConnectionSeNecessario(Ms)
+        Using Comando = Connessione.CreaComandoConParametri("SELECT count(*) FROM " & Tabella)
+            Using Reader = Comando.ExecuteReader()
+                Reader.Read()
+                Return Convert.ToInt32(Reader.GetValue(0))
+            End Using
+        End Using
+    End Function
+
+    Private Function DataSourceOrdini() As DBDataSource
+        Dim DataSource As New DBDataSource(Ms, Connessione)
+        DataSource.DBQuery.QueryText = "SELECT id, customer_id, amount, ordered_on FROM " & Schema & ".orders ORDER BY id"
+        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
+        Return DataSource
+    End Function
+
+    <Fact>
+    Public Sub DBExtractor_ReadsTablesTypedFieldsAndTheForeignKey()
+        Connessione.KeyAndOLEDBDataTypesOnFirstConnection(Ms)
+        Dim ExtractionInfo As New ExtractionInfo(Connessione)
+        Call New DBExtractor(ExtractionInfo).FillDBStructureUpdatingExistingUniverse(Ms, True, Nothing)
+
+        Dim Universo As UniverseOfDBItems = ExtractionInfo.DBStructure.UniverseOfDBItems
+        Dim Clienti As DBObject = Universo.DBObjects(Schema & ".customers")
+        Dim Ordini As DBObject = Universo.DBObjects(Schema & ".orders")
+        Assert.Equal(DBObjectTypeCategory.Table, Ordini.TypeOfDBObject.KnownCategoryFromTypeName)
+        Assert.Equal({"id", "customer_id", "amount", "ordered_on"}, Ordini.DBFields.OrderedSequence.Select(Function(f) f.NameInObjectFieldList_DBField))
+        Assert.Equal(GetType(Decimal), Ordini.DBFields.ListaKey_Oggetti("amount").DataType)
+        Assert.Equal(TipoSintetico.DateTime, Ordini.DBFields.ListaKey_Oggetti("ordered_on").TipoSintetico)
+        Assert.Equal("character varying", Clienti.DBFields.ListaKey_Oggetti("name").OLEDBDataType.TargetFields.Values.First.Nome)
+
+        Dim Relazione As DBRelationship = Universo.DBRelationships.Values.Single(Function(r) r.DBFieldFK.DBObject Is Ordini)
+        Assert.Same(Clienti.DBFields.ListaKey_Oggetti("id"), Relazione.DBFieldPK)
+        Assert.Same(Ordini.DBFields.ListaKey_Oggetti("customer_id"), Relazione.DBFieldFK)
+        Assert.True(Ordini.HasExternaRelationshipInCompleteUniverse)
+        Assert.Equal(Schema & ".customers.""id"" = " & Schema & ".orders.""customer_id""", Relazione.FinalExpression)
+    End Sub
+
+    <Fact>
+    Public Sub GetRecords_Reader_FillsRecords_DBReader_OnlyCallsBack()
+        Dim DataSource As DBDataSource = DataSourceOrdini()
+        Dim Letti As New List(Of Object())
+        Dim Provider As New DBDataSourceRecordProvider With {
+            .WorkingMode = WorkingModeDBReader.Reader,
+            .DBObject_QueryResult = DataSource.DBObjectResultingFromQueryOrETL,
+            .DBDataSourceTarget = DataSource,
+            .CloseOriginConnection = True,
+            .AfterRecordRead = Sub(m As MessagingSystem, ByRef Record As Object()) Letti.Add(CType(Record.Clone, Object()))}
+        Provider.GetRecords(Ms, Nothing, Nothing)
+        Assert.Equal(3, DataSource.Records.Count)
+        Assert.Equal(3, Letti.Count)
+        Assert.Equal(New Object() {10, 1, 12.5D, New Date(2024, 3, 5, 9, 5, 7)}, DataSource.Records(0))
+
+        DataSource.Records = Nothing
+        Letti.Clear()
+        Provider.WorkingMode = WorkingModeDBReader.DBReader
+        Provider.GetRecords(Ms, Nothing, Nothing)
+        Assert.Equal(3, Letti.Count)
+        Assert.Equal(11, Letti(1)(0))
+        Assert.Null(DataSource.Records)
+    End Sub
+
+    <Fact>
+    Public Sub GetRecords_ETL_PassesEachRecordThroughTheGeneratedSampleTransformation()
+        Dim DataSource As New DBDataSource(Ms, Connessione)
+        DataSource.DBQuery.QueryText = "SELECT id, name FROM " & Schema & ".customers ORDER BY id"
+        DataSource.ETLTransformEnabled = True
+        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
+        Dim Provider As New DBDataSourceRecordProvider With {
+            .WorkingMode = WorkingModeDBReader.Reader,
+            .DBObject_QueryResult = DataSource.DBObjectResultingFromQueryOrETL,
+            .DBDataSourceTarget = DataSource,
+            .AfterRecordRead = Sub(m As MessagingSystem, ByRef Record As Object()) Return}
+        Provider.GetRecords(Ms, Nothing, Nothing)
+
+        Assert.Equal({"NewField1", "NewField2"}, DataSource.DBObject_QueryResultWithETL.DBFields.OrderedSequence.Select(Function(f) f.NameInObjectFieldList_DBField))
+        Assert.Equal(New Object() {2, "2, O'Brien"}, DataSource.Records(1))
+    End Sub
+
+    <Fact>
+    Public Sub LoadTask_CreateDBTable_ThenGetRecordsFromDBObject_CopiesTheRows()
+        Dim DataSource As DBDataSource = DataSourceOrdini()
+        Dim Copia As DBObject_QueryResult = DataSource.DBObjectVirtual
+        Copia.Name_DBObject = Schema & "_Copy"
+        Copia.VirtualDBObjectProperties.TakeOnlyColumnsUsedandkeys = False
+        Connessione.KeyAndOLEDBDataTypesOnFirstConnection(Ms)
+        Dim Campi As List(Of DBField) = Copia.GeneraListaDBFieldsUploadConTipoSintetico(Ms, Nothing, True)
+
+        Connessione.CreateDBTable(Ms, Copia, True, Campi, False, False, Nothing)
+        Assert.Contains(Copia.Name_DBObject, Connessione.EstrazioneListaTabelle(Ms, True).Keys)
+        Try
+            Dim Provider As New DBDataSourceRecordProvider With {
+                .WorkingMode = WorkingModeDBReader.FromDBObject,
+                .DBObject_QueryResult = Copia,
+                .DBDataSourceTarget = New DBDataSource(Ms, NuovaConnessione(StringaConnessione)),
+                .DBFieldsUpload = Campi}
+            Provider.GetRecords(Ms, Nothing, Nothing)
+            Provider.DBDataSourceTarget.DBConnection.CloseConnectionIfApplicable(Ms)
+            Assert.Equal(3, Conta(Copia.NameSchemaObject))
+        Finally
+            Connessione.DropDBTable(Ms, Copia.NameSchemaObject, False, False, Nothing)
+        End Try
+        Assert.DoesNotContain(Copia.Name_DBObject, Connessione.EstrazioneListaTabelle(Ms, True).Keys)
+    End Sub
+
+    <Fact>
+    Public Sub DBConnection_SavedOpenAsOle_ReadsBackWithItsCatalogue_AndConnects()
+        Connessione.KeyAndOLEDBDataTypesOnFirstConnection(Ms)
+        Dim Cartella As String = Path.Combine(Path.GetTempPath(), Schema)
+        Directory.CreateDirectory(Cartella)
+        Dim Info As New InformationAboutFile With {.NameOfAssociatedFile_InformationAboutFile = Path.Combine(Cartella, "postgres.ole"), .TypeOfFile = TypeOfFile.DBConnection}
+
+        Assert.True(CentralizzatoreIO.SaveMyObject(Ms, SaveType.Itself, False, Connessione, Info, False), Ms.MultiLineTextForErrors.ToString)
+        Dim Letto As Object = Nothing
+        Assert.True(CentralizzatoreIO.LoadTorviRelObject(Ms, Info, Letto))
+        Dim Riletta As DBConnection = DirectCast(Letto, DBConnection)
+        Riletta.Restore(Ms, New RuntimeLinks_DBConnection)
+
+        Assert.Equal(Connessione.KeyDBConnection, Riletta.KeyDBConnection)
+        Assert.Equal(Connessione.OLEDBDataTypes.Count, Riletta.OLEDBDataTypes.Count)
+        Assert.True(Riletta.ConnettiADatabase(Ms, Nothing, True), Ms.MultiLineTextForErrors.ToString)
+        Riletta.CloseConnectionIfApplicable(Ms)
+        Directory.Delete(Cartella, True)
+    End Sub
+
+    <Fact>
+    Public Sub ConnettiADatabase_WrongPassword_IsReportedNotThrown()
+        Dim Builder As New System.Data.Common.DbConnectionStringBuilder With {.ConnectionString = StringaConnessione}
+        Builder("Password") = "not-the-password"
+        Dim Sbagliata As DBConnection = NuovaConnessione(Builder.ConnectionString)
+        Dim Messaggi As New MessagingSystem
+
+        Assert.False(Sbagliata.ConnettiADatabase(Messaggi, Nothing, False))
+        Assert.Contains("password authentication failed", Messaggi.MultiLineTextForErrors.ToString)
+        Assert.DoesNotContain("not-the-password", Sbagliata.KeyDBConnection)
+    End Sub
+
+    <Fact>
+    Public Sub DelimitaNome_FollowsTheDialect()
+        Dim PostgreSQL As DBConnection = NuovaConnessione(StringaConnessione)
+        Assert.Equal("orders", PostgreSQL.DelimitaNome("orders", False))
+        Assert.Equal("""Orders""", PostgreSQL.DelimitaNome("Orders", False))
+        Assert.Equal("""orders""", PostgreSQL.DelimitaNome("orders", True))
+        Assert.Equal("""a""""b""", PostgreSQL.DelimitaNome("a""b", True))
+        Assert.Equal("""x"".""y""", PostgreSQL.DelimitaNome("""x"".""y""", False))
+
+        Dim SQLServer As DBConnection = NuovaConnessione(StringaConnessione)
+        SQLServer.TypeOfConnection_UserChoice = TypeOfConnection.SQLServerOleDB
+        Assert.Equal("[order details]", SQLServer.DelimitaNome("order details", False))
+        Assert.Equal("Orders", SQLServer.DelimitaNome("Orders", False))
+        Assert.Equal(CreateTableFromQueryCommandScheme.WithSubQueryInFromInSelectStarInto, SQLServer.CreateTableFromQueryCommandScheme_User)
+        Assert.Equal(CreateTableFromQueryCommandScheme.AsSubQueryInCreateTable, PostgreSQL.CreateTableFromQueryCommandScheme_User)
+    End Sub
+
+End Class
