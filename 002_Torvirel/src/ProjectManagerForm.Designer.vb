@@ -114,7 +114,7 @@ Partial Class ProjectManagerForm
         Me.Label4.BackColor = System.Drawing.Color.White
         Me.Label4.Location = New System.Drawing.Point(581, 6)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(192, 13)
+        Me.Label4.Size = New System.Drawing.Size(192, 16)
         Me.Label4.TabIndex = 17
         Me.Label4.Text = "Load Tasks"
         '
@@ -132,7 +132,7 @@ Partial Class ProjectManagerForm
         Me.Label3.BackColor = System.Drawing.Color.White
         Me.Label3.Location = New System.Drawing.Point(389, 6)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(192, 13)
+        Me.Label3.Size = New System.Drawing.Size(192, 16)
         Me.Label3.TabIndex = 15
         Me.Label3.Text = "Reports"
         '
@@ -150,7 +150,7 @@ Partial Class ProjectManagerForm
         Me.Label2.BackColor = System.Drawing.Color.White
         Me.Label2.Location = New System.Drawing.Point(197, 7)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(192, 13)
+        Me.Label2.Size = New System.Drawing.Size(192, 16)
         Me.Label2.TabIndex = 13
         Me.Label2.Text = "Data Sources"
         '
@@ -159,7 +159,7 @@ Partial Class ProjectManagerForm
         Me.Label1.BackColor = System.Drawing.Color.White
         Me.Label1.Location = New System.Drawing.Point(8, 7)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(192, 13)
+        Me.Label1.Size = New System.Drawing.Size(192, 16)
         Me.Label1.TabIndex = 12
         Me.Label1.Text = "Connections and New objects"
         '

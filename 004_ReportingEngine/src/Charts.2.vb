@@ -18,6 +18,7 @@ Partial Public Class Chart
         DrawStyleBoundingBox = New DrawStyle
         With DrawStyleBoundingBox
             .BackColor = Color.White
+            .OpacityPercentage_BackColor = 100
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With
     End Sub

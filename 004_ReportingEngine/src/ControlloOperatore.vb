@@ -41,6 +41,7 @@ Public Class ControlloOperatore
         Me.Name = "ControlloOperatore"
         Me.Size = New Size(90, 24)
         Me.ResumeLayout(False)
+        Me.PerformLayout()
     End Sub
 
     ''' <summary>

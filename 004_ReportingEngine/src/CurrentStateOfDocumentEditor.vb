@@ -64,8 +64,8 @@ Public Class CurrentStateOfDocumentEditor
     End Sub
 
     ''' <summary>
-    ''' Also finds the object portion under the pointer: the frontmost one, since portions are
-    ''' drawn in list order. A grid portion also gives the cell (the template cell for a fused
+    ''' Also finds the object portion under the pointer: the frontmost one of the document, since
+    ''' portions are drawn in list order. A grid portion also gives the cell (the template cell for a fused
     ''' group) and its field, and with DetectAppigli the row or column handle within reach.
     ''' Tolerance widens the hit area of every portion by that many page units, so a handle on the
     ''' outer border of a grid can be grabbed from just outside it.
@@ -85,6 +85,8 @@ Public Class CurrentStateOfDocumentEditor
         For I As Integer = ReportPageCorrente.ListOfObjectPortionsOnPage.Count - 1 To 0 Step -1
             Dim Portion As PortionOfReportObject = ReportPageCorrente.ListOfObjectPortionsOnPage(I)
             If Portion.ObjectInReportDocument.Hidden Then Continue For
+            ' Objects of a background page are drawn beneath but cannot be picked here.
+            If Portion.ObjectInReportDocument.ReportDocument IsNot DocumentEditor.ReportDesignerForm.ReportDocument Then Continue For
             Dim AreaSensibile As Rectangle = Portion.ContainerRectangle
             AreaSensibile.Inflate(Tolerance, Tolerance)
             If AreaSensibile.Contains(MousePositionInPageCoordinates) Then

@@ -127,6 +127,8 @@ Public Class DBExplorerForm
     ''' The window appears first, then the catalogue is read.
     ''' </summary>
     Private Sub DBExplorerForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' The panel must have its final size: the first objects are placed to fit in it.
+        Me.PerformLayout()
         Application.DoEvents()
         Try
             MessagingSystemForWinforms.StartMessagingLoop()

@@ -166,7 +166,8 @@ Public Class DBObject
 #Region "Fields"
     ''' <summary>
     ''' Replaces the fields with the columns of a schema table (GetSchemaTable of a reader), in
-    ''' column order, with their .NET type and, from the connection's catalogue, their type.
+    ''' column order, with their .NET type and, from the connection's catalogue, their type. Ordinale
+    ''' is the column's position in the records read.
     ''' </summary>
     Public Sub CaricaDBFieldsDaSchemaTable(SchemaTable As DataTable, CatalogoTipi As DBConnection)
         DictionaryXSorted(Of String, DBField).NewIfNothingOrElseClear(DBFields, StringComparer.InvariantCulture)
@@ -182,7 +183,10 @@ Public Class DBObject
                     Dim Codice As Integer = Convert.ToInt32(Riga("ProviderType"))
                     If CatalogoTipi.OLEDBDataTypes.ContainsKey(Codice) Then .OLEDBDataType = CatalogoTipi.OLEDBDataTypes(Codice)
                 End If
-                If DBFields.ListaKey_Oggetti.ContainsKey(.NameInObjectFieldList_DBField) Then Continue For
+                ' A name repeated in the columns (a join of two "id") gets a number: id, id1.
+                If DBFields.ListaKey_Oggetti.ContainsKey(.NameInObjectFieldList_DBField) Then
+                    .NameInObjectFieldList_DBField = Procedures_Application.GeneraNuovoNome(.NameInObjectFieldList_DBField, DBFields.DictionaryOfKeys, True)
+                End If
                 DBFields.AddOrd(.NameInObjectFieldList_DBField, DBField, .Ordinale)
             End With
         Next

@@ -55,7 +55,6 @@ Imports AppBasics
     ''' </summary>
     Public Function GeneraListaDBFieldsUploadConTipoSintetico(MessagingSystem As MessagingSystem, DBFieldsInUso As DictionaryX(Of String, DBField), TabellaUnica As Boolean) As List(Of DBField)
         Dim Lista As New List(Of DBField)
-        Dim Posizione As Integer = 0
         For Each DBField As DBField In DBFields.OrderedSequence
             Dim DaCaricare As Boolean = Not VirtualDBObjectProperties.TakeOnlyColumnsUsedandkeys
             ' With no record of the fields in use, none is known to be unused.
@@ -65,11 +64,10 @@ Imports AppBasics
                              (SoloNomiDBFieldsFK IsNot Nothing AndAlso SoloNomiDBFieldsFK.ContainsKey(DBField.NameInObjectFieldList_DBField))
             End If
             If DaCaricare Then
-                DBField.PosizioneInListaTEMP = Posizione
+                DBField.PosizioneInListaTEMP = DBField.Ordinale
                 DBField.PreviousSeparatorForCreateOrInsertCommand = If(Lista.Count = 0, String.Empty, ", ")
                 Lista.Add(DBField)
             End If
-            Posizione += 1
         Next
         ImpostaDataTypeETipoSinteticoSeNecessarioPerGruppoDBField(MessagingSystem, Lista)
         Return Lista

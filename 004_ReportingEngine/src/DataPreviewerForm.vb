@@ -54,7 +54,7 @@ Public Class DataPreviewerForm
             .ReadOnly = True
             .AllowUserToAddRows = False
             .AllowUserToDeleteRows = False
-            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.DisplayedCells
+            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
             .BackgroundColor = SystemColors.Window
         End With
         With Me.LabelRecords

@@ -18,4 +18,20 @@ Public Class ImpostazioniCoordinateSystem3D
 
     Public SizePianoXY As Size
 
+    ''' <summary>
+    ''' The floor and the two walls start in three light greys, opaque and shown.
+    ''' </summary>
+    Public Sub New()
+        ImpostaColore(ImpostazioniColoreAlphaVisibilePianoXY, Color.LightGray)
+        ImpostaColore(ImpostazioniColoreAlphaVisibilePianoXZ, Color.Gainsboro)
+        ImpostaColore(ImpostazioniColoreAlphaVisibilePianoYZ, Color.Silver)
+    End Sub
+
+    Private Shared Sub ImpostaColore(ByVal ImpostazioniColoreAlphaVisibile As ImpostazioniColoreAlphaVisibile, ByVal Colore As Color)
+        With ImpostazioniColoreAlphaVisibile.DrawStyle
+            .Forecolor = Colore
+            .RecomputeFormatFlags_CreateBrushesAndPens()
+        End With
+    End Sub
+
 End Class

@@ -11,6 +11,8 @@ Partial Public Class LinearGauge2D
         With DrawStyle_Containers
             .BackColor = Color.Silver
             .Forecolor = Color.DimGray
+            .OpacityPercentage_Forecolor = 100
+            .OpacityPercentage_BackColor = 100
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With
     End Sub

@@ -114,6 +114,7 @@ Public Class MiniatureDBObjectControl
         Me.PanelTitolo.ResumeLayout(False)
         Me.PanelTitolo.PerformLayout()
         Me.ResumeLayout(False)
+        Me.PerformLayout()
     End Sub
 
     ''' <summary>
@@ -145,6 +146,7 @@ Public Class MiniatureDBObjectControl
         With DBObject.MiniatureInfo
             If .SizeMiniatura.Width <= 0 OrElse .SizeMiniatura.Height <= 0 Then .SizeMiniatura = Me.Size
             Me.Bounds = New Rectangle(.LocationMiniatura, .SizeMiniatura)
+            Me.PerformLayout()
             If .ColoreMiniatura <> Color.Empty Then
                 Me.PanelTitolo.BackColor = .ColoreMiniatura
                 Me.TextBoxTableName.BackColor = .ColoreMiniatura

@@ -19,7 +19,7 @@ Public Class MultiGaugeEditorForm
     Private WithEvents CheckBoxLinkLinesPersistent As New CheckBox With {.Text = "Keep the lines to the linked cells", .AutoSize = True}
     Private WithEvents CheckBoxDoNotOutputToWebPage As New CheckBox With {.Text = "Leave out of web pages when every linked cell is out of scope", .AutoSize = True}
     Private WithEvents TreeViewLayers As New TreeView With {.CheckBoxes = True, .HideSelection = False, .Dock = DockStyle.Fill}
-    Private WithEvents ComboBoxNuovoLayer As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 120}
+    Private WithEvents ComboBoxNuovoLayer As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 170}
     Private WithEvents ButtonAddLayer As New Button With {.Text = "Add", .AutoSize = True}
     Private WithEvents ButtonRemoveLayer As New Button With {.Text = "Remove", .AutoSize = True}
     Private WithEvents ButtonMoveUp As New Button With {.Text = "Up", .AutoSize = True}

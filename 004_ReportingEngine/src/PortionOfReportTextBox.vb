@@ -6,6 +6,14 @@ Public Class PortionOfReportTextBox
         Me.ObjectInReportDocument = ObjectInReportDocument
     End Sub
     ''' <summary>
+    ''' The box at its position in the active mode, with its size.
+    ''' </summary>
+    Public Overrides Sub ComputeContainerRectangle()
+        With CType(ObjectInReportDocument, ReportTextBox)
+            ContainerRectangle = New Rectangle(.X, .Y, .Size.Width, .Size.Height)
+        End With
+    End Sub
+    ''' <summary>
     ''' Draws text and border into ContainerRectangle, which must already be set. HighSpeed
     ''' smoothing stays set on g afterwards.
     ''' </summary>

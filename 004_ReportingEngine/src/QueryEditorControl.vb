@@ -89,6 +89,7 @@ Public Class QueryEditorControl
         Me.GroupBoxQuery.ResumeLayout(False)
         Me.PanelButtons.ResumeLayout(False)
         Me.ResumeLayout(False)
+        Me.PerformLayout()
     End Sub
 
 #Region "Properties"

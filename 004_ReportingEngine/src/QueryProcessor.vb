@@ -35,8 +35,22 @@ Public Class QueryProcessor
         Dim Raggruppamento As New List(Of String)
         Dim ConAggregazione As Boolean = False
         If QueryFieldsInSELECT IsNot Nothing Then
+            ' A field name found in more than one object is named after its object too
+            ' (orders_id), so that the columns of the result have different names.
+            Dim NomiCampi As New Dictionary(Of String, Integer)(StringComparer.InvariantCultureIgnoreCase)
             For Each QueryField As QueryField In QueryFieldsInSELECT
-                Colonne.Add(QueryField.EspressioneSQLConNome(False))
+                If QueryField.TipoQueryField = PublicEnumerations.TipoQueryField.DBField Then
+                    Dim Nome As String = QueryField.DBField.NameInObjectFieldList_DBField
+                    NomiCampi(Nome) = If(NomiCampi.ContainsKey(Nome), NomiCampi(Nome) + 1, 1)
+                End If
+            Next
+            For Each QueryField As QueryField In QueryFieldsInSELECT
+                Dim SenzaNome As Boolean = QueryField.UserName Is Nothing OrElse QueryField.UserName = String.Empty
+                If SenzaNome AndAlso QueryField.TipoQueryField = PublicEnumerations.TipoQueryField.DBField AndAlso NomiCampi(QueryField.DBField.NameInObjectFieldList_DBField) > 1 Then
+                    Colonne.Add(QueryField.EspressioneSQL(False) & " AS " & DBConnection.DelimitaNome(QueryField.DBField.DBObject.Name_DBObject & "_" & QueryField.DBField.NameInObjectFieldList_DBField, False))
+                Else
+                    Colonne.Add(QueryField.EspressioneSQLConNome(False))
+                End If
                 If QueryField.Aggregata Then ConAggregazione = True Else Raggruppamento.Add(QueryField.EspressioneSQL(False))
             Next
         End If

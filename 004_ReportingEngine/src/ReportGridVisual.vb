@@ -167,8 +167,8 @@ Imports AppBasics.PublicEnumerations
             If Lista IsNot Nothing Then Lista.Restore_SortedListX(MessagingSystem, New RuntimeLinks_SortedListX_keyValue(New RuntimeLinks_BlockIdentifier(Me), Nothing))
         Next
         CelleReportGrid.Restore_DictionaryX(MessagingSystem, New RuntimeLinks_Cell(Me), Nothing)
-        RigheGrid.Restore_DictionaryXSequential(MessagingSystem, Nothing)
-        ColonneGrid.Restore_DictionaryXSequential(MessagingSystem, Nothing)
+        RigheGrid.Restore_DictionaryXSequential(MessagingSystem, DirectCast(Nothing, Object))
+        ColonneGrid.Restore_DictionaryXSequential(MessagingSystem, DirectCast(Nothing, Object))
         AssegnaCelleAiField()
         If ReportGridEngine IsNot Nothing AndAlso ReportGridStyles IsNot Nothing Then
             GeneraAssociazioneUserNameKeyNameOggettiFieldReport()

@@ -171,6 +171,47 @@ Imports AppBasics
       Col += 1
     Loop
   End Sub
+  ''' <summary>
+  ''' One portion for each page row and page column the image spans (see the two partition
+  ''' methods). SourceRectangle is the part of the image drawn in the portion: the image is scaled
+  ''' to SizeReportImageBox, so RatioW and RatioH are image pixels per page unit. Without an image
+  ''' there is no portion.
+  ''' </summary>
+  Public Overrides Sub Crea_Porzioni_Partizioni_Appigli(MessagingSystem As MessagingSystem, X As Integer, Y As Integer, UniquePartition As Boolean)
+    Me.PortionsOfTheObjectForReportPages = New DictionaryX(Of RowColCoordinate, PortionOfReportObject)(IEC_RowColCoordinate)
+    If Image Is Nothing OrElse SizeReportImageBox.Width <= 0 OrElse SizeReportImageBox.Height <= 0 Then Exit Sub
+    CalcoloPartizione_CoordinateRighe(Y, UniquePartition)
+    CalcoloPartizione_CoordinateColonne(X, UniquePartition)
+    Dim RatioW As Double = Image.Width / SizeReportImageBox.Width
+    Dim RatioH As Double = Image.Height / SizeReportImageBox.Height
+    For Each StripOrizzontale As StripOrizzontaleFigura In StripOrizzontaliFigura
+      For Each StripVerticale As StripVerticaleFigura In StripVerticaliFigura
+        Dim p As New PortionOfReportImageBox(Me)
+        With p
+          .StripOrizzontaleFigura = StripOrizzontale
+          .StripVerticaleFigura = StripVerticale
+          .RowColCoordinateOfThePortion = New RowColCoordinate(PageRow + StripOrizzontale.Row, PageCol + StripVerticale.Col)
+          .RatioW = RatioW
+          .RatioH = RatioH
+          .ContainerRectangle = New Rectangle(StripVerticale.XLeft, StripOrizzontale.YTop, StripVerticale.LarghezzaStrip, StripOrizzontale.AltezzaStrip)
+          .SourceRectangle = New Rectangle(CInt(StripVerticale.LarghezzaStripCumulata * RatioW), CInt(StripOrizzontale.AltezzaStripCumulata * RatioH), _
+                                           Math.Max(1, CInt(StripVerticale.LarghezzaStrip * RatioW)), Math.Max(1, CInt(StripOrizzontale.AltezzaStrip * RatioH)))
+        End With
+        PortionsOfTheObjectForReportPages.Add(p.RowColCoordinateOfThePortion, p)
+      Next
+    Next
+  End Sub
+  ''' <summary>
+  ''' The box grows by the drag, down to 10 x 10; with Proportional the height follows the width
+  ''' in the proportions of the image.
+  ''' </summary>
+  Public Overrides Sub Resize(MessagingSystem As MessagingSystem, dX_Rescalato As Integer, dY_Rescalato As Integer, Proportional As Boolean)
+    Dim NewWidth As Integer = Math.Max(10, SizeReportImageBox.Width + dX_Rescalato)
+    Dim NewHeight As Integer = Math.Max(10, SizeReportImageBox.Height + dY_Rescalato)
+    If Proportional AndAlso Image IsNot Nothing AndAlso Image.Width > 0 Then NewHeight = Math.Max(10, CInt(NewWidth * Image.Height / Image.Width))
+    SizeReportImageBox = New Size(NewWidth, NewHeight)
+    Portions_Invalidate()
+  End Sub
   Public Overrides Sub Move(MessagingSystem As MessagingSystem, dX_Rescalato As Integer, dY_Rescalato As Integer)
     ' Uses the first strip of each list, so both partitions must already exist and be non-empty.
     Update_XY_PageRowCol(dX_Rescalato, dY_Rescalato, StripVerticaliFigura(0).LarghezzaStrip, StripOrizzontaliFigura(0).AltezzaStrip, False)

@@ -82,12 +82,15 @@ Imports AppBasics
             .Font = New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Pixel)
             .Forecolor = Color.Black
             .BackColor = Color.White
+            .OpacityPercentage_Forecolor = 100
+            .OpacityPercentage_BackColor = 100
             .ShowBackColor = False
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With
         DrawStyleBackGround = New DrawStyle
         With DrawStyleBackGround
             .BackColor = Color.White
+            .OpacityPercentage_BackColor = 100
             .ShowBackColor = False
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With

@@ -88,6 +88,16 @@ Imports AppBasics
   Public Overrides Sub Move(MessagingSystem As MessagingSystem, dX_Rescalato As Integer, dY_Rescalato As Integer)
     Me.Update_XY_PageRowCol(dX_Rescalato, dY_Rescalato, Size.Width, Size.Height, True)
   End Sub
+  ''' <summary>
+  ''' The box grows by the drag, down to 10 x 10; with Proportional it keeps its proportions.
+  ''' </summary>
+  Public Overrides Sub Resize(MessagingSystem As MessagingSystem, dX_Rescalato As Integer, dY_Rescalato As Integer, Proportional As Boolean)
+    Dim NewWidth As Integer = Math.Max(10, Size.Width + dX_Rescalato)
+    Dim NewHeight As Integer = Math.Max(10, Size.Height + dY_Rescalato)
+    If Proportional AndAlso Size.Width > 0 Then NewHeight = Math.Max(10, CInt(NewWidth * Size.Height / Size.Width))
+    Size = New Size(NewWidth, NewHeight)
+    Portions_Invalidate()
+  End Sub
   Public Sub OpenTextBoxProperties _
     (OwnerForm As Form,
      ObjectInReportDocumentReportTextBox_RemoteNotificationStatusChanged As Delegates_AppBasics.HandlerRealTimeInteraction)

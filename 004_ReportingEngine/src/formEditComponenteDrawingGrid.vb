@@ -124,6 +124,8 @@ Public Class Pie2D
             .Forecolor = Color.Black
             .BackColor = Color.White
             .ShowBackColor = False
+            .OpacityPercentage_Forecolor = 100
+            .OpacityPercentage_BackColor = 100
             .Font = New Font(Drawing.FontFamily.GenericSansSerif, 9, FontStyle.Regular, GraphicsUnit.Pixel)
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With
