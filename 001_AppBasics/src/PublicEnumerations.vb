@@ -1263,25 +1263,17 @@ Public Module PublicEnumerations
     CellaFusioneFormulaInConstruction
     CellaFusioneHeaderSectionInConstruction
     CellDensity
-    Empty
     Errore
-    ErrorInCalc
     ErrorInFunction
     EvaluationError
     FormatError
     HeaderFusion
     HeaderSection
-    Infinito
     InfinitoNonDefinito
     NoData
-    NoneOfTheAbove
     NotANumber
     NoValue
-    Numerico
-    OK
     Total
-    TotalName
-    TotalNameGridFunction
     Value
     DatoDiDimensione = ValueDimension
     DatoDiMeasure = ValueMeasure
@@ -1294,6 +1286,14 @@ Public Module PublicEnumerations
     TotalLabelsOnGridFunction = TotalReportLabel_GridFunction
     InfinityOrNaN = CellValueTypeInfinityOrNaN
     Null = NullValue
+    NoneOfTheAbove = ValueMeasure
+    Numerico = TotalMeasure
+    OK = NothingValue
+    Infinito = CellValueTypeInfinityOrNaN
+    ErrorInCalc = CellValueTypeInfinityOrNaN
+    TotalName = TotalReportLabel_Measure
+    TotalNameGridFunction = TotalReportLabel_GridFunction
+    Empty = BlankWithNoText
   End Enum
 
   Public Enum PositionRole

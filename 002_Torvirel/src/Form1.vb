@@ -130,6 +130,9 @@ Public Class Form1
                         ' This must come after G_ProgramInformation is set, because it reads and
                         ' replaces UserLicense there.
                         Me.ControlloLicenza()
+                        ' A refused registration disposes the form: the set-up stops here, so no
+                        ' settings (and no licence) are saved.
+                        If Me.IsDisposed Then Exit Sub
                         'imposta la lista degli eventi
                         Me.CreateListOfEventsForAllProjects(Me.MessagingSystemForWinforms)
 

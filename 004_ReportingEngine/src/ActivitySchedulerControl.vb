@@ -33,6 +33,8 @@ Partial Public Class ActivitySchedulerControl
                 .BackColor = Color.Yellow
                 .Font = New Font("Tahoma", 12, FontStyle.Bold, GraphicsUnit.Pixel)
                 .ShowBackColor = False
+                .OpacityPercentage_Forecolor = 100
+                .OpacityPercentage_BackColor = 100
 
                 .RecomputeFormatFlags_CreateBrushesAndPens()
             End With

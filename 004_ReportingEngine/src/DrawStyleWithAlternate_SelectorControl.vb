@@ -166,6 +166,9 @@ Public Class DrawStyleWithAlternate_SelectorControl
                 .Forecolor = Color.Red
                 .BackColor = Color.Yellow
                 .TypeOfCellBorder = TypeOfCellBorder.Full
+                .OpacityPercentage_Forecolor = 100
+                .OpacityPercentage_BackColor = 100
+                .OpacityPercentage_BorderColor = 100
                 ' Run after font, colors and border are set, so the flags, brushes and pens
                 ' reflect those values.
                 .RecomputeFormatFlags_CreateBrushesAndPens()

@@ -544,13 +544,13 @@ Public Class LayoutBlocco
         Dim RigaTotali As Integer = RigaInizioTotali + ContatoreRigheTotali * AltezzaLivelloTotali + 1
         If MisureColonna.Count > 0 Then
             ScriviTotali(MessagingSystem, NewSetOfCells, NewBlockIdentifiersPerTotaliRiga, NewBlockIdentifiersPerTotaliColonna, _
-                         NuovoNodoTotale(BloccoTotale.PoolRecords, BloccoTotale, BloccoTotale, BloccoTotale), _
+                         NuovoNodoTotale(BloccoTotale.PoolRecords, BloccoTotale.BloccoChildRiga, BloccoTotale.BloccoChildColonna, BloccoTotale), _
                          MisureColonna, ComponenteReport.TOTALECOLONNA, CellRole.CellColumnTotal, RigaTotali, ColonnaInizioMisureColonna)
         End If
         If MisureCross.Count > 0 Then
             For J As Integer = 0 To BlocchiColonna.Count - 1
                 ScriviTotali(MessagingSystem, NewSetOfCells, NewBlockIdentifiersPerTotaliRiga, NewBlockIdentifiersPerTotaliColonna, _
-                             NuovoNodoTotale(RecordsCorrispondenti(BloccoTotale.PoolRecords, BlocchiColonna(J)), BloccoTotale, BlocchiColonna(J), BloccoTotale), _
+                             NuovoNodoTotale(RecordsCorrispondenti(BloccoTotale.PoolRecords, BlocchiColonna(J)), BloccoTotale.BloccoChildRiga, BlocchiColonna(J), BloccoTotale), _
                              MisureCross, ComponenteReport.RIGATOTALECOLONNE, CellRole.CellColumnTotalForCross, RigaTotali, ColonnaInizioBlocchiColonna + J * LarghezzaBloccoColonna)
             Next
         End If
@@ -571,13 +571,13 @@ Public Class LayoutBlocco
         Dim ColonnaTotali As Integer = ColonnaInizioTotali + ContatoreColonneTotali * LarghezzaLivelloTotali + 1
         If MisureRiga.Count > 0 Then
             ScriviTotali(MessagingSystem, NewSetOfCells, NewBlockIdentifiersPerTotaliRiga, NewBlockIdentifiersPerTotaliColonna, _
-                         NuovoNodoTotale(BloccoTotale.PoolRecords, BloccoTotale, BloccoTotale, BloccoTotale), _
+                         NuovoNodoTotale(BloccoTotale.PoolRecords, BloccoTotale.BloccoChildRiga, BloccoTotale.BloccoChildColonna, BloccoTotale), _
                          MisureRiga, ComponenteReport.TOTALERIGA, CellRole.CellRowTotal, RigaInizioMisureRiga, ColonnaTotali)
         End If
         If MisureCross.Count > 0 Then
             For I As Integer = 0 To BlocchiRiga.Count - 1
                 ScriviTotali(MessagingSystem, NewSetOfCells, NewBlockIdentifiersPerTotaliRiga, NewBlockIdentifiersPerTotaliColonna, _
-                             NuovoNodoTotale(RecordsCorrispondenti(BloccoTotale.PoolRecords, BlocchiRiga(I)), BlocchiRiga(I), BloccoTotale, BloccoTotale), _
+                             NuovoNodoTotale(RecordsCorrispondenti(BloccoTotale.PoolRecords, BlocchiRiga(I)), BlocchiRiga(I), BloccoTotale.BloccoChildColonna, BloccoTotale), _
                              MisureCross, ComponenteReport.COLONNATOTALERIGHE, CellRole.CellRowTotalForCross, RigaInizioBlocchiRiga + I * AltezzaBloccoRiga, ColonnaTotali)
             Next
         End If
@@ -595,7 +595,7 @@ Public Class LayoutBlocco
                                              ByVal ContatoreBlocchiCrossCross As Integer)
         If SizeBloccoVisualeCompleto.Width = 0 OrElse MisureCross.Count = 0 Then Exit Sub
         ScriviTotali(MessagingSystem, NewSetOfCells, NewBlockIdentifiersPerTotaliRiga, NewBlockIdentifiersPerTotaliColonna, _
-                     NuovoNodoTotale(BloccoTotale.PoolRecords, BloccoTotale, BloccoTotale, BloccoTotale), _
+                     NuovoNodoTotale(BloccoTotale.PoolRecords, BloccoTotale.BloccoChildRiga, BloccoTotale.BloccoChildColonna, BloccoTotale), _
                      MisureCross, ComponenteReport.INCROCIO, CellRole.CellTotalCross, _
                      RigaInizioTotali + ContatoreBlocchiCrossCross * AltezzaLivelloTotali + 1, _
                      ColonnaInizioTotali + ContatoreBlocchiCrossCross * LarghezzaLivelloTotali + 1)
@@ -621,8 +621,9 @@ Public Class LayoutBlocco
     End Sub
 
     ''' <summary>
-    ''' Node for a total: its records, the row and column blocks that identify it, and the parent
-    ''' and combinations of the block it totals (they name the stratifying field of the total).
+    ''' Node for a total: its records, the row and column blocks that identify it (for the block
+    ''' totalled, its own row and column child: a cross block has no identifier of its own), and
+    ''' the parent and combinations of the block it totals (they name the stratifying field).
     ''' </summary>
     Private Function NuovoNodoTotale(ByVal PoolRecords As List(Of Object()), ByVal BloccoChildRiga As BloccoReport, ByVal BloccoChildColonna As BloccoReport, ByVal BloccoTotale As BloccoReport) As BloccoReport
         Dim Nodo As New BloccoReport

@@ -127,6 +127,7 @@ Public Class ReportDesignerForm
                     .ReportPrintSettings = New ReportPrintSettings(ReportDocument)
                     .ReportPrintSettings.SettaReportPrintSettingsDefault()
                 End If
+                If .ListOfBackgroundDocuments Is Nothing Then .ListOfBackgroundDocuments = New DictionaryX(Of String, ReportDocument)(StringComparer.InvariantCultureIgnoreCase)
                 If .ListOfBackgroundDocuments IsNot Nothing Then
                     For Each DocumentoSfondo As ReportDocument In .ListOfBackgroundDocuments.Values
                         If DocumentoSfondo IsNot Nothing AndAlso DocumentoSfondo.ReportDesignerForm Is Nothing Then DocumentoSfondo.ReportDesignerForm = Me

@@ -1108,6 +1108,7 @@ Partial Public Class ReportDocument
                     ' GraphicsUnit.Pixel fixes the font size in pixels regardless of screen DPI.
                     .Font = New Font("Arial", 40, FontStyle.Italic Or FontStyle.Bold, GraphicsUnit.Pixel)
                     .BorderColor = Color.DodgerBlue
+                    .OpacityPercentage_Forecolor = 100 : .OpacityPercentage_BackColor = 100 : .OpacityPercentage_BorderColor = 100
                     ' Called after the font and colors are set.
                     .RecomputeFormatFlags_CreateBrushesAndPens()
                 End With
@@ -1135,6 +1136,7 @@ Partial Public Class ReportDocument
                     .ShowBackColor = True
                     .Font = New Font("Times New Roman", 16, FontStyle.Regular, GraphicsUnit.Pixel)
                     .BorderColor = Color.LightGray
+                    .OpacityPercentage_Forecolor = 100 : .OpacityPercentage_BackColor = 100 : .OpacityPercentage_BorderColor = 100
                     .RecomputeFormatFlags_CreateBrushesAndPens()
                 End With
             End With

@@ -1262,6 +1262,18 @@ Public Class ReportGridStyles
             AutomaticDrawStylesWithAlternate.AddSeq(.DrawStyleWithAlternateKeyName, ColSpacing)
         End With
 
+        ' A new DrawStyle starts with its three opacities at 0, which gives fully transparent
+        ' brushes, so every automatic style, main and alternate, is made opaque here and its
+        ' brushes are built again.
+        For Each StileAutomatico As DrawStyleWithAlternate In AutomaticDrawStylesWithAlternate.OrderedSequence
+            For Each DrawStyle As DrawStyle In New DrawStyle() {StileAutomatico.DrawStyleMain, StileAutomatico.DrawStyleAlternate}
+                DrawStyle.OpacityPercentage_Forecolor = 100
+                DrawStyle.OpacityPercentage_BackColor = 100
+                DrawStyle.OpacityPercentage_BorderColor = 100
+                DrawStyle.RecomputeFormatFlags_CreateBrushesAndPens()
+            Next
+        Next
+
         ' Rebuilding the lookup here means that any caller of LoadAutomaticStyles gets a role
         ' lookup that matches the new styles without a separate call.
         AssociaStiliAutomaticiConRuoliCelle()
