@@ -47,7 +47,7 @@ Public Class MyTabFuncts
     Private Sub ButtonClick(ByVal sender As Object, ByVal e As EventArgs)
         Dim ClickMyTab As MyTab = Nothing
         For Each CurrentTab As MyTab In MyTabs
-            If sender Is CurrentTab.Button Then
+            If sender Is CurrentTab.Button OrElse sender Is CurrentTab.Label Then
                 ClickMyTab = CurrentTab
                 Exit For
             End If
