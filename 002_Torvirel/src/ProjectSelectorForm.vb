@@ -35,37 +35,21 @@ Public Class ProjectSelectorForm
     ''' "not exists" icon.
     ''' </summary>
     Public Sub GUIUpdate()
-        With TreeViewProjects
-            .BeginUpdate()
-            ' Each entry forgets its node in this tree before the tree is emptied.
-            For Each TreeNode As TreeNode In .Nodes
-                DirectCast(TreeNode.Tag, InformationAboutFile).RemoveTreeNode(TreeViewProjects)
-            Next
-            .Nodes.Clear()
-            For Each InformationAboutFile As InformationAboutFile In G_ProgramInformation.ListaProjects.Values
-                Dim TreeNode As New TreeNode(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-                .Nodes.Add(TreeNode)
-                InformationAboutFile.SetOnTreeNode(TreeNode, TreeViewProjects)
-            Next
-            .EndUpdate()
-        End With
+        Procedures_InformationAboutFile.CaricaListOfInformationAboutFileSuTreeView(G_ProgramInformation.ListaProjects, TreeViewProjects, False)
     End Sub
 
     ''' <summary>
-    ''' Lists a project file (one already listed is only selected) and saves the program settings.
+    ''' Lists a project file (one already listed is left as it is) and saves the program settings.
     ''' Also used for a .prj given on the command line.
     ''' </summary>
     Public Sub AddInformationAboutFile_GUIUpdate(ByVal MessagingSystem As MessagingSystem, ByVal InformationAboutFile As InformationAboutFile)
         If InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing Then Exit Sub
-        With G_ProgramInformation
-            If Not .ListaProjects.ContainsKey(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile) Then
-                .ListaProjects.Add(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile, InformationAboutFile)
-                .SalvataggioProgramInformation(MessagingSystem)
-                AvvisaCambioSchedulazione()
-            End If
-        End With
-        GUIUpdate()
-        TreeViewProjects.SelectedNode = G_ProgramInformation.ListaProjects(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile).TreeNodeAssociato(TreeViewProjects)
+        Dim Elencati As Integer = G_ProgramInformation.ListaProjects.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFileInTreeViewELista(InformationAboutFile, TreeViewProjects, G_ProgramInformation.ListaProjects)
+        If G_ProgramInformation.ListaProjects.Count > Elencati Then
+            G_ProgramInformation.SalvataggioProgramInformation(MessagingSystem)
+            AvvisaCambioSchedulazione()
+        End If
     End Sub
 
     ''' <summary>
@@ -145,11 +129,12 @@ Public Class ProjectSelectorForm
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonAddExisting_Click_IC, Initialized)
     End Sub
     Private Sub ButtonAddExisting_Click_IC()
-        Dim InformationAboutFile As New InformationAboutFile
-        InformationAboutFile.TypeOfFile = PublicEnumerations.TypeOfFile.ProjectDefinition
-        Procedures_Application.ApriDialogLoadFileOggetto(MessagingSystemForWinforms, InformationAboutFile, False)
-        If InformationAboutFile.ListaFileLoad.Count = 0 Then Exit Sub
-        AddInformationAboutFile_GUIUpdate(MessagingSystemForWinforms, InformationAboutFile)
+        Dim Elencati As Integer = G_ProgramInformation.ListaProjects.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFilePerOggettiSelezionatiDaDisco(MessagingSystemForWinforms, PublicEnumerations.TypeOfFile.ProjectDefinition, TreeViewProjects, G_ProgramInformation.ListaProjects)
+        If G_ProgramInformation.ListaProjects.Count > Elencati Then
+            G_ProgramInformation.SalvataggioProgramInformation(MessagingSystemForWinforms)
+            AvvisaCambioSchedulazione()
+        End If
     End Sub
 
     Private Sub ButtonRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemove.Click
@@ -162,9 +147,8 @@ Public Class ProjectSelectorForm
         Dim InformationAboutFile As InformationAboutFile = InformationAboutFileSelezionata()
         If InformationAboutFile Is Nothing Then Exit Sub
         If MsgBox("Remove " & InformationAboutFile.NameOfAssociatedFile_InformationAboutFile & " from the list?" & vbNewLine & "The file is not deleted.", MsgBoxStyle.OkCancel) <> MsgBoxResult.Ok Then Exit Sub
-        G_ProgramInformation.ListaProjects.Remove(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
+        Procedures_InformationAboutFile.RimuoviInformationAboutFileDaTreeViewELista(MessagingSystemForWinforms, InformationAboutFile, G_ProgramInformation.ListaProjects, False, TreeViewProjects)
         G_ProgramInformation.SalvataggioProgramInformation(MessagingSystemForWinforms)
-        GUIUpdate()
         AvvisaCambioSchedulazione()
     End Sub
 

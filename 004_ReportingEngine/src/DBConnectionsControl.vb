@@ -24,36 +24,20 @@ Public Class DBConnectionsControl
     ''' Rebuilds the tree from DBConnectionList, so icons and names follow the files on disk.
     ''' </summary>
     Public Sub GUIUpdate()
-        With TreeViewDBConnections
-            .BeginUpdate()
-            ' Each entry forgets its node in this tree before the tree is emptied.
-            For Each TreeNode As TreeNode In .Nodes
-                DirectCast(TreeNode.Tag, InformationAboutFile).RemoveTreeNode(TreeViewDBConnections)
-            Next
-            .Nodes.Clear()
-            For Each InformationAboutFile As InformationAboutFile In ProjectSettings.DBConnectionList.Values
-                Dim TreeNode As New TreeNode(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-                .Nodes.Add(TreeNode)
-                InformationAboutFile.SetOnTreeNode(TreeNode, TreeViewDBConnections)
-            Next
-            .EndUpdate()
-        End With
+        Procedures_InformationAboutFile.CaricaListOfInformationAboutFileSuTreeView(ProjectSettings.DBConnectionList, TreeViewDBConnections, False)
     End Sub
 
     ''' <summary>
-    ''' Adds a saved connection file to the project (an entry already listed is only selected) and
+    ''' Adds a saved connection file to the project (an entry already listed is left as it is) and
     ''' saves the project file.
     ''' </summary>
     Public Sub AddInformationAboutFile_GUIUpdate(ByVal MessagingSystem As MessagingSystem, ByVal InformationAboutFile As InformationAboutFile)
         If InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing Then Exit Sub
-        With ProjectSettings
-            If Not .DBConnectionList.ContainsKey(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile) Then
-                .DBConnectionList.Add(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile, InformationAboutFile)
-                .SalvataggioProjectSettings_Silente(MessagingSystem)
-            End If
-        End With
-        GUIUpdate()
-        TreeViewDBConnections.SelectedNode = ProjectSettings.DBConnectionList(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile).TreeNodeAssociato(TreeViewDBConnections)
+        Dim Elencati As Integer = ProjectSettings.DBConnectionList.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFileInTreeViewELista(InformationAboutFile, TreeViewDBConnections, ProjectSettings.DBConnectionList)
+        If ProjectSettings.DBConnectionList.Count > Elencati Then
+            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystem)
+        End If
     End Sub
 
     ''' <summary>
@@ -104,11 +88,11 @@ Public Class DBConnectionsControl
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonAddExisting_Click_IC, Initialized)
     End Sub
     Private Sub ButtonAddExisting_Click_IC()
-        Dim InformationAboutFile As New InformationAboutFile
-        InformationAboutFile.TypeOfFile = PublicEnumerations.TypeOfFile.DBConnection
-        Procedures_Application.ApriDialogLoadFileOggetto(MessagingSystemForWinforms, InformationAboutFile, False)
-        If InformationAboutFile.ListaFileLoad.Count = 0 Then Exit Sub
-        AddInformationAboutFile_GUIUpdate(MessagingSystemForWinforms, InformationAboutFile)
+        Dim Elencati As Integer = ProjectSettings.DBConnectionList.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFilePerOggettiSelezionatiDaDisco(MessagingSystemForWinforms, PublicEnumerations.TypeOfFile.DBConnection, TreeViewDBConnections, ProjectSettings.DBConnectionList)
+        If ProjectSettings.DBConnectionList.Count > Elencati Then
+            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
+        End If
     End Sub
 
     Private Sub ButtonExplore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonExplore.Click
@@ -159,9 +143,8 @@ Public Class DBConnectionsControl
         Dim InformationAboutFile As InformationAboutFile = InformationAboutFileSelezionata()
         If InformationAboutFile Is Nothing Then Exit Sub
         If MsgBox("Remove " & InformationAboutFile.NameOfAssociatedFile_InformationAboutFile & " from the project?" & vbNewLine & "The file is not deleted.", MsgBoxStyle.OkCancel) <> MsgBoxResult.Ok Then Exit Sub
-        ProjectSettings.DBConnectionList.Remove(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
+        Procedures_InformationAboutFile.RimuoviInformationAboutFileDaTreeViewELista(MessagingSystemForWinforms, InformationAboutFile, ProjectSettings.DBConnectionList, False, TreeViewDBConnections)
         ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
-        GUIUpdate()
     End Sub
 
     Private Sub TreeViewDBConnections_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeViewDBConnections.NodeMouseDoubleClick

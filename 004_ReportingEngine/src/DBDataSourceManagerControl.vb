@@ -23,36 +23,20 @@ Public Class DBDataSourceManagerControl
     ''' Rebuilds the tree from DBDataSourceList, so icons and names follow the files on disk.
     ''' </summary>
     Public Sub GUIUpdate()
-        With TreeViewDBDataSources
-            .BeginUpdate()
-            ' Each entry forgets its node in this tree before the tree is emptied.
-            For Each TreeNode As TreeNode In .Nodes
-                DirectCast(TreeNode.Tag, InformationAboutFile).RemoveTreeNode(TreeViewDBDataSources)
-            Next
-            .Nodes.Clear()
-            For Each InformationAboutFile As InformationAboutFile In ProjectSettings.DBDataSourceList.Values
-                Dim TreeNode As New TreeNode(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-                .Nodes.Add(TreeNode)
-                InformationAboutFile.SetOnTreeNode(TreeNode, TreeViewDBDataSources)
-            Next
-            .EndUpdate()
-        End With
+        Procedures_InformationAboutFile.CaricaListOfInformationAboutFileSuTreeView(ProjectSettings.DBDataSourceList, TreeViewDBDataSources, False)
     End Sub
 
     ''' <summary>
-    ''' Adds a saved data source file to the project (an entry already listed is only selected)
+    ''' Adds a saved data source file to the project (an entry already listed is left as it is)
     ''' and saves the project file.
     ''' </summary>
     Public Sub AddInformationAboutFile_GUIUpdate(ByVal MessagingSystem As MessagingSystem, ByVal InformationAboutFile As InformationAboutFile)
         If InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing Then Exit Sub
-        With ProjectSettings
-            If Not .DBDataSourceList.ContainsKey(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile) Then
-                .DBDataSourceList.Add(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile, InformationAboutFile)
-                .SalvataggioProjectSettings_Silente(MessagingSystem)
-            End If
-        End With
-        GUIUpdate()
-        TreeViewDBDataSources.SelectedNode = ProjectSettings.DBDataSourceList(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile).TreeNodeAssociato(TreeViewDBDataSources)
+        Dim Elencati As Integer = ProjectSettings.DBDataSourceList.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFileInTreeViewELista(InformationAboutFile, TreeViewDBDataSources, ProjectSettings.DBDataSourceList)
+        If ProjectSettings.DBDataSourceList.Count > Elencati Then
+            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystem)
+        End If
     End Sub
 
     ''' <summary>
@@ -100,11 +84,11 @@ Public Class DBDataSourceManagerControl
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonAddExisting_Click_IC, Initialized)
     End Sub
     Private Sub ButtonAddExisting_Click_IC()
-        Dim InformationAboutFile As New InformationAboutFile
-        InformationAboutFile.TypeOfFile = PublicEnumerations.TypeOfFile.Datasource
-        Procedures_Application.ApriDialogLoadFileOggetto(MessagingSystemForWinforms, InformationAboutFile, False)
-        If InformationAboutFile.ListaFileLoad.Count = 0 Then Exit Sub
-        AddInformationAboutFile_GUIUpdate(MessagingSystemForWinforms, InformationAboutFile)
+        Dim Elencati As Integer = ProjectSettings.DBDataSourceList.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFilePerOggettiSelezionatiDaDisco(MessagingSystemForWinforms, PublicEnumerations.TypeOfFile.Datasource, TreeViewDBDataSources, ProjectSettings.DBDataSourceList)
+        If ProjectSettings.DBDataSourceList.Count > Elencati Then
+            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
+        End If
     End Sub
 
     Private Sub ButtonRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemove.Click
@@ -117,9 +101,8 @@ Public Class DBDataSourceManagerControl
         Dim InformationAboutFile As InformationAboutFile = InformationAboutFileSelezionata()
         If InformationAboutFile Is Nothing Then Exit Sub
         If MsgBox("Remove " & InformationAboutFile.NameOfAssociatedFile_InformationAboutFile & " from the project?" & vbNewLine & "The file is not deleted.", MsgBoxStyle.OkCancel) <> MsgBoxResult.Ok Then Exit Sub
-        ProjectSettings.DBDataSourceList.Remove(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
+        Procedures_InformationAboutFile.RimuoviInformationAboutFileDaTreeViewELista(MessagingSystemForWinforms, InformationAboutFile, ProjectSettings.DBDataSourceList, False, TreeViewDBDataSources)
         ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
-        GUIUpdate()
     End Sub
 
     Private Sub TreeViewDBDataSources_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeViewDBDataSources.NodeMouseDoubleClick

@@ -23,36 +23,20 @@ Public Class DBLoadTaskManagerControl
     ''' Rebuilds the tree from DBLoadTaskList, so icons and names follow the files on disk.
     ''' </summary>
     Public Sub GUIUpdate()
-        With TreeViewDBLoadTasks
-            .BeginUpdate()
-            ' Each entry forgets its node in this tree before the tree is emptied.
-            For Each TreeNode As TreeNode In .Nodes
-                DirectCast(TreeNode.Tag, InformationAboutFile).RemoveTreeNode(TreeViewDBLoadTasks)
-            Next
-            .Nodes.Clear()
-            For Each InformationAboutFile As InformationAboutFile In ProjectSettings.DBLoadTaskList.Values
-                Dim TreeNode As New TreeNode(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-                .Nodes.Add(TreeNode)
-                InformationAboutFile.SetOnTreeNode(TreeNode, TreeViewDBLoadTasks)
-            Next
-            .EndUpdate()
-        End With
+        Procedures_InformationAboutFile.CaricaListOfInformationAboutFileSuTreeView(ProjectSettings.DBLoadTaskList, TreeViewDBLoadTasks, False)
     End Sub
 
     ''' <summary>
-    ''' Adds a saved load task file to the project (an entry already listed is only selected) and
+    ''' Adds a saved load task file to the project (an entry already listed is left as it is) and
     ''' saves the project file.
     ''' </summary>
     Public Sub AddInformationAboutFile_GUIUpdate(ByVal MessagingSystem As MessagingSystem, ByVal InformationAboutFile As InformationAboutFile)
         If InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing Then Exit Sub
-        With ProjectSettings
-            If Not .DBLoadTaskList.ContainsKey(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile) Then
-                .DBLoadTaskList.Add(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile, InformationAboutFile)
-                .SalvataggioProjectSettings_Silente(MessagingSystem)
-            End If
-        End With
-        GUIUpdate()
-        TreeViewDBLoadTasks.SelectedNode = ProjectSettings.DBLoadTaskList(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile).TreeNodeAssociato(TreeViewDBLoadTasks)
+        Dim Elencati As Integer = ProjectSettings.DBLoadTaskList.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFileInTreeViewELista(InformationAboutFile, TreeViewDBLoadTasks, ProjectSettings.DBLoadTaskList)
+        If ProjectSettings.DBLoadTaskList.Count > Elencati Then
+            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystem)
+        End If
     End Sub
 
     ''' <summary>
@@ -94,11 +78,11 @@ Public Class DBLoadTaskManagerControl
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonAddExisting_Click_IC, Initialized)
     End Sub
     Private Sub ButtonAddExisting_Click_IC()
-        Dim InformationAboutFile As New InformationAboutFile
-        InformationAboutFile.TypeOfFile = PublicEnumerations.TypeOfFile.LoadTask
-        Procedures_Application.ApriDialogLoadFileOggetto(MessagingSystemForWinforms, InformationAboutFile, False)
-        If InformationAboutFile.ListaFileLoad.Count = 0 Then Exit Sub
-        AddInformationAboutFile_GUIUpdate(MessagingSystemForWinforms, InformationAboutFile)
+        Dim Elencati As Integer = ProjectSettings.DBLoadTaskList.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFilePerOggettiSelezionatiDaDisco(MessagingSystemForWinforms, PublicEnumerations.TypeOfFile.LoadTask, TreeViewDBLoadTasks, ProjectSettings.DBLoadTaskList)
+        If ProjectSettings.DBLoadTaskList.Count > Elencati Then
+            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
+        End If
     End Sub
 
     Private Sub ButtonRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemove.Click
@@ -112,8 +96,7 @@ Public Class DBLoadTaskManagerControl
         Dim InformationAboutFile As InformationAboutFile = InformationAboutFileSelezionata()
         If InformationAboutFile Is Nothing Then Exit Sub
         If MsgBox("Remove " & InformationAboutFile.NameOfAssociatedFile_InformationAboutFile & " from the project?" & vbNewLine & "The file is not deleted.", MsgBoxStyle.OkCancel) <> MsgBoxResult.Ok Then Exit Sub
-        ProjectSettings.DBLoadTaskList.Remove(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-        GUIUpdate()
+        Procedures_InformationAboutFile.RimuoviInformationAboutFileDaTreeViewELista(MessagingSystemForWinforms, InformationAboutFile, ProjectSettings.DBLoadTaskList, False, TreeViewDBLoadTasks)
         If ProjectSettings.ScheduleChanged IsNot Nothing Then
             ProjectSettings.ScheduleChanged.Invoke(ProjectSettings, EventArgs.Empty)
         Else

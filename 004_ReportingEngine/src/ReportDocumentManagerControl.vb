@@ -23,36 +23,20 @@ Public Class ReportDocumentManagerControl
     ''' Rebuilds the tree from ReportDocumentList, so icons and names follow the files on disk.
     ''' </summary>
     Public Sub GUIUpdate()
-        With TreeViewReportDocuments
-            .BeginUpdate()
-            ' Each entry forgets its node in this tree before the tree is emptied.
-            For Each TreeNode As TreeNode In .Nodes
-                DirectCast(TreeNode.Tag, InformationAboutFile).RemoveTreeNode(TreeViewReportDocuments)
-            Next
-            .Nodes.Clear()
-            For Each InformationAboutFile As InformationAboutFile In ProjectSettings.ReportDocumentList.Values
-                Dim TreeNode As New TreeNode(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-                .Nodes.Add(TreeNode)
-                InformationAboutFile.SetOnTreeNode(TreeNode, TreeViewReportDocuments)
-            Next
-            .EndUpdate()
-        End With
+        Procedures_InformationAboutFile.CaricaListOfInformationAboutFileSuTreeView(ProjectSettings.ReportDocumentList, TreeViewReportDocuments, False)
     End Sub
 
     ''' <summary>
-    ''' Adds a saved report file to the project (an entry already listed is only selected) and
+    ''' Adds a saved report file to the project (an entry already listed is left as it is) and
     ''' saves the project file.
     ''' </summary>
     Public Sub AddInformationAboutFile_GUIUpdate(ByVal MessagingSystem As MessagingSystem, ByVal InformationAboutFile As InformationAboutFile)
         If InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing Then Exit Sub
-        With ProjectSettings
-            If Not .ReportDocumentList.ContainsKey(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile) Then
-                .ReportDocumentList.Add(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile, InformationAboutFile)
-                .SalvataggioProjectSettings_Silente(MessagingSystem)
-            End If
-        End With
-        GUIUpdate()
-        TreeViewReportDocuments.SelectedNode = ProjectSettings.ReportDocumentList(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile).TreeNodeAssociato(TreeViewReportDocuments)
+        Dim Elencati As Integer = ProjectSettings.ReportDocumentList.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFileInTreeViewELista(InformationAboutFile, TreeViewReportDocuments, ProjectSettings.ReportDocumentList)
+        If ProjectSettings.ReportDocumentList.Count > Elencati Then
+            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystem)
+        End If
     End Sub
 
     ''' <summary>
@@ -106,11 +90,11 @@ Public Class ReportDocumentManagerControl
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonAddExisting_Click_IC, Initialized)
     End Sub
     Private Sub ButtonAddExisting_Click_IC()
-        Dim InformationAboutFile As New InformationAboutFile
-        InformationAboutFile.TypeOfFile = PublicEnumerations.TypeOfFile.ReportDocument
-        Procedures_Application.ApriDialogLoadFileOggetto(MessagingSystemForWinforms, InformationAboutFile, False)
-        If InformationAboutFile.ListaFileLoad.Count = 0 Then Exit Sub
-        AddInformationAboutFile_GUIUpdate(MessagingSystemForWinforms, InformationAboutFile)
+        Dim Elencati As Integer = ProjectSettings.ReportDocumentList.Count
+        Procedures_InformationAboutFile.InserisciInformationAboutFilePerOggettiSelezionatiDaDisco(MessagingSystemForWinforms, PublicEnumerations.TypeOfFile.ReportDocument, TreeViewReportDocuments, ProjectSettings.ReportDocumentList)
+        If ProjectSettings.ReportDocumentList.Count > Elencati Then
+            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
+        End If
     End Sub
 
     Private Sub ButtonRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemove.Click
@@ -124,8 +108,7 @@ Public Class ReportDocumentManagerControl
         Dim InformationAboutFile As InformationAboutFile = InformationAboutFileSelezionata()
         If InformationAboutFile Is Nothing Then Exit Sub
         If MsgBox("Remove " & InformationAboutFile.NameOfAssociatedFile_InformationAboutFile & " from the project?" & vbNewLine & "The file is not deleted.", MsgBoxStyle.OkCancel) <> MsgBoxResult.Ok Then Exit Sub
-        ProjectSettings.ReportDocumentList.Remove(InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-        GUIUpdate()
+        Procedures_InformationAboutFile.RimuoviInformationAboutFileDaTreeViewELista(MessagingSystemForWinforms, InformationAboutFile, ProjectSettings.ReportDocumentList, False, TreeViewReportDocuments)
         If ProjectSettings.ScheduleChanged IsNot Nothing Then
             ProjectSettings.ScheduleChanged.Invoke(ProjectSettings, EventArgs.Empty)
         Else
