@@ -284,27 +284,12 @@ Imports GDIRoutines
   Public Function TreeNodeAssociato(ByVal TreeView As TreeView) As Windows.Forms.TreeNode Implements IObjectWithAssociatedTreeNodes.TreeNodeAssociato
     Return TreeProcedures.TreeNodeAssociato(TreeNodesAssociated, TreeView)
   End Function
-  ''' <summary>
-  ''' An unmatched TipoReportField leaves Icona at the enum's default value.
-  ''' </summary>
   Public Sub SetOnTreeNode(ByVal TreeNode As Windows.Forms.TreeNode, ByVal TreeView As TreeView) Implements IObjectWithAssociatedTreeNodes.SetOnTreeNode
-    Dim Icona As PublicEnumerations.Icone
-    Select Case TipoReportField
-      Case TipoReportField.Dimension
-        Icona = PublicEnumerations.Icone.ReportField_Dimension
-      Case TipoReportField.Measure
-        Icona = PublicEnumerations.Icone.ReportField_Measure
-      Case TipoReportField.Spacing
-        Icona = PublicEnumerations.Icone.ReportField_Spacing
-      Case TipoReportField.FieldStack
-        Icona = PublicEnumerations.Icone.ReportField_StackField
-      Case TipoReportField.GridFunction
-        Icona = PublicEnumerations.Icone.ReportField_GridProperty
-    End Select
-    TreeProcedures.SetOnTreeNode(Me, TreeNode, Icona, TreeView)
+    TreeProcedures.SetOnTreeNode(Me, TreeNode, Icon_ReportField(), TreeView)
   End Sub
   ''' <summary>
-  ''' The icon of the field's kind, the one SetOnTreeNode puts on its nodes.
+  ''' The icon of the field's kind. An unmatched TipoReportField leaves Icona at the enum's default
+  ''' value.
   ''' </summary>
   Public Function Icon_ReportField() As PublicEnumerations.Icone Implements IObjectWithAssociatedTreeNodes.Icon
     Dim Icona As PublicEnumerations.Icone
