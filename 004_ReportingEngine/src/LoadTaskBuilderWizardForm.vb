@@ -1,319 +1,64 @@
 Imports AppBasics
 
 ''' <summary>
-''' Wizard that builds and runs a load task (J52). Its steps are IWizardStepControl user controls
-''' run by DBLoadTask.FunzionalitaWizard, which the form creates on load: the designer (the data
-''' sources to load and their relationships: LoadTaskDesignControl), the join query
+''' Wizard that builds and runs a load task (J52). Its steps: the designer (the data sources to
+''' load and their relationships: LoadTaskDesignControl), the join query
 ''' (QueryManualRefinementsControl) and the load and join options with the run
-''' (LoadAndJoinProcessControl). Each step has a button (it shows the step) and a progress bar
-''' (how far the step is done). Save writes the load task to its .lt file (asking the name the
-''' first time, then listing it in the project).
+''' (LoadAndJoinProcessControl). Save writes the load task to its .lt file.
 ''' </summary>
 Public Class LoadTaskBuilderWizardForm
-    Inherits System.Windows.Forms.Form
+    Inherits DBDataSourceWizardFormBase
 
     Public DBLoadTask As DBLoadTask
-    Public ProjectSettings As ProjectSettings
 
-    Private MessagingSystemForWinforms As MessagingSystemForWinforms
-    Private Initialized As Boolean
-
-    Friend WithEvents PanelSteps As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents PanelContenuto As System.Windows.Forms.Panel
-    Friend WithEvents LoadTaskDesignControl1 As LoadTaskDesignControl
-    Friend WithEvents QueryManualRefinementsControl1 As QueryManualRefinementsControl
-    Friend WithEvents LoadAndJoinProcessControl1 As LoadAndJoinProcessControl
-    Friend WithEvents PanelBottom As System.Windows.Forms.Panel
-    Friend WithEvents ButtonBack As System.Windows.Forms.Button
-    Friend WithEvents ButtonNext As System.Windows.Forms.Button
-    Friend WithEvents ButtonSave As System.Windows.Forms.Button
-    Friend WithEvents ButtonSaveAs As System.Windows.Forms.Button
-    Friend WithEvents ButtonClose As System.Windows.Forms.Button
-    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
-    Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
-    Friend WithEvents ToolStripStatusLabel_Status As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents ToolStripStatusLabel_Error As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents LoadTaskDesignControl1 As New LoadTaskDesignControl
+    Friend WithEvents QueryManualRefinementsControl1 As New QueryManualRefinementsControl
+    Friend WithEvents LoadAndJoinProcessControl1 As New LoadAndJoinProcessControl
 
     Public Sub New()
-        InitializeComponent()
+        CostruisciFinestra(New Control() {LoadTaskDesignControl1, QueryManualRefinementsControl1, LoadAndJoinProcessControl1}, New Button() {}, "LoadTaskBuilderWizardForm", "Load task")
     End Sub
 
-    Private Sub InitializeComponent()
-        Me.PanelSteps = New System.Windows.Forms.FlowLayoutPanel
-        Me.PanelContenuto = New System.Windows.Forms.Panel
-        Me.LoadTaskDesignControl1 = New LoadTaskDesignControl
-        Me.QueryManualRefinementsControl1 = New QueryManualRefinementsControl
-        Me.LoadAndJoinProcessControl1 = New LoadAndJoinProcessControl
-        Me.PanelBottom = New System.Windows.Forms.Panel
-        Me.ButtonBack = New System.Windows.Forms.Button
-        Me.ButtonNext = New System.Windows.Forms.Button
-        Me.ButtonSave = New System.Windows.Forms.Button
-        Me.ButtonSaveAs = New System.Windows.Forms.Button
-        Me.ButtonClose = New System.Windows.Forms.Button
-        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
-        Me.ToolStripProgressBar1 = New System.Windows.Forms.ToolStripProgressBar
-        Me.ToolStripStatusLabel_Status = New System.Windows.Forms.ToolStripStatusLabel
-        Me.ToolStripStatusLabel_Error = New System.Windows.Forms.ToolStripStatusLabel
-        Me.PanelContenuto.SuspendLayout()
-        Me.PanelBottom.SuspendLayout()
-        Me.StatusStrip1.SuspendLayout()
-        Me.SuspendLayout()
+    Protected Overrides ReadOnly Property DataSourceInEdit As DBDataSource
+        Get
+            Return DBLoadTask
+        End Get
+    End Property
 
-        With Me.PanelSteps
-            .Dock = DockStyle.Top
-            .Height = 52
-            .Padding = New Padding(4)
-        End With
-        For Each StepControl As Control In New Control() {Me.LoadTaskDesignControl1, Me.QueryManualRefinementsControl1, Me.LoadAndJoinProcessControl1}
-            StepControl.Dock = DockStyle.Fill
-            StepControl.Visible = False
-            Me.PanelContenuto.Controls.Add(StepControl)
-        Next
-        Me.PanelContenuto.Dock = DockStyle.Fill
+    Protected Overrides ReadOnly Property NomeOggetto As String
+        Get
+            Return "load task"
+        End Get
+    End Property
 
-        With Me.ButtonBack
-            .Location = New Point(8, 7)
-            .Size = New Size(85, 26)
-            .Text = "< Back"
-        End With
-        With Me.ButtonNext
-            .Location = New Point(98, 7)
-            .Size = New Size(85, 26)
-            .Text = "Next >"
-        End With
-        With Me.ButtonSave
-            .Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            .Location = New Point(640, 7)
-            .Size = New Size(85, 26)
-            .Text = "Save"
-        End With
-        With Me.ButtonSaveAs
-            .Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            .Location = New Point(730, 7)
-            .Size = New Size(85, 26)
-            .Text = "Save as..."
-        End With
-        With Me.ButtonClose
-            .Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            .Location = New Point(820, 7)
-            .Size = New Size(85, 26)
-            .Text = "Close"
-        End With
-        With Me.PanelBottom
-            .Size = New Size(915, 40)
-            .Dock = DockStyle.Bottom
-            .Controls.AddRange(New Control() {Me.ButtonBack, Me.ButtonNext, Me.ButtonSave, Me.ButtonSaveAs, Me.ButtonClose})
-        End With
+    Protected Overrides ReadOnly Property TypeOfFileSalvato As PublicEnumerations.TypeOfFile
+        Get
+            Return PublicEnumerations.TypeOfFile.LoadTask
+        End Get
+    End Property
 
-        Me.ToolStripProgressBar1.Size = New Size(100, 16)
-        Me.ToolStripStatusLabel_Status.Spring = True
-        Me.ToolStripStatusLabel_Status.TextAlign = ContentAlignment.MiddleLeft
-        Me.ToolStripStatusLabel_Error.ForeColor = Color.Red
-        Me.StatusStrip1.Items.AddRange(New ToolStripItem() {Me.ToolStripProgressBar1, Me.ToolStripStatusLabel_Status, Me.ToolStripStatusLabel_Error})
-
-        Me.ClientSize = New Size(915, 640)
-        Me.Controls.Add(Me.PanelContenuto)
-        Me.Controls.Add(Me.PanelSteps)
-        Me.Controls.Add(Me.PanelBottom)
-        Me.Controls.Add(Me.StatusStrip1)
-        Me.Name = "LoadTaskBuilderWizardForm"
-        Me.Text = "Load task"
-        Me.PanelContenuto.ResumeLayout(False)
-        Me.PanelBottom.ResumeLayout(False)
-        Me.StatusStrip1.ResumeLayout(False)
-        Me.StatusStrip1.PerformLayout()
-        Me.ResumeLayout(False)
-        Me.PerformLayout()
+    Protected Overrides Sub CreaSteps()
+        LoadTaskDesignControl1.ProjectSettings = ProjectSettings
+        LoadTaskDesignControl1.DBLoadTask = DBLoadTask
+        LoadTaskDesignControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
+        QueryManualRefinementsControl1.ProjectSettings = ProjectSettings
+        QueryManualRefinementsControl1.DBDataSource = DBLoadTask
+        QueryManualRefinementsControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
+        LoadAndJoinProcessControl1.ProjectSettings = ProjectSettings
+        LoadAndJoinProcessControl1.DBLoadTask = DBLoadTask
+        LoadAndJoinProcessControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
+        AggiungiStep("1. Design", LoadTaskDesignControl1)
+        AggiungiStep("2. Join query", QueryManualRefinementsControl1)
+        AggiungiStep("3. Load and join", LoadAndJoinProcessControl1)
     End Sub
 
-    ''' <summary>
-    ''' Builds the steps in DBLoadTask.FunzionalitaWizard; the caller then starts them
-    ''' (FunzionalitaWizard.AvviaWizardSteps). A new load task gets its design data here.
-    ''' </summary>
-    Private Sub LoadTaskBuilderWizardForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        MessagingSystemForWinforms = New MessagingSystemForWinforms(Me, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error, ToolStripProgressBar1, Nothing)
-        Try
-            MessagingSystemForWinforms.StartMessagingLoop()
-            If DBLoadTask.QueryBuildingInfo Is Nothing Then DBLoadTask.Restore(MessagingSystemForWinforms, New RuntimeLinks_DBDataSource(Nothing, Nothing))
-
-            LoadTaskDesignControl1.ProjectSettings = ProjectSettings
-            LoadTaskDesignControl1.DBLoadTask = DBLoadTask
-            LoadTaskDesignControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
-            QueryManualRefinementsControl1.ProjectSettings = ProjectSettings
-            QueryManualRefinementsControl1.DBDataSource = DBLoadTask
-            QueryManualRefinementsControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
-            LoadAndJoinProcessControl1.ProjectSettings = ProjectSettings
-            LoadAndJoinProcessControl1.DBLoadTask = DBLoadTask
-            LoadAndJoinProcessControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
-
-            DBLoadTask.FunzionalitaWizard = New FunzionalitaWizard
-            With DBLoadTask.FunzionalitaWizard
-                .OwnerForm = Me
-                .WizardSteps = New List(Of WizardStep)
-                AggiungiStep("1. Design", LoadTaskDesignControl1)
-                AggiungiStep("2. Join query", QueryManualRefinementsControl1)
-                AggiungiStep("3. Load and join", LoadAndJoinProcessControl1)
-            End With
-            AggiornaTitolo()
-            Initialized = True
-        Catch ex As Exception
-            MessagingSystemForWinforms.StoreMultilineErrorText(ExpandException(ex))
-        Finally
-            MessagingSystemForWinforms.CloseMessagingLoop()
-        End Try
+    Protected Overrides Sub AggiungiAlProject(ByVal InformationAboutFile As InformationAboutFile)
+        If ProjectSettings.Manager_DBLOADTASK IsNot Nothing Then ProjectSettings.Manager_DBLOADTASK.AddInformationAboutFile_GUIUpdate(MessagingSystemForWinforms, InformationAboutFile)
     End Sub
 
-    ''' <summary>
-    ''' A step button with its progress bar under it; the button of the step shown gets a coloured
-    ''' background (WizardStep.ButtonImage).
-    ''' </summary>
-    Private Sub AggiungiStep(ByVal StepName As String, ByVal ControlloInterfaccia As IWizardStepControl)
-        Dim Livello As Integer = DBLoadTask.FunzionalitaWizard.WizardSteps.Count
-        Dim PanelStep As New Panel With {.Size = New Size(150, 42), .Margin = New Padding(2)}
-        Dim Button As New Button With {.Text = StepName, .Location = New Point(0, 0), .Size = New Size(150, 28), .Tag = Livello, .BackgroundImageLayout = ImageLayout.Stretch}
-        Dim ProgressBar As New ProgressBar With {.Location = New Point(0, 31), .Size = New Size(150, 8), .Minimum = 0, .Maximum = 100}
-        PanelStep.Controls.Add(Button)
-        PanelStep.Controls.Add(ProgressBar)
-        PanelSteps.Controls.Add(PanelStep)
-        AddHandler Button.Click, AddressOf ButtonStep_Click
-
-        Dim ButtonImage As New Bitmap(8, 8)
-        Using g As Graphics = Graphics.FromImage(ButtonImage)
-            g.Clear(Color.LightSkyBlue)
-        End Using
-
-        DBLoadTask.FunzionalitaWizard.WizardSteps.Add(New WizardStep With {
-            .LivelloStep = Livello,
-            .StepName = StepName,
-            .Button = Button,
-            .ProgressBar = ProgressBar,
-            .ButtonImage = ButtonImage,
-            .ControlloInterfaccia = ControlloInterfaccia})
-    End Sub
-
-    Private Sub AggiornaTitolo()
-        Dim Nome As String = Nothing
-        If DBLoadTask.InformationAboutFile IsNot Nothing Then Nome = DBLoadTask.InformationAboutFile.NameOfAssociatedFile_InformationAboutFile
-        If Nome Is Nothing Then
-            Me.Text = "Load task (new) to " & DBLoadTask.DBConnection.KeyDBConnection
-        Else
-            Me.Text = "Load task " & IO.Path.GetFileName(Nome)
-        End If
-    End Sub
-
-#Region "Steps"
-    Private Sub VaiAlLivello(ByVal Livello As Integer)
-        With DBLoadTask
-            If Livello < 0 OrElse Livello >= .FunzionalitaWizard.WizardSteps.Count OrElse Livello = .FunzionalitaWizard.LivelloVisibile Then Exit Sub
-            .QueryBuildingInfo.MaxWizardStepIniziato = .FunzionalitaWizard.TentaAttivazioneLivelloVisibile(.QueryBuildingInfo.MaxWizardStepIniziato, Livello, .StatusChanged)
-        End With
-    End Sub
-
-    Private LivelloRichiesto As Integer
-
-    Private Sub ButtonStep_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        LivelloRichiesto = CInt(DirectCast(sender, Button).Tag)
-        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf VaiAlLivelloRichiesto, Initialized)
-    End Sub
-
-    Private Sub ButtonBack_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonBack.Click
-        LivelloRichiesto = DBLoadTask.FunzionalitaWizard.LivelloVisibile - 1
-        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf VaiAlLivelloRichiesto, Initialized)
-    End Sub
-
-    Private Sub ButtonNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonNext.Click
-        LivelloRichiesto = DBLoadTask.FunzionalitaWizard.LivelloVisibile + 1
-        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf VaiAlLivelloRichiesto, Initialized)
-    End Sub
-
-    Public Sub VaiAlLivelloRichiesto()
-        VaiAlLivello(LivelloRichiesto)
-    End Sub
-#End Region
-
-#Region "Save"
-    Private Sub ButtonSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSave.Click
-        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonSave_Click_IC, Initialized)
-    End Sub
-
-    Public Sub ButtonSave_Click_IC()
-        Salva(False)
-    End Sub
-
-    Private Sub ButtonSaveAs_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSaveAs.Click
-        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonSaveAs_Click_IC, Initialized)
-    End Sub
-
-    Public Sub ButtonSaveAs_Click_IC()
-        Salva(True)
-    End Sub
-
-    ''' <summary>
-    ''' The steps first store their state into the load task. A load task saved for the first
-    ''' time (or saved as a new file) is listed in the project.
-    ''' </summary>
-    Private Function Salva(ByVal SaveAs As Boolean) As Boolean
-        With DBLoadTask
-            .FunzionalitaWizard.BackupWizardSteps(Math.Min(.QueryBuildingInfo.MaxWizardStepIniziato, .FunzionalitaWizard.WizardSteps.Count - 1))
-            If .InformationAboutFile Is Nothing Then .InformationAboutFile = New InformationAboutFile
-            Dim NuovoFile As Boolean = SaveAs OrElse .InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing
-            Dim Salvato As Boolean
-            If SaveAs Then
-                Dim InformationAboutFileNuovo As New InformationAboutFile
-                InformationAboutFileNuovo.TypeOfFile = PublicEnumerations.TypeOfFile.LoadTask
-                Salvato = CentralizzatoreIO.SaveMyObject(MessagingSystemForWinforms, PublicEnumerations.SaveType.SaveAs, True, DBLoadTask, InformationAboutFileNuovo, False, .InformationAboutFile)
-                If Salvato Then .InformationAboutFile = InformationAboutFileNuovo
-            ElseIf NuovoFile Then
-                .InformationAboutFile.TypeOfFile = PublicEnumerations.TypeOfFile.LoadTask
-                Salvato = CentralizzatoreIO.SaveMyObject(MessagingSystemForWinforms, PublicEnumerations.SaveType.ToDisk, True, DBLoadTask, .InformationAboutFile, False)
-            Else
-                Salvato = CentralizzatoreIO.SaveMyObject(MessagingSystemForWinforms, PublicEnumerations.SaveType.Itself, False, DBLoadTask, .InformationAboutFile, False)
-            End If
-            If Not Salvato OrElse .InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing Then Return False
-
-            If NuovoFile AndAlso ProjectSettings IsNot Nothing AndAlso ProjectSettings.Manager_DBLOADTASK IsNot Nothing Then
-                ProjectSettings.Manager_DBLOADTASK.AddInformationAboutFile_GUIUpdate(MessagingSystemForWinforms, .InformationAboutFile)
-            End If
-            .StatusChanged = False
-            .FunzionalitaWizard.ImpostaFlagControlliProgressBar(.QueryBuildingInfo.MaxWizardStepIniziato, False)
-            MessagingSystemForWinforms.StatusLineSend("Saved " & .InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-        End With
-        AggiornaTitolo()
-        Return True
+    Protected Overrides Function TitoloFinestra(ByVal Nome As String) As String
+        If Nome Is Nothing Then Return "Load task (new) to " & DBLoadTask.DBConnection.KeyDBConnection
+        Return "Load task " & IO.Path.GetFileName(Nome)
     End Function
-#End Region
-
-    Private Sub ButtonClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonClose.Click
-        Me.Close()
-    End Sub
-
-    ''' <summary>
-    ''' Unsaved changes are offered for saving; Cancel keeps the wizard open.
-    ''' </summary>
-    Private Sub LoadTaskBuilderWizardForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If Not Initialized OrElse Not DBLoadTask.StatusChanged Then Exit Sub
-        Select Case MsgBox("The load task has changed. Save it?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question)
-            Case MsgBoxResult.Yes
-                Dim Salvato As Boolean = False
-                Try
-                    MessagingSystemForWinforms.StartMessagingLoop()
-                    Salvato = Salva(False)
-                Catch ex As Exception
-                    MessagingSystemForWinforms.StoreMultilineErrorText(ExpandException(ex))
-                Finally
-                    MessagingSystemForWinforms.CloseMessagingLoop()
-                End Try
-                If Not Salvato Then e.Cancel = True
-            Case MsgBoxResult.Cancel
-                e.Cancel = True
-        End Select
-    End Sub
-
-    ''' <summary>
-    ''' The steps are disposed with the form, so the load task no longer refers to them.
-    ''' </summary>
-    Private Sub LoadTaskBuilderWizardForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        If DBLoadTask IsNot Nothing Then DBLoadTask.FunzionalitaWizard = Nothing
-    End Sub
 
 End Class
