@@ -6,49 +6,39 @@ Imports AppBasics
 ''' ProjectSettings must be assigned before Initialize_DBLoadTaskManagerControl.
 ''' </summary>
 Public Class DBLoadTaskManagerControl
-    Public ProjectSettings As ProjectSettings
-    Private MessagingSystemForWinforms As MessagingSystemForWinforms
-    Private Initialized As Boolean
 
     Public Sub Initialize_DBLoadTaskManagerControl(ByVal MessagingSystemForWinforms As MessagingSystemForWinforms)
-        Me.MessagingSystemForWinforms = MessagingSystemForWinforms
-        G_ProviderIconeTreeview.AssociaTreeView(TreeViewDBLoadTasks)
-        GUIUpdate()
-        ' Set last: until then the buttons do nothing.
-        Initialized = True
+        Inizializza(MessagingSystemForWinforms)
     End Sub
 
 #Region "List"
-    ''' <summary>
-    ''' Rebuilds the tree from DBLoadTaskList, so icons and names follow the files on disk.
-    ''' </summary>
-    Public Sub GUIUpdate()
-        Procedures_InformationAboutFile.CaricaListOfInformationAboutFileSuTreeView(ProjectSettings.DBLoadTaskList, TreeViewDBLoadTasks, False)
-    End Sub
+    Protected Overrides ReadOnly Property ListaFile As DictionaryX(Of String, InformationAboutFile)
+        Get
+            Return ProjectSettings.DBLoadTaskList
+        End Get
+    End Property
 
-    ''' <summary>
-    ''' Adds a saved load task file to the project (an entry already listed is left as it is) and
-    ''' saves the project file.
-    ''' </summary>
-    Public Sub AddInformationAboutFile_GUIUpdate(ByVal MessagingSystem As MessagingSystem, ByVal InformationAboutFile As InformationAboutFile)
-        If InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing Then Exit Sub
-        Dim Elencati As Integer = ProjectSettings.DBLoadTaskList.Count
-        Procedures_InformationAboutFile.InserisciInformationAboutFileInTreeViewELista(InformationAboutFile, TreeViewDBLoadTasks, ProjectSettings.DBLoadTaskList)
-        If ProjectSettings.DBLoadTaskList.Count > Elencati Then
-            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystem)
-        End If
-    End Sub
+    Protected Overrides ReadOnly Property TreeViewFile As TreeView
+        Get
+            Return TreeViewDBLoadTasks
+        End Get
+    End Property
 
-    ''' <summary>
-    ''' The entry of the selected node, or Nothing with a status message when nothing is selected.
-    ''' </summary>
-    Private Function InformationAboutFileSelezionata() As InformationAboutFile
-        If TreeViewDBLoadTasks.SelectedNode Is Nothing Then
-            MessagingSystemForWinforms.StatusLineSend("Select a load task, first")
-            Return Nothing
-        End If
-        Return DirectCast(TreeViewDBLoadTasks.SelectedNode.Tag, InformationAboutFile)
-    End Function
+    Protected Overrides ReadOnly Property TypeOfFileElencato As PublicEnumerations.TypeOfFile
+        Get
+            Return PublicEnumerations.TypeOfFile.LoadTask
+        End Get
+    End Property
+
+    Protected Overrides ReadOnly Property NomeOggetto As String
+        Get
+            Return "load task"
+        End Get
+    End Property
+
+    Protected Overrides Sub SalvaDopoRimozione()
+        AvvisaSchedulerOSalva()
+    End Sub
 #End Region
 
 #Region "Commands"
@@ -75,33 +65,11 @@ Public Class DBLoadTaskManagerControl
     End Sub
 
     Private Sub ButtonAddExisting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddExisting.Click
-        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonAddExisting_Click_IC, Initialized)
-    End Sub
-    Private Sub ButtonAddExisting_Click_IC()
-        Dim Elencati As Integer = ProjectSettings.DBLoadTaskList.Count
-        Procedures_InformationAboutFile.InserisciInformationAboutFilePerOggettiSelezionatiDaDisco(MessagingSystemForWinforms, PublicEnumerations.TypeOfFile.LoadTask, TreeViewDBLoadTasks, ProjectSettings.DBLoadTaskList)
-        If ProjectSettings.DBLoadTaskList.Count > Elencati Then
-            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
-        End If
+        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf AggiungiFileEsistenti, Initialized)
     End Sub
 
     Private Sub ButtonRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemove.Click
-        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonRemove_Click_IC, Initialized)
-    End Sub
-    ''' <summary>
-    ''' Takes the entry out of the project, with its scheduled events; the file itself stays on
-    ''' disk. The scheduler is told, since the events of the entry go with it.
-    ''' </summary>
-    Private Sub ButtonRemove_Click_IC()
-        Dim InformationAboutFile As InformationAboutFile = InformationAboutFileSelezionata()
-        If InformationAboutFile Is Nothing Then Exit Sub
-        If MsgBox("Remove " & InformationAboutFile.NameOfAssociatedFile_InformationAboutFile & " from the project?" & vbNewLine & "The file is not deleted.", MsgBoxStyle.OkCancel) <> MsgBoxResult.Ok Then Exit Sub
-        Procedures_InformationAboutFile.RimuoviInformationAboutFileDaTreeViewELista(MessagingSystemForWinforms, InformationAboutFile, ProjectSettings.DBLoadTaskList, False, TreeViewDBLoadTasks)
-        If ProjectSettings.ScheduleChanged IsNot Nothing Then
-            ProjectSettings.ScheduleChanged.Invoke(ProjectSettings, EventArgs.Empty)
-        Else
-            ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
-        End If
+        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf RimuoviSelezionato, Initialized)
     End Sub
 
     Private Sub TreeViewDBLoadTasks_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeViewDBLoadTasks.NodeMouseDoubleClick
