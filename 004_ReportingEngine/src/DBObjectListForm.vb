@@ -68,13 +68,13 @@ Public Class DBObjectListForm
             .Size = New Size(14, 14)
             .Location = New Point(225, 4)
             .Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            .Image = FrecciaRoll(True)
+            .Image = MiniatureDBObjectControl.FrecciaRoll(True)
         End With
         With Me.PictureBoxRollDown
             .Size = New Size(14, 14)
             .Location = New Point(225, 4)
             .Anchor = AnchorStyles.Top Or AnchorStyles.Right
-            .Image = FrecciaRoll(False)
+            .Image = MiniatureDBObjectControl.FrecciaRoll(False)
         End With
         With Me.PanelTitolo
             .Size = New Size(245, 22)
@@ -119,19 +119,6 @@ Public Class DBObjectListForm
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub
-
-    Private Shared Function FrecciaRoll(ByVal Su As Boolean) As Bitmap
-        Dim Bitmap As New Bitmap(14, 14)
-        Using g As Graphics = Graphics.FromImage(Bitmap)
-            g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-            If Su Then
-                g.FillPolygon(Brushes.DimGray, New Point() {New Point(2, 10), New Point(12, 10), New Point(7, 4)})
-            Else
-                g.FillPolygon(Brushes.DimGray, New Point() {New Point(2, 4), New Point(12, 4), New Point(7, 10)})
-            End If
-        End Using
-        Return Bitmap
-    End Function
 
     ''' <summary>
     ''' Call after PannelloRelationshipsControl is set and the form is placed on the panel. When no

@@ -100,14 +100,14 @@ Public Class Doughnut3D
 				If EqualizeBlockSectors Then
 					LabelBlocco.TotaleDiGruppo = 0
 					For Each LabelSettore As LabelReplicata In LabelsSettori.Values
-						Dim Cella As Cell = CellaDelSettore(LabelBlocco, LabelSettore)
+						Dim Cella As Cell = CellaDelSettore(MakeBlocksByColumn, LabelBlocco, LabelSettore)
 						If Cella IsNot Nothing Then LabelBlocco.TotaleDiGruppo += CDbl(Cella.Value)
 					Next
 					AppBasics.Procedures_Graphics.ComputeLocal(NumeroSpaziatoriBlocchi, LabelsSettori.Count, TotalSweepAngle, LabelBlocco.TotaleDiGruppo, 2 * Math.PI, SpazioResiduoPerBlocco, SpazioTraSettori, CoefficienteBlocco)
 				End If
 
 				For Each LabelSettore As LabelReplicata In LabelsSettori.Values
-					Dim Cella As Cell = CellaDelSettore(LabelBlocco, LabelSettore)
+					Dim Cella As Cell = CellaDelSettore(MakeBlocksByColumn, LabelBlocco, LabelSettore)
 					If Cella Is Nothing Then Continue For
 					Dim Sweep As Double = CDbl(Cella.Value) * CoefficienteBlocco
 					If Sweep > 0 Then
@@ -136,23 +136,6 @@ Public Class Doughnut3D
 			Next
 		End With
 	End Sub
-
-	''' <summary>
-	''' The cell at the crossing of a block label and a sector label, when it is in the chart and
-	''' holds a number; Nothing otherwise.
-	''' </summary>
-	Private Function CellaDelSettore(ByVal LabelBlocco As LabelReplicata, ByVal LabelSettore As LabelReplicata) As Cell
-		Dim Coordinate As RowColCoordinate
-		If MakeBlocksByColumn Then
-			Coordinate = New RowColCoordinate(LabelSettore.PosizioneAssolutaInGridPerBloccoCorrente, LabelBlocco.PosizioneAssolutaInGridPerBloccoCorrente)
-		Else
-			Coordinate = New RowColCoordinate(LabelBlocco.PosizioneAssolutaInGridPerBloccoCorrente, LabelSettore.PosizioneAssolutaInGridPerBloccoCorrente)
-		End If
-		If Not MultichartLinkedToGrid.InsiemeDiCelleInChartSezionato.ContainsKey(Coordinate) Then Return Nothing
-		Dim Cella As Cell = MultichartLinkedToGrid.InsiemeDiCelleInChartSezionato.ValueFromKey(Coordinate)
-		If Cella.Value Is Nothing OrElse Not IsNumeric(Cella.Value) Then Return Nothing
-		Return Cella
-	End Function
 
 	Public Overrides ReadOnly Property RestoreLinksType() As System.Type
 		Get

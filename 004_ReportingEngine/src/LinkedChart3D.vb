@@ -486,6 +486,23 @@ Imports System.Windows.Forms
 
     End Sub
 
+    ''' <summary>
+    ''' The cell at the crossing of a block label and a sector label (blocks are the columns of the
+    ''' grid when MakeBlocksByColumn), when it is in the chart and holds a number; Nothing otherwise.
+    ''' </summary>
+    Protected Function CellaDelSettore(ByVal MakeBlocksByColumn As Boolean, ByVal LabelBlocco As LabelReplicata, ByVal LabelSettore As LabelReplicata) As Cell
+        Dim Coordinate As RowColCoordinate
+        If MakeBlocksByColumn Then
+            Coordinate = New RowColCoordinate(LabelSettore.PosizioneAssolutaInGridPerBloccoCorrente, LabelBlocco.PosizioneAssolutaInGridPerBloccoCorrente)
+        Else
+            Coordinate = New RowColCoordinate(LabelBlocco.PosizioneAssolutaInGridPerBloccoCorrente, LabelSettore.PosizioneAssolutaInGridPerBloccoCorrente)
+        End If
+        If Not MultichartLinkedToGrid.InsiemeDiCelleInChartSezionato.ContainsKey(Coordinate) Then Return Nothing
+        Dim Cella As Cell = MultichartLinkedToGrid.InsiemeDiCelleInChartSezionato.ValueFromKey(Coordinate)
+        If Cella.Value Is Nothing OrElse Not IsNumeric(Cella.Value) Then Return Nothing
+        Return Cella
+    End Function
+
 End Class
 
 Public Class RuntimeLinks_LinkedChart3D

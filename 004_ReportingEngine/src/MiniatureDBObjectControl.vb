@@ -120,7 +120,7 @@ Public Class MiniatureDBObjectControl
     ''' <summary>
     ''' A small triangle for the roll buttons: pointing up to roll up, down to roll down.
     ''' </summary>
-    Private Shared Function FrecciaRoll(ByVal Su As Boolean) As Bitmap
+    Friend Shared Function FrecciaRoll(ByVal Su As Boolean) As Bitmap
         Dim Bitmap As New Bitmap(14, 14)
         Using g As Graphics = Graphics.FromImage(Bitmap)
             g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
