@@ -485,27 +485,19 @@ Public Class LayoutBlocco
 
     Private Sub AggiungiHeaderColonna(ByRef NewSetOfCells As DictionaryX(Of RowColCoordinate, Cell), ByRef NewBlockIdentifiersRigaPerHeaders As SortedListX(Of BlockIdentifier, BloccoReport), ByVal ReportField As ReportField, ByVal CellRole As CellRole, ByVal RowColCoordinate As RowColCoordinate)
         If NewSetOfCells.ContainsKey(RowColCoordinate) Then Exit Sub
-        Dim NewCell As New Cell
-        With NewCell
-            .ReportGridVisual = BloccoReport.ReportGridVisual
-            .ReportField = ReportField
-            .CellRole = CellRole
-            .CellValueType = CellValueType.ReportFieldHeader
-            .RowColCoordinate = RowColCoordinate
-            .BlockIdentifierRigaHeader = New BlockIdentifier(BloccoReport.ReportGridVisual.ReportGridEngine.DimensionCombinationTotaleDiOggettiColonna)
-            .BlockIdentifierRigaHeader.RecordQualunque = BloccoReport.PoolRecords(0)
-            Dim Indice As Integer = NewBlockIdentifiersRigaPerHeaders.IndexOfKey(.BlockIdentifierRigaHeader)
-            If Indice > -1 Then
-                .BlockIdentifierRigaHeader = NewBlockIdentifiersRigaPerHeaders.Keys(Indice)
-            Else
-                NewBlockIdentifiersRigaPerHeaders.Add(.BlockIdentifierRigaHeader, Nothing)
-            End If
-        End With
+        Dim NewCell As Cell = NuovaCellaHeader(ReportField, CellRole, RowColCoordinate)
+        NewCell.BlockIdentifierRigaHeader = BlockIdentifierHeader(BloccoReport.ReportGridVisual.ReportGridEngine.DimensionCombinationTotaleDiOggettiColonna, NewBlockIdentifiersRigaPerHeaders)
         NewSetOfCells.Add(RowColCoordinate, NewCell)
     End Sub
 
     Private Sub AggiungiHeaderRiga(ByRef NewSetOfCells As DictionaryX(Of RowColCoordinate, Cell), ByRef NewBlockIdentifiersColonnaPerHeaders As SortedListX(Of BlockIdentifier, BloccoReport), ByVal ReportField As ReportField, ByVal CellRole As CellRole, ByVal RowColCoordinate As RowColCoordinate)
         If NewSetOfCells.ContainsKey(RowColCoordinate) Then Exit Sub
+        Dim NewCell As Cell = NuovaCellaHeader(ReportField, CellRole, RowColCoordinate)
+        NewCell.BlockIdentifierColonnaHeader = BlockIdentifierHeader(BloccoReport.ReportGridVisual.ReportGridEngine.DimensionCombinationTotaleDiOggettiRiga, NewBlockIdentifiersColonnaPerHeaders)
+        NewSetOfCells.Add(RowColCoordinate, NewCell)
+    End Sub
+
+    Private Function NuovaCellaHeader(ByVal ReportField As ReportField, ByVal CellRole As CellRole, ByVal RowColCoordinate As RowColCoordinate) As Cell
         Dim NewCell As New Cell
         With NewCell
             .ReportGridVisual = BloccoReport.ReportGridVisual
@@ -513,17 +505,22 @@ Public Class LayoutBlocco
             .CellRole = CellRole
             .CellValueType = CellValueType.ReportFieldHeader
             .RowColCoordinate = RowColCoordinate
-            .BlockIdentifierColonnaHeader = New BlockIdentifier(BloccoReport.ReportGridVisual.ReportGridEngine.DimensionCombinationTotaleDiOggettiRiga)
-            .BlockIdentifierColonnaHeader.RecordQualunque = BloccoReport.PoolRecords(0)
-            Dim Indice As Integer = NewBlockIdentifiersColonnaPerHeaders.IndexOfKey(.BlockIdentifierColonnaHeader)
-            If Indice > -1 Then
-                .BlockIdentifierColonnaHeader = NewBlockIdentifiersColonnaPerHeaders.Keys(Indice)
-            Else
-                NewBlockIdentifiersColonnaPerHeaders.Add(.BlockIdentifierColonnaHeader, Nothing)
-            End If
         End With
-        NewSetOfCells.Add(RowColCoordinate, NewCell)
-    End Sub
+        Return NewCell
+    End Function
+
+    ''' <summary>
+    ''' The header block identifier of DimensionCombination: the one already in the list when there
+    ''' is one, otherwise a new one, added to the list.
+    ''' </summary>
+    Private Function BlockIdentifierHeader(ByVal DimensionCombination As DimensionCombination, ByVal BlockIdentifiersPerHeaders As SortedListX(Of BlockIdentifier, BloccoReport)) As BlockIdentifier
+        Dim Nuovo As New BlockIdentifier(DimensionCombination)
+        Nuovo.RecordQualunque = BloccoReport.PoolRecords(0)
+        Dim Indice As Integer = BlockIdentifiersPerHeaders.IndexOfKey(Nuovo)
+        If Indice > -1 Then Return BlockIdentifiersPerHeaders.Keys(Indice)
+        BlockIdentifiersPerHeaders.Add(Nuovo, Nothing)
+        Return Nuovo
+    End Function
 
 #End Region
 
