@@ -5,6 +5,20 @@ Imports System.IO
 
 Public Module FormProcedures
 
+    ''' <summary>
+    ''' Adds a row to a two-column TableLayoutPanel: a label with Etichetta, then Controllo.
+    ''' </summary>
+    Public Sub AggiungiRiga(ByVal Tabella As TableLayoutPanel, ByVal Etichetta As String, ByVal Controllo As Control)
+        Tabella.Controls.Add(New Label With {.Text = Etichetta, .AutoSize = True, .Anchor = AnchorStyles.Left})
+        Tabella.Controls.Add(Controllo)
+    End Sub
+
+    ''' <summary>
+    ''' Valore brought within the Minimum and Maximum of Controllo.
+    ''' </summary>
+    Public Function Limitato(ByVal Controllo As NumericUpDown, ByVal Valore As Decimal) As Decimal
+        Return Math.Max(Controllo.Minimum, Math.Min(Controllo.Maximum, Valore))
+    End Function
 
     Public Sub DistruggiOggettoSeEsiste(ByRef Form As Form)
 

@@ -37,11 +37,6 @@ Public Class LabelChart_EditForm
         Text = "Chart Label"
     End Sub
 
-    Private Sub AggiungiRiga(ByVal Tabella As TableLayoutPanel, ByVal Etichetta As String, ByVal Controllo As Control)
-        Tabella.Controls.Add(New Label With {.Text = Etichetta, .AutoSize = True, .Anchor = AnchorStyles.Left})
-        Tabella.Controls.Add(Controllo)
-    End Sub
-
     Private Sub LabelChart_EditForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadClassToInterface()
     End Sub

@@ -85,15 +85,6 @@ Public MustInherit Class LinkedChart3DEditorForm
         Return New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .AutoScroll = True, .Padding = New Padding(6)}
     End Function
 
-    Protected Shared Sub AggiungiRiga(ByVal Tabella As TableLayoutPanel, ByVal Etichetta As String, ByVal Controllo As Control)
-        Tabella.Controls.Add(New Label With {.Text = Etichetta, .AutoSize = True, .Anchor = AnchorStyles.Left})
-        Tabella.Controls.Add(Controllo)
-    End Sub
-
-    Protected Shared Function Limitato(ByVal Controllo As NumericUpDown, ByVal Valore As Decimal) As Decimal
-        Return Math.Max(Controllo.Minimum, Math.Min(Controllo.Maximum, Valore))
-    End Function
-
     ''' <summary>
     ''' Sub-panels that write into the chart themselves (coordinate system) are set up here, after
     ''' the interactive interface and before the light panel.

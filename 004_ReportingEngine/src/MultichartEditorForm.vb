@@ -92,11 +92,6 @@ Public Class MultichartEditorForm
         Text = "Linked Chart"
     End Sub
 
-    Private Sub AggiungiRiga(ByVal Tabella As TableLayoutPanel, ByVal Etichetta As String, ByVal Controllo As Control)
-        Tabella.Controls.Add(New Label With {.Text = Etichetta, .AutoSize = True, .Anchor = AnchorStyles.Left})
-        Tabella.Controls.Add(Controllo)
-    End Sub
-
     Private Sub MultichartEditorForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MessagingSystemForWinforms = New MessagingSystemForWinforms(Me, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error, ToolStripProgressBar1, Nothing)
         Try
@@ -110,10 +105,6 @@ Public Class MultichartEditorForm
             MessagingSystemForWinforms.CloseMessagingLoop()
         End Try
     End Sub
-
-    Private Shared Function Limitato(ByVal Controllo As NumericUpDown, ByVal Valore As Decimal) As Decimal
-        Return Math.Max(Controllo.Minimum, Math.Min(Controllo.Maximum, Valore))
-    End Function
 
     Private Sub LoadClassToInterface()
         InteractiveControls_SR = True

@@ -75,11 +75,6 @@ Public Class Pie2DEditorForm
         Text = "2D Pie"
     End Sub
 
-    Private Sub AggiungiRiga(ByVal Tabella As TableLayoutPanel, ByVal Etichetta As String, ByVal Controllo As Control)
-        Tabella.Controls.Add(New Label With {.Text = Etichetta, .AutoSize = True, .Anchor = AnchorStyles.Left})
-        Tabella.Controls.Add(Controllo)
-    End Sub
-
     Private Sub Pie2DEditorForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MessagingSystemForWinforms = New MessagingSystemForWinforms(Me, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error, ToolStripProgressBar1, Nothing)
         Try
@@ -109,10 +104,6 @@ Public Class Pie2DEditorForm
     Public Sub ReLoadClassToInterface()
         If InteractiveInterfaceInfo IsNot Nothing Then InteractiveInterfaceInfo.ReLoadClassToInterfaceBecauseChange_SkipClone()
     End Sub
-
-    Private Shared Function Limitato(ByVal Controllo As NumericUpDown, ByVal Valore As Decimal) As Decimal
-        Return Math.Max(Controllo.Minimum, Math.Min(Controllo.Maximum, Valore))
-    End Function
 
     Private Sub LoadClassToInterface()
         With FontChooserLabelsAndValues

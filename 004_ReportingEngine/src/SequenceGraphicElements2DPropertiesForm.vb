@@ -111,11 +111,6 @@ Public Class SequenceGraphicElements2DPropertiesForm
         Text = "2D Chart"
     End Sub
 
-    Private Sub AggiungiRiga(ByVal Tabella As TableLayoutPanel, ByVal Etichetta As String, ByVal Controllo As Control)
-        Tabella.Controls.Add(New Label With {.Text = Etichetta, .AutoSize = True, .Anchor = AnchorStyles.Left})
-        Tabella.Controls.Add(Controllo)
-    End Sub
-
     Private Sub SequenceGraphicElements2DPropertiesForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MessagingSystemForWinforms = New MessagingSystemForWinforms(Me, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error, ToolStripProgressBar1, Nothing)
         Try
@@ -145,10 +140,6 @@ Public Class SequenceGraphicElements2DPropertiesForm
     Public Sub ReLoadClassToInterface()
         If InteractiveInterfaceInfo IsNot Nothing Then InteractiveInterfaceInfo.ReLoadClassToInterfaceBecauseChange_SkipClone()
     End Sub
-
-    Private Shared Function Limitato(ByVal Controllo As NumericUpDown, ByVal Valore As Decimal) As Decimal
-        Return Math.Max(Controllo.Minimum, Math.Min(Controllo.Maximum, Valore))
-    End Function
 
     Private Sub LoadClassToInterface()
         With FontChooserLabels
