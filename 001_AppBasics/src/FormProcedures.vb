@@ -14,6 +14,23 @@ Public Module FormProcedures
     End Sub
 
     ''' <summary>
+    ''' A label with Testo at X, Y of Contenitore.
+    ''' </summary>
+    Public Sub AggiungiEtichetta(ByVal Contenitore As Control, ByVal Testo As String, ByVal X As Integer, ByVal Y As Integer)
+        Contenitore.Controls.Add(New Label With {.Text = Testo, .AutoSize = True, .Location = New Point(X, Y)})
+    End Sub
+
+    ''' <summary>
+    ''' A colour editor for the ColorSelectedForEdit colour at X, Y of Contenitore, with Testo beside it.
+    ''' </summary>
+    Public Sub AggiungiColore(ByVal Contenitore As Control, ByVal Testo As String, ByVal Controllo As DrawStyleColorEditorControl, ByVal ColorSelectedForEdit As PublicEnumerations.ColorSelectedForEdit, ByVal X As Integer, ByVal Y As Integer)
+        Controllo.ColorSelectedForEdit = ColorSelectedForEdit
+        Controllo.Location = New Point(X, Y)
+        Contenitore.Controls.Add(Controllo)
+        AggiungiEtichetta(Contenitore, Testo, X + 36, Y + 8)
+    End Sub
+
+    ''' <summary>
     ''' Valore brought within the Minimum and Maximum of Controllo.
     ''' </summary>
     Public Function Limitato(ByVal Controllo As NumericUpDown, ByVal Valore As Decimal) As Decimal

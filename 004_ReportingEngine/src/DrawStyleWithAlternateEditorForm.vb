@@ -103,14 +103,6 @@ Public Class DrawStyleWithAlternateEditorForm
         CancelButton = ButtonCancel
     End Sub
 
-    Private Shared Sub AggiungiEtichetta(ByVal Contenitore As Control, ByVal Testo As String, ByVal X As Integer, ByVal Y As Integer)
-        Dim Label As New Label
-        Label.Text = Testo
-        Label.AutoSize = True
-        Label.Location = New Point(X, Y)
-        Contenitore.Controls.Add(Label)
-    End Sub
-
     Private Shared Sub AggiungiColore(ByVal Contenitore As Control, ByVal Testo As String, ByVal Controllo As DrawStyleColorEditorControl, ByVal ColorSelectedForEdit As PublicEnumerations.ColorSelectedForEdit, ByVal X As Integer, ByVal Y As Integer)
         Controllo.ColorSelectedForEdit = ColorSelectedForEdit
         Controllo.Location = New Point(X, Y)

@@ -131,14 +131,6 @@ Public Class EffectEditorForm
         CancelButton = ButtonClose
     End Sub
 
-    Private Shared Sub AggiungiEtichetta(ByVal Contenitore As Control, ByVal Testo As String, ByVal X As Integer, ByVal Y As Integer)
-        Dim Label As New Label
-        Label.Text = Testo
-        Label.AutoSize = True
-        Label.Location = New Point(X, Y)
-        Contenitore.Controls.Add(Label)
-    End Sub
-
     Private Sub EffectEditorForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         MessagingSystemForWinforms = New MessagingSystemForWinforms(Me, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error, ToolStripProgressBar1, Nothing)
         Try

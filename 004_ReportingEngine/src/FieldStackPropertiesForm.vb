@@ -37,9 +37,9 @@ Public Class FieldStackPropertiesForm
         StartPosition = FormStartPosition.CenterParent
         ShowInTaskbar = False
 
-        AggiungiEtichetta("Header", 12, 15)
+        AggiungiEtichetta(Me, "Header", 12, 15)
         TextBoxHeaderName.SetBounds(110, 12, 255, 20)
-        AggiungiEtichetta("Decimal places", 12, 45)
+        AggiungiEtichetta(Me, "Decimal places", 12, 45)
         NumericUpDownDecimalPlaces.SetBounds(110, 42, 50, 20)
         NumericUpDownDecimalPlaces.Maximum = 15
         CheckBoxUseDigitSeparator.Text = "Thousands separator"
@@ -56,14 +56,6 @@ Public Class FieldStackPropertiesForm
         StatusStrip1.Items.AddRange(New ToolStripItem() {ToolStripProgressBar1, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error})
         Controls.AddRange(New Control() {TextBoxHeaderName, NumericUpDownDecimalPlaces, CheckBoxUseDigitSeparator, CheckBoxShowLabelsOfTotals, CheckBoxInvisibleOnReportGrid, ButtonOK, ButtonCancel, StatusStrip1})
         CancelButton = ButtonCancel
-    End Sub
-
-    Private Sub AggiungiEtichetta(ByVal Testo As String, ByVal X As Integer, ByVal Y As Integer)
-        Dim Label As New Label
-        Label.Text = Testo
-        Label.AutoSize = True
-        Label.Location = New Point(X, Y)
-        Controls.Add(Label)
     End Sub
 
     Private Sub FieldStackPropertiesForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load

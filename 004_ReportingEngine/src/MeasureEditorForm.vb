@@ -82,14 +82,6 @@ Public Class MeasureEditorForm
         CancelButton = ButtonCancel
     End Sub
 
-    Private Shared Sub AggiungiEtichetta(ByVal Contenitore As Control, ByVal Testo As String, ByVal X As Integer, ByVal Y As Integer)
-        Dim Label As New Label
-        Label.Text = Testo
-        Label.AutoSize = True
-        Label.Location = New Point(X, Y)
-        Contenitore.Controls.Add(Label)
-    End Sub
-
     Private Sub MeasureEditorForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         MessagingSystemForWinforms = New MessagingSystemForWinforms(Me, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error, ToolStripProgressBar1, Nothing)
         Try

@@ -47,7 +47,7 @@ Public Class MeterEditorForm
         StartPosition = FormStartPosition.CenterParent
         ShowInTaskbar = False
 
-        AggiungiEtichetta("Layout", 12, 15)
+        AggiungiEtichetta(Me, "Layout", 12, 15)
         ComboBoxMeterLayout.SetBounds(150, 12, 265, 21)
         ComboBoxMeterLayout.DropDownStyle = ComboBoxStyle.DropDownList
         For Each Valore As PublicEnumerations.MeterLayout In [Enum].GetValues(GetType(PublicEnumerations.MeterLayout))
@@ -76,9 +76,9 @@ Public Class MeterEditorForm
         AggiungiEtichetta(GroupBoxSymbol, "Height", 195, 49)
         Controls.Add(GroupBoxSymbol)
 
-        AggiungiEtichetta("Value at the first symbol", 12, 177)
+        AggiungiEtichetta(Me, "Value at the first symbol", 12, 177)
         NumericUpDownValoreMin.SetBounds(150, 174, 120, 20)
-        AggiungiEtichetta("Value at the last symbol", 12, 203)
+        AggiungiEtichetta(Me, "Value at the last symbol", 12, 203)
         NumericUpDownValoreMax.SetBounds(150, 200, 120, 20)
         For Each Numeric As NumericUpDown In New NumericUpDown() {NumericUpDownValoreMin, NumericUpDownValoreMax}
             Numeric.Minimum = Decimal.MinValue
@@ -89,15 +89,15 @@ Public Class MeterEditorForm
         ButtonComputeBounds.SetBounds(280, 186, 135, 23)
         CheckBoxRecomputeBounds.Text = "Recompute the range at each regeneration"
         CheckBoxRecomputeBounds.SetBounds(12, 228, 400, 20)
-        AggiungiEtichetta("Symbols at the first value", 12, 259)
+        AggiungiEtichetta(Me, "Symbols at the first value", 12, 259)
         NumericUpDownMinNumSymbols.SetBounds(150, 256, 60, 20)
-        AggiungiEtichetta("Symbols at the last value", 12, 285)
+        AggiungiEtichetta(Me, "Symbols at the last value", 12, 285)
         NumericUpDownMaxNumSymbols.SetBounds(150, 282, 60, 20)
         For Each Numeric As NumericUpDown In New NumericUpDown() {NumericUpDownMinNumSymbols, NumericUpDownMaxNumSymbols}
             Numeric.Minimum = 0
             Numeric.Maximum = 100
         Next
-        AggiungiEtichetta("Partial symbols", 12, 311)
+        AggiungiEtichetta(Me, "Partial symbols", 12, 311)
         ComboBoxTipoTroncamentoMeter.SetBounds(150, 308, 150, 21)
         ComboBoxTipoTroncamentoMeter.DropDownStyle = ComboBoxStyle.DropDownList
         For Each Valore As PublicEnumerations.TipoTroncamentoMeter In [Enum].GetValues(GetType(PublicEnumerations.TipoTroncamentoMeter))
@@ -115,18 +115,6 @@ Public Class MeterEditorForm
         Controls.AddRange(New Control() {ButtonOK, ButtonCancel, StatusStrip1})
         AcceptButton = ButtonOK
         CancelButton = ButtonCancel
-    End Sub
-
-    Private Sub AggiungiEtichetta(ByVal Testo As String, ByVal X As Integer, ByVal Y As Integer)
-        AggiungiEtichetta(Me, Testo, X, Y)
-    End Sub
-
-    Private Shared Sub AggiungiEtichetta(ByVal Contenitore As Control, ByVal Testo As String, ByVal X As Integer, ByVal Y As Integer)
-        Dim Label As New Label
-        Label.Text = Testo
-        Label.AutoSize = True
-        Label.Location = New Point(X, Y)
-        Contenitore.Controls.Add(Label)
     End Sub
 
     ''' <summary>

@@ -88,21 +88,6 @@ Public Class ReportTextBoxEditorForm
         CancelButton = ButtonCancel
     End Sub
 
-    Private Shared Sub AggiungiEtichetta(ByVal Contenitore As Control, ByVal Testo As String, ByVal X As Integer, ByVal Y As Integer)
-        Dim Label As New Label
-        Label.Text = Testo
-        Label.AutoSize = True
-        Label.Location = New Point(X, Y)
-        Contenitore.Controls.Add(Label)
-    End Sub
-
-    Private Shared Sub AggiungiColore(ByVal Contenitore As Control, ByVal Testo As String, ByVal Controllo As DrawStyleColorEditorControl, ByVal ColorSelectedForEdit As PublicEnumerations.ColorSelectedForEdit, ByVal X As Integer, ByVal Y As Integer)
-        Controllo.ColorSelectedForEdit = ColorSelectedForEdit
-        Controllo.Location = New Point(X, Y)
-        Contenitore.Controls.Add(Controllo)
-        AggiungiEtichetta(Contenitore, Testo, X + 36, Y + 8)
-    End Sub
-
     Private Sub ReportTextBoxEditorForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         MessagingSystemForWinforms = New MessagingSystemForWinforms(Me, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error, ToolStripProgressBar1, Nothing)
         Try

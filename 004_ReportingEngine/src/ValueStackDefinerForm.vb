@@ -36,11 +36,11 @@ Public Class ValueStackDefinerForm
         StartPosition = FormStartPosition.CenterParent
         ShowInTaskbar = False
 
-        AggiungiEtichetta("Name", 12, 15)
+        AggiungiEtichetta(Me, "Name", 12, 15)
         TextBoxUserName.SetBounds(100, 12, 285, 20)
-        AggiungiEtichetta("Header", 12, 41)
+        AggiungiEtichetta(Me, "Header", 12, 41)
         TextBoxHeaderName.SetBounds(100, 38, 285, 20)
-        AggiungiEtichetta("Measures in the stack", 12, 68)
+        AggiungiEtichetta(Me, "Measures in the stack", 12, 68)
         With CheckedListBoxMeasures
             .SetBounds(12, 86, 373, 240)
             .Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Bottom
@@ -56,14 +56,6 @@ Public Class ValueStackDefinerForm
         StatusStrip1.Items.AddRange(New ToolStripItem() {ToolStripProgressBar1, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error})
         Controls.AddRange(New Control() {TextBoxUserName, TextBoxHeaderName, CheckedListBoxMeasures, ButtonOK, ButtonCancel, StatusStrip1})
         CancelButton = ButtonCancel
-    End Sub
-
-    Private Sub AggiungiEtichetta(ByVal Testo As String, ByVal X As Integer, ByVal Y As Integer)
-        Dim Label As New Label
-        Label.Text = Testo
-        Label.AutoSize = True
-        Label.Location = New Point(X, Y)
-        Controls.Add(Label)
     End Sub
 
     Private Sub ValueStackDefinerForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
