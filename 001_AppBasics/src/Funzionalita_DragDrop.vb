@@ -10,7 +10,7 @@ Public Class GestioneSelezione_InizioDrag
 
     ''' <summary>
     ''' On a mouse-down in InfoDragDrop.TreeViewMouseDown: selects the node under the pointer,
-    ''' anchors it for Shift selection when no key is held, and arms the drag box that
+    ''' anchors it for Shift selection and marks it when no key is held, and arms the drag box that
     ''' Treeview_GestioneMouseMove watches (not for child nodes when DisabilitaDragDiChild).
     ''' </summary>
     Public Sub Selezione_InizioDrag()
@@ -20,7 +20,15 @@ Public Class GestioneSelezione_InizioDrag
         Dim Nodo As TreeNode = TreeView.GetNodeAt(eMouseDown.X, eMouseDown.Y)
         If Nodo Is Nothing Then Exit Sub
         TreeView.SelectedNode = Nodo
-        If Control.ModifierKeys = Keys.None Then InfoDragDrop.SelezioneIniziale = Nodo
+        If Control.ModifierKeys = Keys.None Then
+            InfoDragDrop.SelezioneIniziale = Nodo
+            ' The drop handlers take the marked nodes: a press outside the marked ones marks the
+            ' pressed node alone, a press on one of them keeps the whole selection for the drag.
+            If Not InfoDragDrop.NodiEvidenziati.Contains(Nodo) Then
+                InfoDragDrop.DeEvidenziaTutto()
+                InfoDragDrop.EvidenziaNodo(Nodo)
+            End If
+        End If
         InfoDragDrop.Effetti = Effetti
         If Not InizioDragDropAbilitato OrElse eMouseDown.Button <> MouseButtons.Left Then Exit Sub
         If DisabilitaDragDiChild AndAlso Nodo.Parent IsNot Nothing Then Exit Sub
