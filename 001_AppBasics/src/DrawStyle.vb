@@ -69,7 +69,11 @@ Imports System.Text
     Public UserName_DrawStyle As String
     Public CellBorderSize As Integer
     Public Font As Font
-    Public ShowBackColor As Boolean
+    ''' <summary>
+    ''' A new style paints its background unless it is told not to, as the grid's automatic styles
+    ''' (white headers on colour, labels and spacers set to False) expect.
+    ''' </summary>
+    Public ShowBackColor As Boolean = True
     Public TypeOfCellBorder As PublicEnumerations.TypeOfCellBorder
     Public CellPaddingTop As Integer
     Public CellPaddingBottom As Integer

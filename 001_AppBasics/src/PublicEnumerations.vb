@@ -670,14 +670,14 @@ Public Module PublicEnumerations
     VariabiliStringa
     VariabiliNumeriche
     VariabiliData
-    AggregationOverGridCells
-    All
-    BidimensionalGridAndCard
-    Grid
     NonNumericTutti
     NumericNessuno
     NumericTutti
     Tutti = QualunqueDBField
+    AggregationOverGridCells = QualunqueDBField
+    All = QualunqueDBField
+    BidimensionalGridAndCard = QualunqueDBField
+    Grid = QualunqueDBField
   End Enum
 
   ''' <summary>
@@ -1263,18 +1263,8 @@ Public Module PublicEnumerations
     CellaFusioneFormulaInConstruction
     CellaFusioneHeaderSectionInConstruction
     CellDensity
-    Errore
-    ErrorInFunction
-    EvaluationError
-    FormatError
     HeaderFusion
     HeaderSection
-    InfinitoNonDefinito
-    NoData
-    NotANumber
-    NoValue
-    Total
-    Value
     DatoDiDimensione = ValueDimension
     DatoDiMeasure = ValueMeasure
     DatoDiGridFunction = ValueFunctionForGrid
@@ -1294,6 +1284,16 @@ Public Module PublicEnumerations
     TotalName = TotalReportLabel_Measure
     TotalNameGridFunction = TotalReportLabel_GridFunction
     Empty = BlankWithNoText
+    Errore = CellValueTypeInfinityOrNaN
+    FormatError = CellValueTypeInfinityOrNaN
+    ErrorInFunction = CellValueTypeInfinityOrNaN
+    EvaluationError = CellValueTypeInfinityOrNaN
+    InfinitoNonDefinito = CellValueTypeInfinityOrNaN
+    NotANumber = CellValueTypeInfinityOrNaN
+    NoData = NoRecord
+    NoValue = NothingValue
+    Value = ValueFunctionForGrid
+    Total = TotalFunctionForGrid
   End Enum
 
   Public Enum PositionRole

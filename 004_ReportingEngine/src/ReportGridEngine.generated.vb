@@ -1283,13 +1283,13 @@ Public Class ReportGridEngine
         Valore = Record(CType(.ReportField, ReportFieldDimension).FieldOrdinal)
       End If
       ' A missing field or a Nothing slot gives NoValue, and DBNull gives NullValue. Any other
-      ' value gives Value. A rolled-up parent value turns both NullValue and Value into RolledUp,
-      ' and then Value stays unset.
+      ' value is a section value. A rolled-up parent value turns both NullValue and the section
+      ' value into RolledUp, and then Value stays unset.
       If Valore IsNot Nothing Then
         If Valore IsNot DBNull.Value Then
           If Not .OneOfTheParentValuesIsRolledUp(MessagingSystem) Then
             .Value = Valore
-            .CellValueType = CellValueType.Value
+            .CellValueType = CellValueType.HeaderValueOfSection
           Else
             .CellValueType = CellValueType.RolledUp
           End If
