@@ -309,6 +309,7 @@ Public Class EmbeddedDataSourceManager
     End Sub
 
     Private Sub ButtonDone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDone.Click
+        Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 

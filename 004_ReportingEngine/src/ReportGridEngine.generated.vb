@@ -1338,44 +1338,7 @@ Public Class ReportGridEngine
             Case TipoSintetico.Binario
             Case TipoSintetico.Altro
             Case TipoSintetico.Numero, TipoSintetico.Booleano
-              Dim NewMeasure As New ReportFieldMeasure(Me.ReportGridVisual)
-              With NewMeasure
-                ' Keys take the FM, FD or FS prefix and are generated against the current keys.
-                ' User names start from the column name and are generated against the current user
-                ' names.
-                .KeyName = Procedures_Application.GeneraNuovoNome("FM", OggettiFieldReport.DictionaryOfKeys(), True)
-                .UserName = Procedures_Application.GeneraNuovoNome(DBF.NameInObjectFieldList_DBField, ListaCorrenteUserNamesOggetti().DictionaryOfKeys(), False)
-                .HeaderName = .UserName
-                .UseDigitSeparator = True
-                .DBFieldKeyName = DBF.NameInObjectFieldList_DBField
-                If DBF.TipoSintetico = TipoSintetico.Numero Then
-                  .FunctionForAggregationKeyName = "Sum"
-                Else
-                  .FunctionForAggregationKeyName = "Count All"
-                End If
-                DictionaryXSequential(Of String, TotalForMeasure).NewIfNothingOrElseClear(.TotalForMeasures, StringComparer.InvariantCultureIgnoreCase)
-                Dim UserNamesTotali As New Dictionary(Of String, Boolean)(StringComparer.InvariantCultureIgnoreCase)
-                For Each TFM As TotalForMeasure In .TotalForMeasures.ListaKey_Oggetti.Values
-                  UserNamesTotali.Add(TFM.UserName_TotalForMeasure, False)
-                Next
-                With .TotalForMeasures
-                  Dim NewTotal As New TotalForMeasure(NewMeasure)
-                  With NewTotal
-                    ' The total uses the same function as the measure.
-                    If DBF.TipoSintetico = TipoSintetico.Numero Then
-                      .FunctionForAggregationKeyName = "Sum"
-                    Else
-                      .FunctionForAggregationKeyName = "Count All"
-                    End If
-                    .KeyName_TotalForMeasure = Procedures_Application.GeneraNuovoNome("Tot_" & .ReportFieldMeasure.UserName, NewMeasure.TotalForMeasures.DictionaryOfKeys(), True)
-                    .UserName_TotalForMeasure = Procedures_Application.GeneraNuovoNome("Total", UserNamesTotali, True)
-                    .TotalReportLabel_Measure = .FunctionForAggregationKeyName
-                  End With
-                  .AddSeq(NewTotal.KeyName_TotalForMeasure, NewTotal)
-                End With
-                .SetupNumericalFormatString()
-                SequentialSubsetOfDictionaryX(Of String, AlarmInReportGrid).NewIfNothingOrElseClear(.GerarchiaSegnalatori, Me.ReportGridVisual.ReportGridPreferences.AlarmCollection)
-              End With
+              Dim NewMeasure As ReportFieldMeasure = CreaNuovaMisura(DBF)
               ' Only measures actually added here count towards the default stack.
               If Not OggettiFieldReport.ContainsKey(NewMeasure.KeyName) Then
                 OggettiFieldReport.Add(NewMeasure.KeyName, NewMeasure)
@@ -1385,16 +1348,7 @@ Public Class ReportGridEngine
                 OggettiFieldReportMeasuresInusate.AddSeq(NewMeasure.KeyName)
               End If
             Case TipoSintetico.Stringa, TipoSintetico.Data
-              Dim NewDimension As New ReportFieldDimension(Me.ReportGridVisual)
-              With NewDimension
-                .KeyName = Procedures_Application.GeneraNuovoNome("FD", OggettiFieldReport.DictionaryOfKeys(), True)
-                .UserName = Procedures_Application.GeneraNuovoNome(DBF.NameInObjectFieldList_DBField, ListaCorrenteUserNamesOggetti().DictionaryOfKeys(), False)
-                .HeaderName = .UserName
-                .TipoDiOrdinamento = TipoDiOrdinamento.Crescente
-                .DBFieldKeyName = DBF.NameInObjectFieldList_DBField
-                .SetupNumericalFormatString()
-                SequentialSubsetOfDictionaryX(Of String, AlarmInReportGrid).NewIfNothingOrElseClear(.GerarchiaSegnalatori, Me.ReportGridVisual.ReportGridPreferences.AlarmCollection)
-              End With
+              Dim NewDimension As ReportFieldDimension = CreaNuovaDimensione(DBF)
               If Not OggettiFieldReport.ContainsKey(NewDimension.KeyName) Then
                 OggettiFieldReport.Add(NewDimension.KeyName, NewDimension)
               End If
@@ -1433,6 +1387,69 @@ Public Class ReportGridEngine
       End If
     End If
   End Sub
+
+  ''' <summary>
+  ''' A new measure on a result column: Sum for numbers, Count All for booleans, with one total of
+  ''' the same function. It is not yet added to the fields.
+  ''' </summary>
+  Public Function CreaNuovaMisura(DBF As DBField) As ReportFieldMeasure
+    Dim NewMeasure As New ReportFieldMeasure(Me.ReportGridVisual)
+    With NewMeasure
+      ' Keys take the FM, FD or FS prefix and are generated against the current keys.
+      ' User names start from the column name and are generated against the current user
+      ' names.
+      .KeyName = Procedures_Application.GeneraNuovoNome("FM", OggettiFieldReport.DictionaryOfKeys(), True)
+      .UserName = Procedures_Application.GeneraNuovoNome(DBF.NameInObjectFieldList_DBField, ListaCorrenteUserNamesOggetti().DictionaryOfKeys(), False)
+      .HeaderName = .UserName
+      .UseDigitSeparator = True
+      .DBFieldKeyName = DBF.NameInObjectFieldList_DBField
+      If DBF.TipoSintetico = TipoSintetico.Numero Then
+        .FunctionForAggregationKeyName = "Sum"
+      Else
+        .FunctionForAggregationKeyName = "Count All"
+      End If
+      DictionaryXSequential(Of String, TotalForMeasure).NewIfNothingOrElseClear(.TotalForMeasures, StringComparer.InvariantCultureIgnoreCase)
+      Dim UserNamesTotali As New Dictionary(Of String, Boolean)(StringComparer.InvariantCultureIgnoreCase)
+      For Each TFM As TotalForMeasure In .TotalForMeasures.ListaKey_Oggetti.Values
+        UserNamesTotali.Add(TFM.UserName_TotalForMeasure, False)
+      Next
+      With .TotalForMeasures
+        Dim NewTotal As New TotalForMeasure(NewMeasure)
+        With NewTotal
+          ' The total uses the same function as the measure.
+          If DBF.TipoSintetico = TipoSintetico.Numero Then
+            .FunctionForAggregationKeyName = "Sum"
+          Else
+            .FunctionForAggregationKeyName = "Count All"
+          End If
+          .KeyName_TotalForMeasure = Procedures_Application.GeneraNuovoNome("Tot_" & .ReportFieldMeasure.UserName, NewMeasure.TotalForMeasures.DictionaryOfKeys(), True)
+          .UserName_TotalForMeasure = Procedures_Application.GeneraNuovoNome("Total", UserNamesTotali, True)
+          .TotalReportLabel_Measure = .FunctionForAggregationKeyName
+        End With
+        .AddSeq(NewTotal.KeyName_TotalForMeasure, NewTotal)
+      End With
+      .SetupNumericalFormatString()
+      SequentialSubsetOfDictionaryX(Of String, AlarmInReportGrid).NewIfNothingOrElseClear(.GerarchiaSegnalatori, Me.ReportGridVisual.ReportGridPreferences.AlarmCollection)
+    End With
+    Return NewMeasure
+  End Function
+
+  ''' <summary>
+  ''' A new ascending dimension on a result column. It is not yet added to the fields.
+  ''' </summary>
+  Public Function CreaNuovaDimensione(DBF As DBField) As ReportFieldDimension
+    Dim NewDimension As New ReportFieldDimension(Me.ReportGridVisual)
+    With NewDimension
+      .KeyName = Procedures_Application.GeneraNuovoNome("FD", OggettiFieldReport.DictionaryOfKeys(), True)
+      .UserName = Procedures_Application.GeneraNuovoNome(DBF.NameInObjectFieldList_DBField, ListaCorrenteUserNamesOggetti().DictionaryOfKeys(), False)
+      .HeaderName = .UserName
+      .TipoDiOrdinamento = TipoDiOrdinamento.Crescente
+      .DBFieldKeyName = DBF.NameInObjectFieldList_DBField
+      .SetupNumericalFormatString()
+      SequentialSubsetOfDictionaryX(Of String, AlarmInReportGrid).NewIfNothingOrElseClear(.GerarchiaSegnalatori, Me.ReportGridVisual.ReportGridPreferences.AlarmCollection)
+    End With
+    Return NewDimension
+  End Function
 
   ''' <summary>
   ''' The ordinal is looked up by column name on every call.

@@ -57,13 +57,16 @@ Public Class SliceAndDiceForm
     End Sub
 
     ''' <summary>
-    ''' Only a window that loaded the grid's placement stores it back.
+    ''' Only a window that loaded the grid's placement stores it back; the grid is then generated
+    ''' again and the page redrawn, unless the report designer that owns the window is closing or
+    ''' nothing is placed.
     ''' </summary>
     Private Sub SliceAndDiceForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         If Not Initialized Then Exit Sub
         Try
             MessagingSystemForWinforms.StartMessagingLoop()
             ReportGridVisual.ReportGridEngine.AcquisisciSerializzabiliDaInterfaccia(MessagingSystemForWinforms, ReportGridDesignerControl1)
+            If e.CloseReason <> CloseReason.FormOwnerClosing AndAlso ReportGridVisual.ReportGridEngine.OggettiFieldReportUsati.Count > 0 Then ReportGridDesignerControl1.Rigenera()
             ReportGridVisual.StatusChanged = True
         Catch ex As Exception
             MessagingSystemForWinforms.StoreMultilineErrorText(ExpandException(ex))

@@ -1,0 +1,103 @@
+Imports System.Windows.Forms
+Imports ReportingEngine
+Imports AppBasics.PublicEnumerations
+
+''' <summary>
+''' The grid designer (Slice and Dice, issue 8), driven through its own buttons as the program
+''' opens it on a new grid, on two related tables that the test makes in a schema of its own on
+''' the database TORVIREL_PG names, and drops at the end.
+''' </summary>
+Public Class GridDesignerTests
+    Implements IDisposable
+
+    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
+
+    Private ReadOnly Ms As New MessagingSystem
+    Private ReadOnly Schema As String = "tvgrid_" & Guid.NewGuid.ToString("N").Substring(0, 12)
+    Private ReadOnly Connessione As DBConnection
+
+    Public Sub New()
+        Procedures_Application.CaricamentoVariabiliGlobali()
+        Connessione = New DBConnection
+        Connessione.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET
+        Connessione.StringaConnessione = StringaConnessione
+        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
+        Esegui("CREATE SCHEMA " & Schema)
+        Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, city varchar(40))")
+        Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), product varchar(40), amount numeric(10,2))")
+        For Each Cliente As Object() In {New Object() {1, "Milano"}, New Object() {2, "Roma"}, New Object() {3, "Milano"}}
+            Esegui("INSERT INTO " & Schema & ".customers VALUES (@p0, @p1)", Cliente)
+        Next
+        For Each Ordine As Object() In {New Object() {1, 1, "Pen", 10.5D}, New Object() {2, 1, "Book", 20D}, New Object() {3, 2, "Pen", 5.25D}, New Object() {4, 3, "Book", 12D}, New Object() {5, 1, "Pen", 4D}}
+            Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", Ordine)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Esegui("DROP SCHEMA " & Schema & " CASCADE")
+        Connessione.CloseConnectionIfApplicable(Ms)
+    End Sub
+
+    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
+        Connessione.ReOPENConnectionSeNecessario(Ms)
+        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
+            Comando.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Controllo(Of T As Control)(Form As Form, Nome As String) As T
+        Return DirectCast(Form.Controls.Find(Nome, True).Single, T)
+    End Function
+
+    ''' <summary>
+    ''' Selects a field among the available objects and adds it to a component with its Add button.
+    ''' </summary>
+    Private Shared Sub Aggiungi(Form As Form, Scheda As Integer, Albero As String, Nome As String, Pulsante As String)
+        Controllo(Of TabControl)(Form, "TabControlOggettiReport").SelectedIndex = Scheda
+        With Controllo(Of TreeView)(Form, Albero)
+            .SelectedNode = .Nodes.Cast(Of TreeNode).Single(Function(N) N.Text = Nome)
+        End With
+        Controllo(Of Button)(Form, Pulsante).PerformClick()
+    End Sub
+
+    Private Shared Function Valori(Griglia As ReportGridVisual, Tipo As CellValueType) As Decimal()
+        Return Griglia.CelleReportGrid.Values.Where(Function(C) C.CellValueType = Tipo).Select(Function(C) Convert.ToDecimal(C.Value)).OrderBy(Function(V) V).ToArray
+    End Function
+
+    <Fact>
+    Public Sub SliceAndDice_CityProductAmount_GivesTheSumsOfTheJoin_AndClosingCarriesThePlacement()
+        Dim DataSource As New DBDataSource(Ms, Connessione)
+        DataSource.DBQuery.QueryText = "SELECT c.city, o.product, o.amount FROM " & Schema & ".customers c JOIN " & Schema & ".orders o ON o.customer_id = c.id"
+        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
+        Dim Griglia As New ReportGridVisual(Ms, ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing), DataSource)
+        Dim Slice As New SliceAndDiceForm With {.ReportGridVisual = Griglia}
+        Griglia.SliceAndDiceForm = Slice
+        Slice.Show()
+
+        ' Nothing placed: the designer's own message, and no cells.
+        Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+        Assert.Empty(Griglia.CelleReportGrid)
+        Assert.StartsWith(vbCrLf & "Nothing to generate.", Slice.OwnedForms.OfType(Of StoredLogTextForm).Single.StringaEDrawStyle.Stringa)
+
+        Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
+        Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
+        Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
+        Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+
+        ' SELECT city, product, sum(amount) ... GROUP BY city, product, then the totals by city, by
+        ' product and the grand total.
+        Assert.Equal(New Decimal() {5.25D, 14.5D, 32D}, Valori(Griglia, CellValueType.DatoDiMeasure))
+        Assert.Equal(New Decimal() {5.25D, 19.75D, 32D, 46.5D, 51.75D}, Valori(Griglia, CellValueType.DatoDiMeasureTotal))
+        Assert.Contains(Griglia.CelleReportGrid.Values, Function(C) C.CellValueType = CellValueType.NoRecord)
+
+        ' Product taken out and the window closed: the grid is generated again, by city only.
+        With Controllo(Of TreeView)(Slice, "TreeViewVariabiliRighe")
+            .SelectedNode = .Nodes(0)
+        End With
+        Controllo(Of Button)(Slice, "ButtonRemoveTreeViewVariabiliRighe").PerformClick()
+        Slice.Close()
+        Assert.Equal(New Decimal() {5.25D, 46.5D}, Valori(Griglia, CellValueType.DatoDiMeasure))
+        Assert.Equal("product", Griglia.ReportGridEngine.OggettiFieldReportDimensionsInusate.OrderedSequence.Last.UserName)
+    End Sub
+
+End Class
