@@ -22,6 +22,7 @@ Partial Class DBDataSourceManagerControl
         Me.FlowLayoutPanelCommands = New System.Windows.Forms.FlowLayoutPanel
         Me.ButtonEdit = New System.Windows.Forms.Button
         Me.ButtonOpen = New System.Windows.Forms.Button
+        Me.ButtonNewReport = New System.Windows.Forms.Button
         Me.ButtonAddExisting = New System.Windows.Forms.Button
         Me.ButtonRemove = New System.Windows.Forms.Button
         Me.TreeViewDBDataSources = New System.Windows.Forms.TreeView
@@ -31,7 +32,7 @@ Partial Class DBDataSourceManagerControl
         'FlowLayoutPanelCommands
         '
         Me.FlowLayoutPanelCommands.AutoSize = True
-        Me.FlowLayoutPanelCommands.Controls.AddRange(New System.Windows.Forms.Control() {Me.ButtonEdit, Me.ButtonOpen, Me.ButtonAddExisting, Me.ButtonRemove})
+        Me.FlowLayoutPanelCommands.Controls.AddRange(New System.Windows.Forms.Control() {Me.ButtonEdit, Me.ButtonOpen, Me.ButtonNewReport, Me.ButtonAddExisting, Me.ButtonRemove})
         Me.FlowLayoutPanelCommands.Dock = System.Windows.Forms.DockStyle.Top
         Me.FlowLayoutPanelCommands.Location = New System.Drawing.Point(0, 0)
         Me.FlowLayoutPanelCommands.Name = "FlowLayoutPanelCommands"
@@ -57,12 +58,21 @@ Partial Class DBDataSourceManagerControl
         Me.ButtonOpen.Text = "Preview data"
         Me.ButtonOpen.UseVisualStyleBackColor = True
         '
+        'ButtonNewReport
+        '
+        Me.ButtonNewReport.AutoSize = True
+        Me.ButtonNewReport.Name = "ButtonNewReport"
+        Me.ButtonNewReport.Size = New System.Drawing.Size(110, 25)
+        Me.ButtonNewReport.TabIndex = 2
+        Me.ButtonNewReport.Text = "New report"
+        Me.ButtonNewReport.UseVisualStyleBackColor = True
+        '
         'ButtonAddExisting
         '
         Me.ButtonAddExisting.AutoSize = True
         Me.ButtonAddExisting.Name = "ButtonAddExisting"
         Me.ButtonAddExisting.Size = New System.Drawing.Size(110, 25)
-        Me.ButtonAddExisting.TabIndex = 2
+        Me.ButtonAddExisting.TabIndex = 3
         Me.ButtonAddExisting.Text = "Add existing..."
         Me.ButtonAddExisting.UseVisualStyleBackColor = True
         '
@@ -71,7 +81,7 @@ Partial Class DBDataSourceManagerControl
         Me.ButtonRemove.AutoSize = True
         Me.ButtonRemove.Name = "ButtonRemove"
         Me.ButtonRemove.Size = New System.Drawing.Size(110, 25)
-        Me.ButtonRemove.TabIndex = 3
+        Me.ButtonRemove.TabIndex = 4
         Me.ButtonRemove.Text = "Remove"
         Me.ButtonRemove.UseVisualStyleBackColor = True
         '
@@ -103,6 +113,7 @@ Partial Class DBDataSourceManagerControl
     Friend WithEvents FlowLayoutPanelCommands As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents ButtonEdit As System.Windows.Forms.Button
     Friend WithEvents ButtonOpen As System.Windows.Forms.Button
+    Friend WithEvents ButtonNewReport As System.Windows.Forms.Button
     Friend WithEvents ButtonAddExisting As System.Windows.Forms.Button
     Friend WithEvents ButtonRemove As System.Windows.Forms.Button
     Friend WithEvents TreeViewDBDataSources As System.Windows.Forms.TreeView

@@ -54,17 +54,39 @@ Public Class DBDataSourceManagerControl
     ''' Loads the selected data source and shows its data; OpenDBDataSourceInManager restores it.
     ''' </summary>
     Private Sub ButtonOpen_Click_IC()
+        Dim DBDataSource As DBDataSource = DataSourceSelezionato()
+        If DBDataSource Is Nothing Then Exit Sub
+        ProgramObjectsManagement.OpenDBDataSourceInManager(MessagingSystemForWinforms, DBDataSource, ProjectSettings, ParentForm)
+    End Sub
+
+    Private Sub ButtonNewReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNewReport.Click
+        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonNewReport_Click_IC, Initialized)
+    End Sub
+    ''' <summary>
+    ''' Opens a new report with a title and a data table of the selected data source.
+    ''' </summary>
+    Private Sub ButtonNewReport_Click_IC()
+        Dim DBDataSource As DBDataSource = DataSourceSelezionato()
+        If DBDataSource Is Nothing Then Exit Sub
+        DBDataSource.Restore(MessagingSystemForWinforms, New RuntimeLinks_DBDataSource(Nothing, Nothing))
+        DBDataSource.ApriNuovoDocumentoConDatasource(MessagingSystemForWinforms, ProjectSettings, ParentForm)
+    End Sub
+
+    ''' <summary>
+    ''' The data source of the selected file, loaded but not restored; Nothing with no selection.
+    ''' </summary>
+    Private Function DataSourceSelezionato() As DBDataSource
         Dim InformationAboutFile As InformationAboutFile = InformationAboutFileSelezionata()
-        If InformationAboutFile Is Nothing Then Exit Sub
+        If InformationAboutFile Is Nothing Then Return Nothing
         Dim oggetto As Object = Nothing
-        If Not CentralizzatoreIO.LoadTorviRelObject(MessagingSystemForWinforms, InformationAboutFile, oggetto) Then Exit Sub
+        If Not CentralizzatoreIO.LoadTorviRelObject(MessagingSystemForWinforms, InformationAboutFile, oggetto) Then Return Nothing
         If Not TypeOf oggetto Is DBDataSource Then
             Throw New Exception("Unexpected type: " & oggetto.GetType.FullName & " (" & GetType(DBDataSource).FullName & " was expected) ")
         End If
         Dim DBDataSource As DBDataSource = DirectCast(oggetto, DBDataSource)
         DBDataSource.InformationAboutFile = InformationAboutFile
-        ProgramObjectsManagement.OpenDBDataSourceInManager(MessagingSystemForWinforms, DBDataSource, ProjectSettings, ParentForm)
-    End Sub
+        Return DBDataSource
+    End Function
 
     Private Sub ButtonAddExisting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddExisting.Click
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf AggiungiFileEsistenti, Initialized)
