@@ -1120,9 +1120,9 @@ Public Class PannelloRelationshipsControl
             'drag and drop
             If .dragBoxFromMouseDown <> Rectangle.Empty Then
 
-                ' DoDragDrop blocks until the drop ends. PictureBox1_DragDrop_IC therefore still
-                ' sees the highlighted nodes in InfoDragDrop.NodiEvidenziati, and DeEvidenziaTutto
-                ' clears them only after the drop is done. Keep this order.
+                ' Under Mono DoDragDrop returns before the drop reaches the panel, so the highlighted
+                ' nodes in InfoDragDrop.NodiEvidenziati stay for PictureBox1_DragDrop_IC, which takes
+                ' them off the list; the next press clears what a drag let go elsewhere leaves.
                 If Not .dragBoxFromMouseDown.Contains(e.X, e.Y) Then
 
                     ' Reset the drag rectangle when the mouse pointer has
@@ -1134,7 +1134,6 @@ Public Class PannelloRelationshipsControl
                     If Not .TreeViewMouseDown Is Nothing Then .TreeViewMouseDown.DoDragDrop(Me.InfoDragDrop.TreeViewMouseDown.SelectedNode.Text, DragDropEffects.All)
 
                     'Passato questo punto il mouse alzato tornerà semplicemente al padre senza aver toccato il TreeViewMouseUp
-                    .DeEvidenziaTutto()
                 End If
 
 

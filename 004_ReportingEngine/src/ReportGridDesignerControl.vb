@@ -699,7 +699,8 @@ Partial Public Class ReportGridDesignerControl
             .ReadIsBounded = RadioButtonPreviewReport.Checked
             .ReadBound = CInt(NumericTextBoxMaxNumberRecordsProcessed.Value)
             .ReadRandom = CheckBoxRandomSample.Checked
-            .SamplingRate = CInt(MyNumeric_UpDownSamplingRate.Value)
+            ' A rate being typed is in the text before it is in Value.
+            If MyNumeric_UpDownSamplingRate.Acceptable(MyNumeric_UpDownSamplingRate.Text) Then .SamplingRate = CInt(MyNumeric_UpDownSamplingRate.Text)
             .MaxNumberOfRecords_Repository = CInt(NumericTextBoxMaxNumberOfRecords_Repository.Value)
         End With
         ImpostaModoDiLavoro()
