@@ -706,6 +706,18 @@ Partial Public Class ReportGridDesignerControl
         ImpostaModoDiLavoro()
     End Sub
 
+    Private Sub ButtonReportOptions_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonReportOptions.Click
+        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonReportOptions_Click_IC, Initialized)
+    End Sub
+    ''' <summary>
+    ''' Options changed with OK are shown at once on a grid already generated.
+    ''' </summary>
+    Private Sub ButtonReportOptions_Click_IC()
+        Using Opzioni As New ReportGridOptionsForm With {.ReportGridPreferences = ReportGridVisual.ReportGridPreferences}
+            If Opzioni.ShowDialog(ParentForm) = DialogResult.OK AndAlso ReportGridVisual.CelleReportGrid.Count > 0 Then Rigenera()
+        End Using
+    End Sub
+
     Private Sub ButtonStoreRecordsForUnpluggedDesign_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonStoreRecordsForUnpluggedDesign.Click
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonStoreRecordsForUnpluggedDesign_Click_IC, Initialized)
     End Sub
