@@ -64,8 +64,10 @@ Public Class GridDesignerTests
         Return Griglia.CelleReportGrid.Values.Where(Function(C) C.CellValueType = Tipo).Select(Function(C) Convert.ToDecimal(C.Value)).OrderBy(Function(V) V).ToArray
     End Function
 
-    <Fact>
-    Public Sub SliceAndDice_CityProductAmount_GivesTheSumsOfTheJoin_AndClosingCarriesThePlacement()
+    ''' <summary>
+    ''' A new grid on the join, with its grid designer open as the report designer opens it.
+    ''' </summary>
+    Private Function ApriSliceAndDice() As SliceAndDiceForm
         Dim DataSource As New DBDataSource(Ms, Connessione)
         DataSource.DBQuery.QueryText = "SELECT c.city, o.product, o.amount FROM " & Schema & ".customers c JOIN " & Schema & ".orders o ON o.customer_id = c.id"
         Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
@@ -73,6 +75,17 @@ Public Class GridDesignerTests
         Dim Slice As New SliceAndDiceForm With {.ReportGridVisual = Griglia}
         Griglia.SliceAndDiceForm = Slice
         Slice.Show()
+        Return Slice
+    End Function
+
+    Private Shared Function Nomi(Form As Form, Albero As String) As String()
+        Return Controllo(Of TreeView)(Form, Albero).Nodes.Cast(Of TreeNode).Select(Function(N) N.Text).ToArray
+    End Function
+
+    <Fact>
+    Public Sub SliceAndDice_CityProductAmount_GivesTheSumsOfTheJoin_AndClosingCarriesThePlacement()
+        Dim Slice As SliceAndDiceForm = ApriSliceAndDice()
+        Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
 
         ' Nothing placed: the designer's own message, and no cells.
         Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
@@ -98,6 +111,31 @@ Public Class GridDesignerTests
         Slice.Close()
         Assert.Equal(New Decimal() {5.25D, 46.5D}, Valori(Griglia, CellValueType.DatoDiMeasure))
         Assert.Equal("product", Griglia.ReportGridEngine.OggettiFieldReportDimensionsInusate.OrderedSequence.Last.UserName)
+    End Sub
+
+    <Fact>
+    Public Sub Components_SectionsTakeOnlyDimensions_AndARemovedFieldGoesBackToItsKind()
+        Using Slice As SliceAndDiceForm = ApriSliceAndDice()
+            Controllo(Of CheckBox)(Slice, "CheckBoxVerticalSections").Checked = True
+            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVerticalSection")
+            Assert.Empty(Nomi(Slice, "TreeViewOggettiFieldReportVerticalSection"))
+            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVerticalSection")
+            Assert.Equal({"city"}, Nomi(Slice, "TreeViewOggettiFieldReportVerticalSection"))
+
+            ' With the Dimensions shown, a measure taken out of the Cross goes back to the Measures.
+            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
+            Controllo(Of TabControl)(Slice, "TabControlOggettiReport").SelectedIndex = 0
+            With Controllo(Of TreeView)(Slice, "TreeViewVariabiliCross")
+                .SelectedNode = .Nodes(0)
+            End With
+            Controllo(Of Button)(Slice, "ButtonRemoveTreeViewVariabiliCross").PerformClick()
+            Assert.Equal({"amount"}, Nomi(Slice, "TreeViewMeasures"))
+            Assert.Equal({"product"}, Nomi(Slice, "TreeViewDimensions"))
+
+            ' Hiding the section gives its dimension back.
+            Controllo(Of CheckBox)(Slice, "CheckBoxVerticalSections").Checked = False
+            Assert.Equal({"product", "city"}, Nomi(Slice, "TreeViewDimensions"))
+        End Using
     End Sub
 
 End Class
