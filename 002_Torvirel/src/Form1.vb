@@ -87,6 +87,7 @@ Public Class Form1
                 End With
             End Using
             Me.MessagingSystemForWinforms = New MessagingSystemForWinforms(Me, Me.ToolStripStatusLabel_Status, Me.ToolStripStatusLabel_Error, Me.ToolStripProgressBar1, Nothing)
+            Dim RegistrazioneRifiutata As Boolean
             Using ImpostazioneFinestraPrincipale.It
                 Try
                     With Me.MessagingSystemForWinforms
@@ -129,10 +130,10 @@ Public Class Form1
 
                         ' This must come after G_ProgramInformation is set, because it reads and
                         ' replaces UserLicense there.
-                        Me.ControlloLicenza()
-                        ' A refused registration disposes the form: the set-up stops here, so no
+                        ' A refused registration closes the form: the set-up stops here, so no
                         ' settings (and no licence) are saved.
-                        If Me.IsDisposed Then Exit Sub
+                        RegistrazioneRifiutata = Not Me.ControlloLicenza()
+                        If RegistrazioneRifiutata Then Exit Sub
                         'imposta la lista degli eventi
                         Me.CreateListOfEventsForAllProjects(Me.MessagingSystemForWinforms)
 
@@ -176,6 +177,10 @@ Public Class Form1
                 Finally
                     Me.MessagingSystemForWinforms.ClearStatusMessage()
                     Me.MessagingSystemForWinforms.CloseMessagingLoop()
+                    ' Load runs while Application.Run shows the form, and a form disposed there is
+                    ' then shown, which throws. The close is posted after the last DoEvents of
+                    ' Load, so the message loop runs it once the form is shown.
+                    If RegistrazioneRifiutata Then Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
                 End Try
             End Using
         End If
@@ -184,9 +189,10 @@ Public Class Form1
 
     ''' <summary>
     ''' Shows the registration dialog when there is no licence or the stored one does not match the
-    ''' hardware licence. The settings are saved only after the user is authenticated.
+    ''' hardware licence. The settings are saved only after the user is authenticated. Returns False
+    ''' when the registration is refused.
     ''' </summary>
-    Public Sub ControlloLicenza()
+    Public Function ControlloLicenza() As Boolean
         'Il registry attuale non deve aver legame con il programma in uso
         If G_ProgramInformation.UserLicense Is Nothing OrElse G_ProgramInformation.UserLicense.MatchesWithHardLicense = False Then
             G_ProgramInformation.UserLicense = New AppBasics.UserLicense
@@ -198,16 +204,14 @@ Public Class Form1
                     .UserLicense_RemoteNotificationStatusChanged = AddressOf UserLicense_RemoteNotificationStatusChanged
                     .Owner = Me
                     .ShowDialog()
-                    If .UtenteAutenticato = False Then
-                        Me.Dispose()
-                        Exit Sub
-                    End If
+                    If .UtenteAutenticato = False Then Return False
                 End With
             End Using
             Application.DoEvents()
             G_ProgramInformation.SalvataggioProgramInformation(DirectCast(Me.MessagingSystemForWinforms, AppBasics.MessagingSystem))
         End If
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' Finds another running copy of the same executable. It matches by process name and full
