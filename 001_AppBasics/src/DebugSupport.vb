@@ -528,7 +528,7 @@ Public Class MessagingSystemForWinforms
     ''' is owned by OwnerForm if that form is live, otherwise it is TopMost. An Opacity of 1 or more
     ''' keeps the form default.
     ''' </summary>
-    Public Sub DisplayStoredLogText(ByVal StoredLogTextForm As StoredLogTextForm, ByVal Text As String, ByVal OwnerForm As Form, ByVal Opacity As Single)
+    Public Sub DisplayStoredLogText(ByRef StoredLogTextForm As StoredLogTextForm, ByVal Text As String, ByVal OwnerForm As Form, ByVal Opacity As Single)
         If Text.Trim <> String.Empty Then
             If StoredLogTextForm Is Nothing OrElse StoredLogTextForm.IsDisposed Then
                 StoredLogTextForm = New StoredLogTextForm
