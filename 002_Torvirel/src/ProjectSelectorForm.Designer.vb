@@ -26,6 +26,8 @@ Partial Class ProjectSelectorForm
         Me.ButtonAddExisting = New System.Windows.Forms.Button
         Me.ButtonRemove = New System.Windows.Forms.Button
         Me.ButtonUserData = New System.Windows.Forms.Button
+        Me.ButtonWorkFolder = New System.Windows.Forms.Button
+        Me.ButtonBrowser = New System.Windows.Forms.Button
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
         Me.ToolStripProgressBar1 = New System.Windows.Forms.ToolStripProgressBar
         Me.ToolStripStatusLabel_Status = New System.Windows.Forms.ToolStripStatusLabel
@@ -52,6 +54,8 @@ Partial Class ProjectSelectorForm
         Me.FlowLayoutPanelCommands.Controls.Add(Me.ButtonAddExisting)
         Me.FlowLayoutPanelCommands.Controls.Add(Me.ButtonRemove)
         Me.FlowLayoutPanelCommands.Controls.Add(Me.ButtonUserData)
+        Me.FlowLayoutPanelCommands.Controls.Add(Me.ButtonWorkFolder)
+        Me.FlowLayoutPanelCommands.Controls.Add(Me.ButtonBrowser)
         Me.FlowLayoutPanelCommands.Dock = System.Windows.Forms.DockStyle.Right
         Me.FlowLayoutPanelCommands.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
         Me.FlowLayoutPanelCommands.Location = New System.Drawing.Point(494, 0)
@@ -99,6 +103,22 @@ Partial Class ProjectSelectorForm
         Me.ButtonUserData.TabIndex = 4
         Me.ButtonUserData.Text = "User data..."
         Me.ButtonUserData.UseVisualStyleBackColor = True
+        '
+        'ButtonWorkFolder
+        '
+        Me.ButtonWorkFolder.Name = "ButtonWorkFolder"
+        Me.ButtonWorkFolder.Size = New System.Drawing.Size(134, 28)
+        Me.ButtonWorkFolder.TabIndex = 5
+        Me.ButtonWorkFolder.Text = "Work folder..."
+        Me.ButtonWorkFolder.UseVisualStyleBackColor = True
+        '
+        'ButtonBrowser
+        '
+        Me.ButtonBrowser.Name = "ButtonBrowser"
+        Me.ButtonBrowser.Size = New System.Drawing.Size(134, 28)
+        Me.ButtonBrowser.TabIndex = 6
+        Me.ButtonBrowser.Text = "Browser..."
+        Me.ButtonBrowser.UseVisualStyleBackColor = True
         '
         'StatusStrip1
         '
@@ -151,6 +171,8 @@ Partial Class ProjectSelectorForm
     Friend WithEvents ButtonAddExisting As System.Windows.Forms.Button
     Friend WithEvents ButtonRemove As System.Windows.Forms.Button
     Friend WithEvents ButtonUserData As System.Windows.Forms.Button
+    Friend WithEvents ButtonWorkFolder As System.Windows.Forms.Button
+    Friend WithEvents ButtonBrowser As System.Windows.Forms.Button
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents ToolStripStatusLabel_Status As System.Windows.Forms.ToolStripStatusLabel

@@ -170,6 +170,43 @@ Public Class ProjectSelectorForm
         End Using
     End Sub
 
+    Private Sub ButtonWorkFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonWorkFolder.Click
+        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonWorkFolder_Click_IC, Initialized)
+    End Sub
+    Private Sub ButtonWorkFolder_Click_IC()
+        Using Dialogo As New FolderBrowserDialog
+            Dialogo.Description = "Work folder: the sub-folders of the current one are copied into it"
+            Dialogo.SelectedPath = WorkFolderManager.G_CurrentWorkFolder
+            If Dialogo.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then CambiaWorkFolder(MessagingSystemForWinforms, Dialogo.SelectedPath)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Copies the work sub-folders of the current work folder into NuovaCartella (files already
+    ''' there are kept), then makes it the work folder, saved with the program settings.
+    ''' </summary>
+    Public Sub CambiaWorkFolder(ByVal MessagingSystem As MessagingSystem, ByVal NuovaCartella As String)
+        Dim FilesCopied As Integer = 0
+        WorkFolderManager.CopyToWorkSubFolders(MessagingSystem, WorkFolderManager.G_CurrentWorkFolder, NuovaCartella, False, FilesCopied, False)
+        G_ProgramInformation.UserWorkFolder = NuovaCartella
+        G_ProgramInformation.SalvataggioProgramInformation(MessagingSystem)
+        MessagingSystem.StoreMultiLineInfoText("Work folder: " & NuovaCartella & " (" & FilesCopied & " files copied)")
+    End Sub
+
+    Private Sub ButtonBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonBrowser.Click
+        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonBrowser_Click_IC, Initialized)
+    End Sub
+    ''' <summary>
+    ''' The browser that opens the help pages; each change made in its window is saved with the
+    ''' program settings.
+    ''' </summary>
+    Private Sub ButtonBrowser_Click_IC()
+        G_ProgramInformation.BrowserSetup.EditIn_SetupBrowserForm(Me, AddressOf BrowserSetup_RemoteNotificationStatusChanged)
+    End Sub
+    Private Sub BrowserSetup_RemoteNotificationStatusChanged(ByVal ObjectChanged As Object, ByVal RemoteRealTimeEffectType As PublicEnumerations.RemoteRealTimeEffectType)
+        G_ProgramInformation.SalvataggioProgramInformation(MessagingSystemForWinforms)
+    End Sub
+
     Private Sub TreeViewProjects_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeViewProjects.NodeMouseDoubleClick
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonOpen_Click_IC, Initialized)
     End Sub

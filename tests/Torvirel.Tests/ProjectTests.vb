@@ -141,6 +141,25 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub WorkFolderChosenInTheSelector_HoldsTheCopiedSubFolders_AndIsKeptInTheCfg()
+        Dim Cartella As String = NuovaCartella()
+        ImpostaProgramInformationRegistrata(Cartella)
+        WorkFolderManager.CreateWorkSubFoldersInto(Cartella)
+        File.WriteAllText(Path.Combine(WorkFolderManager.G_DirectoryGridStyles(False, Cartella), "Stile.txt"), "style")
+        Dim Lavoro As String = NuovaCartella()
+        Dim Ms As New MessagingSystem
+
+        Using Selettore As New Global.Torvirel.ProjectSelectorForm
+            Selettore.CambiaWorkFolder(Ms, Lavoro)
+        End Using
+
+        Assert.Equal("style", File.ReadAllText(Path.Combine(Lavoro, "GridStyles", "Stile.txt")))
+        Assert.True(Directory.Exists(Path.Combine(Lavoro, "TorviRelProjects")))
+        Assert.Equal(Lavoro, WorkFolderManager.G_CurrentWorkFolder)
+        Assert.Equal(Lavoro, LeggiCfg(Ms).UserWorkFolder)
+    End Sub
+
+    <Fact>
     Public Sub LicenceCheck_RefusesAStoredLicenceThatDoesNotMatchANonDemoEdition()
         Dim Salvata As UserLicense = VariabiliGlobali.G_HardLicense
         Try
