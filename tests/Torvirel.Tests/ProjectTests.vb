@@ -159,6 +159,16 @@ Public Class ProjectTests
         Assert.Equal(Lavoro, LeggiCfg(Ms).UserWorkFolder)
     End Sub
 
+    ''' <summary>
+    ''' The topics the "How to" buttons open: the ETL step, the grid designer, the field form.
+    ''' </summary>
+    <Fact>
+    Public Sub HowToTopics_ResolveToPagesBesideTheProgram()
+        For Each Argomento As PublicEnumerations.I_HelpFiles In {PublicEnumerations.I_HelpFiles.programmatic_transformation, PublicEnumerations.I_HelpFiles.DesignAReportGrid_htm, PublicEnumerations.I_HelpFiles.FieldPropertiesAndStyles_htm}
+            Assert.True(File.Exists(Path.Combine(ReportingEngine.G_DirectoryDocumentazione, ReportingEngine.G_HelpFiles(Argomento))), Argomento.ToString())
+        Next
+    End Sub
+
     <Fact>
     Public Sub LicenceCheck_RefusesAStoredLicenceThatDoesNotMatchANonDemoEdition()
         Dim Salvata As UserLicense = VariabiliGlobali.G_HardLicense
