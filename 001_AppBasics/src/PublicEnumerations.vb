@@ -73,10 +73,10 @@ Public Module PublicEnumerations
     None
     SolidColor
     Gradiente
-    Coerente_SetColor
     NESSUNA = None
     COLORAZIONE_SINGOLA = SolidColor
     SFUMATURA_DA_SINISTRA_A_DESTRA = Gradiente
+    Coerente_SetColor = SolidColor
   End Enum
 
 #End Region
@@ -374,16 +374,16 @@ Public Module PublicEnumerations
     StoreToRelinkToItself
     RestoreNewClone
     Caller
-    CaptureCurrentValues
     CreaCollegamentiObjectReferencesMode
-    CreaNodes
-    FromChildAskingForRuntimeLinks
-    FromExistingRuntimeLinksFromParent
-    InteractiveControls
-    LinkAllContainerChildBasedOnTreeview
-    ModificaObjectTreeNodes
-    NoLinksInRestored
-    RuntimeLinksRedirectedToFather
+    CaptureCurrentValues = StoreToRelinkToItself
+    FromExistingRuntimeLinksFromParent = StoreToRelinkToItself
+    InteractiveControls = StoreToRelinkToItself
+    ModificaObjectTreeNodes = StoreToRelinkToItself
+    RuntimeLinksRedirectedToFather = StoreToRelinkToItself
+    NoLinksInRestored = RestoreNewClone
+    CreaNodes = RestoreNewClone
+    FromChildAskingForRuntimeLinks = RestoreNewClone
+    LinkAllContainerChildBasedOnTreeview = RestoreNewClone
   End Enum
 
   Public Enum TypeOfReportDocumentObject
@@ -718,15 +718,15 @@ Public Module PublicEnumerations
     BloccoCombinazione
     Misura
     FunctionForGrid
-    ColOfFunction
-    Colonna
-    Riga
-    RowOfMeasure
-    Series
-    SezioneVerticale
     Block = BloccoCombinazione
+    Series = BloccoCombinazione
+    Riga = BloccoCombinazione
     Value = Misura
+    RowOfMeasure = Misura
+    Colonna = Misura
     Funzione = FunctionForGrid
+    ColOfFunction = FunctionForGrid
+    SezioneVerticale = FunctionForGrid
   End Enum
 
   Public Enum DisposizioneReportField
@@ -829,11 +829,6 @@ Public Module PublicEnumerations
     CellColBlockSpace
     CellSpacerObjectCol_Header
     CellSpacerObjectRow_Header
-    GradientBlockText
-    GradientBlockValue
-    MeasureFormula
-    MeasureValue
-    WhiteBlockText
     NoRoleForError = NonImpostato
     NotSet = NonImpostato
     ColumnDimensionHeader = CellHeaderColumnDimension
@@ -861,6 +856,11 @@ Public Module PublicEnumerations
     ColumnTotal = CellColumnTotal
     ColumnTotalInCrossComponent = CellColumnTotalForCross
     CrossTotal = CellTotalCross
+    GradientBlockText = CellColumnMeasure
+    GradientBlockValue = CellColumnFunctionForGrid
+    MeasureFormula = CellRowMeasure
+    MeasureValue = CellRowFunctionForGrid
+    WhiteBlockText = CellCrossMeasure
     TotaleRiga = CellRowTotal
     TotaleColonna = CellColumnTotal
     RowTotalLabel = CellLabelRowTotal
@@ -1258,8 +1258,6 @@ Public Module PublicEnumerations
     'contenuto valore infinity o NaN
     CellValueTypeInfinityOrNaN
     BlankWithNoText
-    BlockText
-    BlockValue
     CellaFusioneFormulaInConstruction
     CellaFusioneHeaderSectionInConstruction
     CellDensity
@@ -1294,6 +1292,8 @@ Public Module PublicEnumerations
     TotalName = TotalReportLabel_Measure
     TotalNameGridFunction = TotalReportLabel_GridFunction
     Empty = BlankWithNoText
+    BlockText = ValueMeasure
+    BlockValue = ValueFunctionForGrid
   End Enum
 
   Public Enum PositionRole
@@ -1317,10 +1317,6 @@ Public Module PublicEnumerations
     Cell_Template
     Cell_Template_TransposedInHeaderSection
     ColSpacing
-    ColumnCell
-    Detail
-    Detail_CrossTab
-    Detail_TransposedInHeaderSection
     Dimension
     DimensionTotal
     HeaderSectionValueInDetail
@@ -1332,20 +1328,24 @@ Public Module PublicEnumerations
     LabelHorizontalTotalOnRowCell
     LabelHorizontalTotalOnTwoAxes
     LabelVerticalTotalOnColumnCell
-    MeasureOnTwoAxes
     NotAMember
-    RowCell
     RowSpacing
     TitleHorizontalColumnCell
     TitleSectionHoriz
     TitleSectionVert
     TitleVerticalRowCell
-    Total_Group
-    Total_Group_CrossTab
-    Total_Group_TransposedInHeaderSection
-    TotalLabelOnColumnCell
-    TotalLabelOnRowCell
-    TotalLabelOnTwoAxes
+    RowCell = RowBlock_ColObject
+    Detail = RowBlock_ColObject
+    ColumnCell = RowObject_ColBlock
+    Detail_TransposedInHeaderSection = RowObject_ColBlock
+    MeasureOnTwoAxes = RowBlock_ColBlock
+    Detail_CrossTab = RowBlock_ColBlock
+    TotalLabelOnRowCell = RowBlockTot_ColObject
+    Total_Group = RowBlockTot_ColObject
+    TotalLabelOnColumnCell = RowObject_ColBlockTot
+    Total_Group_TransposedInHeaderSection = RowObject_ColBlockTot
+    TotalLabelOnTwoAxes = RowBlockTot_ColBlockTot
+    Total_Group_CrossTab = RowBlockTot_ColBlockTot
   End Enum
 
   Public Enum RemoteRealTimeEffectType

@@ -199,7 +199,8 @@ Partial Public Class DocumentEditor
                        Exit Sub
                    End If
                    If MsgBox("The current document will be replaced by the version stored in memory. Confirm?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question) <> MsgBoxResult.Ok Then Exit Sub
-                   Snapshot.Backup()
+                   ' The stored copy was taken after a Backup and is never restored, so it is
+                   ' cloned as it is.
                    Dim Ripristinato As ReportDocument = DirectCast(Procedure.CloneObjectInMemory(Snapshot), ReportDocument)
                    Ripristinato.Restore_ReportDocument(MessagingSystemForWinforms, New RuntimeLinks_ReportDocument(ReportDesignerForm))
                    Ripristinato.InformationAboutFile = ReportDesignerForm.ReportDocument.InformationAboutFile

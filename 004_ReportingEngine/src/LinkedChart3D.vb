@@ -85,7 +85,8 @@ Imports System.Windows.Forms
 
     Public Sub New(ByVal MultichartLinkedToGrid As MultichartLinkedToGrid, ByVal HasCoordinateSystem3D As Boolean)
         MyBase.New(MultichartLinkedToGrid)
-
+        ' A new chart already has the current view and lights, which Restore must keep.
+        UpdateDone_Sept22_2007 = True
 
         If HasCoordinateSystem3D Then
             Me.CoordinateSystem3D = New CoordinateSystem3D(Me)

@@ -95,6 +95,8 @@ Partial Public Class ReportDocument
                     .PageCol = RowColCoordinateAncoraggio.Col
                     .X = Posizione.X
                     .Y = Posizione.Y
+                    ' The chart of the current type must exist before the first redraw.
+                    .CreateChartOfCurrentTypeIfNecessary(MessagingSystem)
                     Me.ListOfObjectInReportDocument.AddSeq(.KeyName_ObjectInReportDocument, Multichart)
                     .Update_MultichartLinkedToGrid(MessagingSystem, True, False, False, 0, True, True, True)
                 End With

@@ -1021,8 +1021,8 @@ Partial Public Class ReportDocument
         If MultiGaugeClone Is Nothing Then Exit Sub
         With MultiGaugeClone
             .Restore(MessagingSystem, New RuntimeLinks_MultiGauge(Me, Nothing, Nothing))
-            .KeyName_ObjectInReportDocument = GeneraNuovoNome("RG", Me.ListOfObjectInReportDocument.DictionaryOfKeys, True)
-            .UserName_ObjectInReportDocument = GeneraNuovoNome("ReportGrid", NamesInUseForObjects(MessagingSystem), True)
+            .KeyName_ObjectInReportDocument = GeneraNuovoNome("MG", Me.ListOfObjectInReportDocument.DictionaryOfKeys, True)
+            .UserName_ObjectInReportDocument = GeneraNuovoNome("Gauge", NamesInUseForObjects(MessagingSystem), True)
             Me.ListOfObjectInReportDocument.AddSeq(.KeyName_ObjectInReportDocument, MultiGaugeClone)
             .BringToFrontOggetto()
             .PageRow = MultiGaugeParent.PageRow
@@ -1148,9 +1148,10 @@ Partial Public Class ReportDocument
     End Function
 
     Public Sub AggiungiReportImageBox(ByVal MessagingSystem As MessagingSystem, ByVal ReportImageBox As ReportImageBox, ByVal Posizione As Point, ByVal RowColCoordinateAncoraggio As RowColCoordinate)
+        Dim Gauge As Boolean = TypeOf ReportImageBox Is MultiGauge
         With ReportImageBox
-            .KeyName_ObjectInReportDocument = GeneraNuovoNome("IB", ListOfObjectInReportDocument.DictionaryOfKeys, True)
-            .UserName_ObjectInReportDocument = GeneraNuovoNome("ImageBox", NamesInUseForObjects(MessagingSystem), True)
+            .KeyName_ObjectInReportDocument = GeneraNuovoNome(If(Gauge, "MG", "IB"), ListOfObjectInReportDocument.DictionaryOfKeys, True)
+            .UserName_ObjectInReportDocument = GeneraNuovoNome(If(Gauge, "Gauge", "ImageBox"), NamesInUseForObjects(MessagingSystem), True)
             .PageRow = RowColCoordinateAncoraggio.Row
             .PageCol = RowColCoordinateAncoraggio.Col
             .X = Posizione.X

@@ -52,7 +52,7 @@ Public Class ReportImageBoxEditorForm
             ValueControl1.ValoreCorrente = .AlphaTransparencyLevel * 100
             CheckBoxUseAlphaTransparency.Checked = .UseAlphaTransparency
             CheckBoxUseColorTransparency.Checked = .UseColorTransparency
-            MyNumeric_UpDownQualityForWebOutput.Text = .QualityForWebOutput
+            MyNumeric_UpDownQualityForWebOutput.Value = .QualityForWebOutput
         End With
     End Sub
 

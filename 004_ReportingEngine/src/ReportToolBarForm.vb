@@ -53,15 +53,7 @@ Public Class ReportToolBarForm
     Private Sub PictureBoxImageBox_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxReportGrid.MouseMove, PictureBoxTextBox.MouseMove, PictureBoxImageBox.MouseMove, PictureBoxMultichartLinkedToGrid.MouseMove, PictureBoxGauge.MouseMove, PictureBoxGraphicText.MouseMove
         ' Before initialization the box list is empty and the handlers must not run.
         If Not Initialized Then Exit Sub
-        Dim Box As PictureBox = sender
-        For Each PictureBox As PictureBox In CaselleStrumenti
-            If PictureBox Is Box Then
-                PictureBox.BorderStyle = BorderStyle.FixedSingle
-            Else
-                PictureBox.BorderStyle = BorderStyle.None
-            End If
-        Next
-
+        EvidenziaCasella(sender, BorderStyle.FixedSingle)
     End Sub
 
     Private Sub PictureBoxReportGrid_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxReportGrid.MouseDown, PictureBoxTextBox.MouseDown, PictureBoxImageBox.MouseDown, PictureBoxMultichartLinkedToGrid.MouseDown, PictureBoxGraphicText.MouseDown, PictureBoxGauge.MouseDown
@@ -83,10 +75,9 @@ Public Class ReportToolBarForm
             ' A sender outside the six boxes leaves the pending element and the borders unchanged.
             Exit Sub
         End If
-        ResetPictureBoxes()
         ' Fixed3D marks the pressed box. MouseEnter, MouseMove and MouseLeave overwrite it with
         ' their own border.
-        Box.BorderStyle = BorderStyle.Fixed3D
+        EvidenziaCasella(Box, BorderStyle.Fixed3D)
         Box.AllowDrop = True
         ' The drag payload is an empty string, so which element to create travels only in
         ' NuovoOggettoDaInserireSuPagina, set above before the drag starts. DoDragDrop does not
@@ -97,33 +88,41 @@ Public Class ReportToolBarForm
 
     Private Sub PictureBoxReportGrid_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PictureBoxReportGrid.DragEnter, PictureBoxTextBox.DragEnter, PictureBoxImageBox.DragEnter, PictureBoxMultichartLinkedToGrid.DragEnter, PictureBoxGraphicText.DragEnter, PictureBoxGauge.DragEnter
         If Not Initialized Then Exit Sub
-        ResetPictureBoxes()
         ' Accepting every effect keeps the drop cursor while a drag passes back over the palette.
         e.Effect = DragDropEffects.All
-        Dim Box As PictureBox = sender
-        Box.BorderStyle = BorderStyle.Fixed3D
+        EvidenziaCasella(sender, BorderStyle.Fixed3D)
     End Sub
 
     Private Sub PictureBoxReportGrid_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBoxReportGrid.MouseLeave, PictureBoxTextBox.MouseLeave, PictureBoxImageBox.MouseLeave, PictureBoxMultichartLinkedToGrid.MouseLeave, PictureBoxGraphicText.MouseLeave, PictureBoxGauge.MouseLeave
         If Not Initialized Then Exit Sub
-        ResetPictureBoxes()
+        ' A leave raised by a border change (see EvidenziaCasella) comes with the pointer still on
+        ' the box: it is no leave.
         Dim Box As PictureBox = sender
-        Box.BorderStyle = BorderStyle.None
+        If Box.ClientRectangle.Contains(Box.PointToClient(Control.MousePosition)) Then Exit Sub
+        ResetPictureBoxes()
     End Sub
 
     Private Sub PictureBoxReportGrid_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBoxReportGrid.MouseEnter, PictureBoxTextBox.MouseEnter, PictureBoxImageBox.MouseEnter, PictureBoxMultichartLinkedToGrid.MouseEnter, PictureBoxGraphicText.MouseEnter, PictureBoxGauge.MouseEnter
         If Not Initialized Then Exit Sub
-        ResetPictureBoxes()
-        Dim Box As PictureBox = sender
-        Box.BorderStyle = BorderStyle.FixedSingle
+        EvidenziaCasella(sender, BorderStyle.FixedSingle)
     End Sub
 
     ''' <summary>
     ''' Clears the border of every listed box. Callers then set a border on the current box.
     ''' </summary>
     Public Sub ResetPictureBoxes()
+        EvidenziaCasella(Nothing, BorderStyle.None)
+    End Sub
+
+    ''' <summary>
+    ''' Gives Box the border Stile and every other listed box none. A border is set only where it
+    ''' differs: under Mono each set recreates the box's handle, which raises the mouse events
+    ''' that call here again.
+    ''' </summary>
+    Private Sub EvidenziaCasella(ByVal Box As PictureBox, ByVal Stile As BorderStyle)
         For Each PictureBox As PictureBox In CaselleStrumenti
-            PictureBox.BorderStyle = BorderStyle.None
+            Dim Bordo As BorderStyle = If(PictureBox Is Box, Stile, BorderStyle.None)
+            If PictureBox.BorderStyle <> Bordo Then PictureBox.BorderStyle = Bordo
         Next
     End Sub
 

@@ -57,7 +57,7 @@ Public Class SequenceGraphicElements2DPropertiesForm
     Private ToolStripStatusLabel_Error As New ToolStripStatusLabel
 
     Public Sub New()
-        ComboBoxTipoColorazione.Items.AddRange(New Object() {PublicEnumerations.TipoColorazioneIstogramma.Coerente_SetColor, PublicEnumerations.TipoColorazioneIstogramma.SolidColor, PublicEnumerations.TipoColorazioneIstogramma.Gradiente, PublicEnumerations.TipoColorazioneIstogramma.None})
+        ComboBoxTipoColorazione.Items.AddRange(New Object() {PublicEnumerations.TipoColorazioneIstogramma.SolidColor, PublicEnumerations.TipoColorazioneIstogramma.Gradiente, PublicEnumerations.TipoColorazioneIstogramma.None})
         ComboBoxPosizioneValore.Items.AddRange(New Object() {PublicEnumerations.PosizioneValoreSuIstogramma.SuSferaSotto, PublicEnumerations.PosizioneValoreSuIstogramma.SuCilindroSotto, PublicEnumerations.PosizioneValoreSuIstogramma.SuBarraLabel_InterniAdAssenonAllineati, PublicEnumerations.PosizioneValoreSuIstogramma.SuOttimoPercoloSuNode, PublicEnumerations.PosizioneValoreSuIstogramma.SuSferaInterno_CilindroInterno_AssenonAllineati})
         DrawStyleControlLabelsForecolor.ColorSelectedForEdit = ColorSelectedForEdit.Forecolor
         DrawStyleControlValuesForecolor.ColorSelectedForEdit = ColorSelectedForEdit.Forecolor

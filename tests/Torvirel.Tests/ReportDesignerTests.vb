@@ -1,0 +1,155 @@
+Imports ReportingEngine
+Imports AppBasics.PublicEnumerations
+
+''' <summary>
+''' The report designer (issue 11): a report with a grid, a chart linked to it and a gauge linked
+''' to one of its cells, saved and opened again as the Reports tab opens it. Each test builds its
+''' own schema with two related tables on the database TORVIREL_PG names and drops it at the end.
+''' </summary>
+Public Class ReportDesignerTests
+    Implements IDisposable
+
+    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
+
+    Private ReadOnly Ms As New MessagingSystem
+    Private ReadOnly Schema As String = "tvrep_" & Guid.NewGuid.ToString("N").Substring(0, 12)
+    Private ReadOnly Connessione As DBConnection
+    Private ReadOnly Finestre As New List(Of System.Windows.Forms.Form)
+
+    Public Sub New()
+        Procedures_Application.CaricamentoVariabiliGlobali()
+        Connessione = New DBConnection
+        Connessione.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET
+        Connessione.StringaConnessione = StringaConnessione
+        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
+        Esegui("CREATE SCHEMA " & Schema)
+        Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, name varchar(40), city varchar(40))")
+        Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), product varchar(40), amount numeric(10,2))")
+        Esegui("INSERT INTO " & Schema & ".customers VALUES (1, 'Rossi', 'Milano'), (2, 'Bianchi', 'Roma'), (3, 'Verdi', 'Milano')")
+        Esegui("INSERT INTO " & Schema & ".orders VALUES (1, 1, 'Pen', 10), (2, 1, 'Book', 25), (3, 2, 'Pen', 12), (4, 3, 'Lamp', 40), (5, 2, 'Book', 30)")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each Finestra As System.Windows.Forms.Form In Finestre
+            If Not Finestra.IsDisposed Then Finestra.Dispose()
+        Next
+        Esegui("DROP SCHEMA " & Schema & " CASCADE")
+        Connessione.CloseConnectionIfApplicable(Ms)
+    End Sub
+
+    Private Sub Esegui(TestoSQL As String)
+        Connessione.ReOPENConnectionSeNecessario(Ms)
+        Using Comando = Connessione.CreaComandoConParametri(TestoSQL)
+            Comando.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A new report in its designer window, as the Reports tab opens it.
+    ''' </summary>
+    Private Function NuovoReport() As ReportDocument
+        Dim Designer As New ReportDesignerForm
+        Finestre.Add(Designer)
+        Dim Documento As ReportDocument = ProgramObjectsManagement.CreateNewReportDocument(Ms, Designer)
+        Documento.EditReportDocumentInComposer(Ms, Designer, Nothing, Nothing)
+        Return Documento
+    End Function
+
+    ''' <summary>
+    ''' A grid with the cities down, the products across and the amounts in the cells, placed as
+    ''' the grid designer places dropped fields.
+    ''' </summary>
+    Private Function AggiungiGriglia(Documento As ReportDocument) As ReportGridVisual
+        Dim DataSource As New DBDataSource(Ms, Connessione)
+        DataSource.DBQuery.QueryText = "SELECT c.city, o.product, o.amount FROM " & Schema & ".customers c JOIN " & Schema & ".orders o ON o.customer_id = c.id"
+        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
+        Dim Griglia As New ReportGridVisual(Ms, Documento, DataSource)
+        With Griglia
+            .KeyName_ObjectInReportDocument = "RG1"
+            .UserName_ObjectInReportDocument = "ReportGrid1"
+            .X = 80
+            .Y = 80
+        End With
+        With Griglia.ReportGridEngine
+            For Each RF As ReportField In .OggettiFieldReport.Values.ToList
+                .OggettiFieldReportUsati.Add(RF.KeyName)
+                Select Case RF.UserName
+                    Case "city"
+                        RF.DisposizioneReportField = DisposizioneReportField.Riga
+                        .OggettiFieldReportRiga_Orig.AddSeq(RF.KeyName)
+                        .OggettiFieldReportDimensionsInusate.Remove(RF.KeyName)
+                    Case "product"
+                        RF.DisposizioneReportField = DisposizioneReportField.Colonna
+                        .OggettiFieldReportColonna_Orig.AddSeq(RF.KeyName)
+                        .OggettiFieldReportDimensionsInusate.Remove(RF.KeyName)
+                    Case "amount"
+                        RF.DisposizioneReportField = DisposizioneReportField.Cross
+                        .OggettiFieldReportCross.AddSeq(RF.KeyName)
+                        .OggettiMisureReportGridFieldUsatiInReport.AddSeq(RF.KeyName)
+                        .OggettiFieldReportMeasuresInusate.Remove(RF.KeyName)
+                End Select
+            Next
+        End With
+        Documento.ListOfObjectInReportDocument.AddSeq(Griglia.KeyName_ObjectInReportDocument, Griglia)
+        Griglia.RegenerationReportGrid(Ms)
+        Return Griglia
+    End Function
+
+    Private Shared Function CellaDiValore(Griglia As ReportGridVisual, Valore As Double) As Cell
+        Return Griglia.CelleReportGrid.Values.First(Function(C) C.ReportField IsNot Nothing AndAlso C.ReportField.UserName = "amount" AndAlso IsNumeric(C.Value) AndAlso CDbl(C.Value) = Valore)
+    End Function
+
+    ''' <summary>
+    ''' Saved as the designer's File menu saves, then opened as the Reports tab opens a report.
+    ''' </summary>
+    Private Function SalvaERiapri(Documento As ReportDocument) As ReportDocument
+        Dim Info As New InformationAboutFile With {.TypeOfFile = TypeOfFile.BinaryReport, .NameOfAssociatedFile_InformationAboutFile = Path.Combine(Path.GetTempPath(), Schema & ".dtm")}
+        Assert.True(CentralizzatoreIO.SaveMyObject(Ms, SaveType.Itself, False, Documento, Info, False))
+        Dim Owner As New System.Windows.Forms.Form
+        Finestre.Add(Owner)
+        ProgramObjectsManagement.EditReportDocumentDaInformazioniFile(Ms, Nothing, Info, Owner, False)
+        Dim Designer As ReportDesignerForm = Owner.OwnedForms.OfType(Of ReportDesignerForm).Single
+        Finestre.Add(Designer)
+        Return Designer.ReportDocument
+    End Function
+
+    <Fact>
+    Public Sub ReportWithGridLinkedChartAndGauge_ReopensAndDraws()
+        Dim Documento As ReportDocument = NuovoReport()
+        Dim Griglia As ReportGridVisual = AggiungiGriglia(Documento)
+
+        ' A chart linked to the grid, added as the grid menu adds it: it is drawn at once, with
+        ' one element for each of the five amounts, and made a pie.
+        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(100, 500), Nothing, Griglia, Nothing)
+        Dim Grafico As MultichartLinkedToGrid = Documento.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid).Single
+        Assert.NotNull(Grafico.Image)
+        Assert.Equal(5, Grafico.InsiemeDiCelleInChartSezionato.Count)
+        Grafico.TipoMultichartLinkedToGrid = TipoMultichartLinkedToGrid.Pie2D
+        Grafico.CreateChartOfCurrentTypeIfNecessary(Ms)
+
+        ' A gauge from the page menu, with a gauge's name; its first scale follows the cell of
+        ' Milano's lamps.
+        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.Gauge, G_RowCol00, New Point(500, 500), Nothing, Nothing, Nothing)
+        Dim Gauge As MultiGauge = Documento.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultiGauge).Single
+        Assert.StartsWith("Gauge", Gauge.UserName_ObjectInReportDocument)
+        Call New LinkedCellInfo(Ms, CellaDiValore(Griglia, 40)).AssociateToScala(Gauge.ScaleGraduateSenzaLinkedCellInfo.First)
+
+        Dim Riaperto As ReportDocument = SalvaERiapri(Documento)
+        Assert.Equal(String.Empty, Ms.MultiLineTextForErrors.ToString)
+        Dim GraficoRiaperto As MultichartLinkedToGrid = Riaperto.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid).Single
+        Assert.Same(Riaperto.ListOfObjectInReportDocument.OrderedSequence.OfType(Of ReportGridVisual).Single, GraficoRiaperto.ReportGridVisual)
+        Assert.Equal(TipoMultichartLinkedToGrid.Pie2D, GraficoRiaperto.TipoMultichartLinkedToGrid)
+        Assert.NotNull(GraficoRiaperto.Image)
+        ' Drawn again from the reopened grid, it finds the same five amounts.
+        GraficoRiaperto.Crea_Bitmap_DaVettoriale(Ms)
+        Assert.Equal(5, GraficoRiaperto.InsiemeDiCelleInChartSezionato.Count)
+
+        ' The gauge's layers belong to the reopened gauge, and the scale follows the same cell.
+        Dim GaugeRiaperto As MultiGauge = Riaperto.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultiGauge).Single
+        Assert.NotNull(GaugeRiaperto.Image)
+        Assert.All(GaugeRiaperto.Layers, Sub(L) Assert.Same(GaugeRiaperto, L.MultiGauge))
+        Dim Scala As ScalaGraduata = GaugeRiaperto.Layers.OfType(Of ScalaGraduata).Single(Function(S) S.LinkedCellInfo IsNot Nothing)
+        Assert.Equal(40.0, CDbl(Scala.LinkedCellInfo.AssociatedCell.Value))
+    End Sub
+
+End Class
