@@ -353,13 +353,13 @@ Public Module ProgramObjectsManagement
         End If
         Call QueryAndShowPreview(MessagingSystem, ProjectSettings, DBDataSource, "Datasource")
     End Sub
-    Public Sub OpenDBDataSourceWizard_RestoreDBDataSource(ByVal MessagingSystem As MessagingSystem, _
+    Public Function OpenDBDataSourceWizard_RestoreDBDataSource(ByVal MessagingSystem As MessagingSystem, _
                                                          ByVal DBDataSource As DBDataSource, _
                                                          ByVal ProjectSettings As ProjectSettings, _
                                                          ByVal OwnerForm As Form, _
                                                          ByVal ApriAlmenoAlivelloDato As Boolean, ByVal LivelloDato As Integer, _
                                                          ByVal EmbeddedEditing As Boolean _
-                                                         )
+                                                         ) As DBDataSourceWizardForm
         With DBDataSource
             Dim DbDataSourceWizardForm As New DBDataSourceWizardForm
             DbDataSourceWizardForm.ProjectSettings = ProjectSettings
@@ -378,8 +378,9 @@ Public Module ProgramObjectsManagement
             If ApriAlmenoAlivelloDato AndAlso LivelloDato > .QueryBuildingInfo.MaxWizardStepIniziato Then
                 .QueryBuildingInfo.MaxWizardStepIniziato = .FunzionalitaWizard.TentaAttivazioneLivelloVisibile(.QueryBuildingInfo.MaxWizardStepIniziato, LivelloDato, .StatusChanged)
             End If
+            Return DbDataSourceWizardForm
         End With
-    End Sub
+    End Function
     Public Sub OpenLoadTaskInWizard(ByVal MessagingSystem As MessagingSystem, _
                                                 ByVal DBLoadTask As DBLoadTask, _
                                                 ByVal ProjectSettings As ProjectSettings, _

@@ -93,14 +93,15 @@ Public Class DBConnectionsControl
     ''' <summary>
     ''' A new data source on the selected connection, with its structure and relationships read
     ''' from the database, opened in the data source wizard. Also the "Create and design" command
-    ''' of the load task designer.
+    ''' of the load task designer and of the report designer's page menu, which gets the wizard
+    ''' back (Nothing when no connection is selected).
     ''' </summary>
-    Public Sub CreateAndEditDBDataSourceFromCurrentConnection(ByVal MessagingSystem As MessagingSystem)
+    Public Function CreateAndEditDBDataSourceFromCurrentConnection(ByVal MessagingSystem As MessagingSystem) As DBDataSourceWizardForm
         Dim DBConnection As DBConnection = CaricaDBConnectionSelezionata()
-        If DBConnection Is Nothing Then Exit Sub
+        If DBConnection Is Nothing Then Return Nothing
         Dim DBDataSource As DBDataSource = ProgramObjectsManagement.CreaNewDBDataSourceDaConnessione(MessagingSystem, DBConnection, ProjectSettings, True, True)
-        ProgramObjectsManagement.OpenDBDataSourceWizard_RestoreDBDataSource(MessagingSystem, DBDataSource, ProjectSettings, ParentForm, False, 0, False)
-    End Sub
+        Return ProgramObjectsManagement.OpenDBDataSourceWizard_RestoreDBDataSource(MessagingSystem, DBDataSource, ProjectSettings, ParentForm, False, 0, False)
+    End Function
 
     Private Sub ButtonNewLoadTask_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNewLoadTask.Click
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonNewLoadTask_Click_IC, Initialized)

@@ -303,8 +303,9 @@ Partial Public Class DocumentEditor
 #Region "Drag and Drop immagine"
     Private Sub PictureBox_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PictureBox1.DragEnter
         If Not Initialized Then Exit Sub
-        ' Any data is accepted here; it is filtered by format only on drop.
-        e.Effect = DragDropEffects.All
+        ' Any data is accepted here, with the effect its source allows (a gauge link allows only
+        ' Link); it is filtered by format only on drop.
+        e.Effect = e.AllowedEffect
     End Sub
 
     Private Sub PictureBox_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PictureBox1.DragDrop

@@ -219,6 +219,41 @@ Partial Public Class DocumentEditor
         Esegui(Sub() ReportDesignerForm.ReportDocument.AggiungiNuovoOggetto(MessagingSystemForWinforms, NuovoOggettoDaInserireSuPagina.ReportGridVisual, RigaColonnaPaginaCorrente(), CurrentStateOfDocumentEditor.MousePositionInPageCoordinates, Nothing, Nothing, Nothing))
     End Sub
 
+    Private WithEvents WizardNuovaGriglia As DBDataSourceWizardForm
+    Private PaginaNuovaGriglia As RowColCoordinate
+    Private PosizioneNuovaGriglia As Point
+
+    ''' <summary>
+    ''' A new data source on the connection selected in the project's connections tab, in its
+    ''' wizard; once saved, a grid on it takes the place where the menu was opened.
+    ''' </summary>
+    Private Sub CreateDataSource_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CreateDataSourceToolStripMenuItem.Click
+        Esegui(Sub()
+                   If ProjectSettings Is Nothing OrElse ProjectSettings.Manager_DBCONNECTIONS Is Nothing Then
+                       MsgBox("Open the report from a project: the data source is made on the connection selected in its Connections tab", MsgBoxStyle.Information)
+                       Exit Sub
+                   End If
+                   PaginaNuovaGriglia = RigaColonnaPaginaCorrente()
+                   PosizioneNuovaGriglia = CurrentStateOfDocumentEditor.MousePositionInPageCoordinates
+                   WizardNuovaGriglia = ProjectSettings.Manager_DBCONNECTIONS.CreateAndEditDBDataSourceFromCurrentConnection(MessagingSystemForWinforms)
+                   If WizardNuovaGriglia Is Nothing Then MsgBox("Select a connection in the project's Connections tab first", MsgBoxStyle.Information)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The first save of that wizard places the grid, on a copy of the data source.
+    ''' </summary>
+    Private Sub WizardNuovaGriglia_DataSource_Saved(ByVal sender As Object, ByVal e As EventArgs) Handles WizardNuovaGriglia.DataSource_Saved
+        Esegui(Sub()
+                   WizardNuovaGriglia = Nothing
+                   Dim DataSource As DBDataSource = DirectCast(sender, DBDataSource)
+                   DataSource.Backup()
+                   Dim Copia As DBDataSource = DirectCast(Procedure.CloneObjectInMemory(DataSource), DBDataSource)
+                   Copia.Restore(MessagingSystemForWinforms, New RuntimeLinks_DBDataSource(Nothing, Nothing))
+                   ReportDesignerForm.ReportDocument.AggiungiNuovoOggetto(MessagingSystemForWinforms, NuovoOggettoDaInserireSuPagina.ReportGridVisual, PaginaNuovaGriglia, PosizioneNuovaGriglia, Copia, Nothing, Nothing)
+               End Sub)
+    End Sub
+
     Private Sub InsertImageBox_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemInsertImageBox.Click
         Esegui(Sub() ReportDesignerForm.ReportDocument.AggiungiNuovoOggetto(MessagingSystemForWinforms, NuovoOggettoDaInserireSuPagina.ReportImageBox, RigaColonnaPaginaCorrente(), CurrentStateOfDocumentEditor.MousePositionInPageCoordinates, Nothing, Nothing, Nothing))
     End Sub
@@ -605,6 +640,52 @@ Partial Public Class DocumentEditor
                    Clone.Restore(MessagingSystemForWinforms, New RuntimeLinks_GraphicText(ReportDesignerForm.ReportDocument, Nothing, Nothing, Nothing, Nothing, Nothing))
                    ReportDesignerForm.ReportDocument.AggiungiReportImageBox(MessagingSystemForWinforms, Clone, New Point(GraphicText.X + 20, GraphicText.Y + 20), New RowColCoordinate(GraphicText.PageRow, GraphicText.PageCol))
                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The text box gives way, in place, to a graphic text with its text, style and size.
+    ''' </summary>
+    Private Sub TransformIntoGraphicText_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemTransformIntoGraphicText.Click
+        Esegui(Sub()
+                   Dim TextBox As ReportTextBox = TryCast(OggettoCorrente(), ReportTextBox)
+                   If TextBox Is Nothing OrElse TextBox.StringaEDrawStyle Is Nothing Then Exit Sub
+                   Dim GraphicText As New GraphicText(ReportDesignerForm.ReportDocument)
+                   GraphicText.TextChart.StringaEDrawStyle = TextBox.StringaEDrawStyle
+                   GraphicText.TextChart.BoundingBox = New Rectangle(Point.Empty, TextBox.Size)
+                   Sostituisci(TextBox, GraphicText)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The graphic text gives way, in place, to a text box with its text, style and size.
+    ''' </summary>
+    Private Sub TransformIntoTextBox_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemTransformIntoTextBox.Click
+        Esegui(Sub()
+                   Dim GraphicText As GraphicText = TryCast(OggettoCorrente(), GraphicText)
+                   If GraphicText Is Nothing OrElse GraphicText.TextChart Is Nothing Then Exit Sub
+                   Dim TextBox As New ReportTextBox(ReportDesignerForm.ReportDocument)
+                   TextBox.StringaEDrawStyle = GraphicText.TextChart.StringaEDrawStyle
+                   TextBox.Size = GraphicText.TextChart.BoundingBox.Size
+                   Sostituisci(GraphicText, TextBox)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Nuovo takes the page, place and user name of Vecchio, which leaves the document.
+    ''' </summary>
+    Private Sub Sostituisci(ByVal Vecchio As ObjectInReportDocument, ByVal Nuovo As ObjectInReportDocument)
+        Dim Posizione As New Point(Vecchio.X, Vecchio.Y)
+        Dim Pagina As New RowColCoordinate(Vecchio.PageRow, Vecchio.PageCol)
+        Vecchio.RimuoviOggetto(MessagingSystemForWinforms)
+        CurrentStateOfDocumentEditor.PortionOfReportObject_Current = Nothing
+        With ReportDesignerForm.ReportDocument
+            If TypeOf Nuovo Is ReportTextBox Then
+                .AggiungiReportTextBox(MessagingSystemForWinforms, DirectCast(Nuovo, ReportTextBox), Posizione, Pagina)
+            Else
+                .AggiungiReportImageBox(MessagingSystemForWinforms, DirectCast(Nuovo, ReportImageBox), Posizione, Pagina)
+            End If
+        End With
+        Nuovo.UserName_ObjectInReportDocument = Vecchio.UserName_ObjectInReportDocument
     End Sub
 
     Private Sub CopyText_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemCopyText.Click

@@ -355,7 +355,8 @@ Public Class ReportDesignerForm
 
     ''' <summary>
     ''' A document that has no file yet is saved with a file dialog; a report saved for the first
-    ''' time joins the project open in the project manager.
+    ''' time or under a new name joins the project open in the project manager, whose entry for the
+    ''' old file stays as it is. The Reports list then shows the saved size and date.
     ''' </summary>
     Private Function Salva(ByVal SaveAs As Boolean) As Boolean
         With ReportDocument
@@ -366,17 +367,26 @@ Public Class ReportDesignerForm
             Dim PrimoSalvataggio As Boolean = .InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing OrElse .InformationAboutFile.NameOfAssociatedFile_InformationAboutFile = String.Empty
             Dim Esito As Boolean
             If SaveAs OrElse PrimoSalvataggio Then
+                ' The entry of the old file (the project's own, for a report opened from it) is
+                ' left alone: the document takes a new entry for the new file.
                 Dim Destinazione As New InformationAboutFile
                 Destinazione.TypeOfFile = TypeOfFile.BinaryReport
-                Esito = CentralizzatoreIO.SaveMyObject(MessagingSystemForWinforms, SaveType.SaveAs, True, ReportDocument, Destinazione, False, .InformationAboutFile)
+                Destinazione.SAVEAS_LastFolder = .InformationAboutFile.SAVEAS_LastFolder
+                Esito = CentralizzatoreIO.SaveMyObject(MessagingSystemForWinforms, SaveType.SaveAs, True, ReportDocument, Destinazione, False, Destinazione)
+                If Esito Then .InformationAboutFile = Destinazione
             Else
                 Esito = CentralizzatoreIO.SaveMyObject(MessagingSystemForWinforms, SaveType.Itself, False, ReportDocument, .InformationAboutFile, True)
             End If
             If Not Esito Then Return False
             AggiornaTitolo()
             MessagingSystemForWinforms.StatusLineSend("Report saved: " & .InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-            If PrimoSalvataggio AndAlso ProjectSettings IsNot Nothing AndAlso ProjectSettings.Manager_REPORTS IsNot Nothing Then
-                ProjectSettings.Manager_REPORTS.AddInformationAboutFile_GUIUpdate(MessagingSystemForWinforms, .InformationAboutFile)
+            If ProjectSettings IsNot Nothing AndAlso ProjectSettings.Manager_REPORTS IsNot Nothing Then
+                If SaveAs OrElse PrimoSalvataggio Then
+                    ProjectSettings.Manager_REPORTS.AddInformationAboutFile_GUIUpdate(MessagingSystemForWinforms, .InformationAboutFile)
+                Else
+                    ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
+                End If
+                ProjectSettings.Manager_REPORTS.GUIUpdate()
             End If
         End With
         Return True

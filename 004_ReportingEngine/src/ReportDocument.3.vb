@@ -74,12 +74,12 @@ Partial Public Class ReportDocument
             Case NuovoOggettoDaInserireSuPagina.NuovoBoxGrafico
                 Dim GraphicText As New GraphicText(Me)
                 AggiungiReportImageBox(MessagingSystem, GraphicText, Posizione, RowColCoordinateAncoraggio)
-                GraphicText.EditOggetto(ReportDesignerForm, Nothing)
+                GraphicText.EditOggetto(ReportDesignerForm, ReportDesignerForm.DocumentEditor1.ObjectInReportDocument_RemoteNotificationStatusChanged)
 
             Case NuovoOggettoDaInserireSuPagina.Gauge
                 Dim MultiGauge As New MultiGauge(MessagingSystem, Me)
                 AggiungiReportImageBox(MessagingSystem, MultiGauge, Posizione, RowColCoordinateAncoraggio)
-                MultiGauge.EditOggetto(ReportDesignerForm, Nothing)
+                MultiGauge.EditOggetto(ReportDesignerForm, ReportDesignerForm.DocumentEditor1.ObjectInReportDocument_RemoteNotificationStatusChanged)
 
             Case NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid
                 If ReportGridVisualParent Is Nothing Then ReportGridVisualParent = ReportGridVisualInPosizione(RowColCoordinateAncoraggio, Posizione)
@@ -102,7 +102,7 @@ Partial Public Class ReportDocument
                 End With
                 ReportDesignerForm.RigenerazioneSuperficiPagineConRidisegno(MessagingSystem, False, True)
                 ReportChanged_StatusOnly()
-                Multichart.EditOggetto(ReportDesignerForm, Nothing)
+                Multichart.EditOggetto(ReportDesignerForm, ReportDesignerForm.DocumentEditor1.ObjectInReportDocument_RemoteNotificationStatusChanged)
 
             Case NuovoOggettoDaInserireSuPagina.ReportGridVisual, NuovoOggettoDaInserireSuPagina.NewDataTable
                 If DBDataSource Is Nothing Then DBDataSource = CaricaDBDataSourceDaFile(MessagingSystem)
@@ -128,7 +128,7 @@ Partial Public Class ReportDocument
                 End With
                 ReportDesignerForm.RigenerazioneSuperficiPagineConRidisegno(MessagingSystem, False, True)
                 ReportChanged_StatusOnly()
-                If NuovoOggettoDaInserireSuPagina = NuovoOggettoDaInserireSuPagina.ReportGridVisual Then ReportGridVisual.EditOggetto(ReportDesignerForm, Nothing)
+                If NuovoOggettoDaInserireSuPagina = NuovoOggettoDaInserireSuPagina.ReportGridVisual Then ReportGridVisual.EditOggetto(ReportDesignerForm, ReportDesignerForm.DocumentEditor1.ObjectInReportDocument_RemoteNotificationStatusChanged)
 
             Case Else
                 MessagingSystem.StoreMultilineErrorText("Unexpected type of new object: " & NuovoOggettoDaInserireSuPagina.ToString)
