@@ -21,6 +21,10 @@ Public Class JoinPathSelectionControl
     Friend WithEvents TreeViewPartizioni As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False}
     Friend WithEvents TextBoxQueryPartizione As New TextBox With {.Dock = DockStyle.Bottom, .Height = 240, .Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Both, .WordWrap = False}
     Private RelationshipSetSelectorForm As RelationshipSetSelectorForm
+    ''' <summary>
+    ''' The relationship set whose partitions are listed.
+    ''' </summary>
+    Private JoinPathClusterPartizionato As JoinPathCluster
 
     Public Sub New()
         Dim PanelPartizioni As New Panel With {.Dock = DockStyle.Right, .Width = 380}
@@ -52,8 +56,9 @@ Public Class JoinPathSelectionControl
             MessagingSystemForWinforms.StartMessagingLoop()
             G_ProviderIconeTreeview.AssociaTreeView(TreeViewPartizioni)
             With DBDataSource.QueryBuildingInfo
-                ' The fields checked in the design give the objects in use.
-                .UniverseOfDBItemsUsed.FillUpdateUniverseOfDBItemsUsed(.UniverseOfDBItemsComplete, False)
+                ' The fields checked in the design give the objects in use. Not on a restore: the
+                ' saved paths are subsets of the used universe, which a refill would empty.
+                If Not RestoreMode Then .UniverseOfDBItemsUsed.FillUpdateUniverseOfDBItemsUsed(.UniverseOfDBItemsComplete, False)
                 With PannelloRelationshipsControl1
                     .ProjectSettings = ProjectSettings
                     .ModalitaPannelloRelazioni = PublicEnumerations.ModalitaPannelloRelazioni.SelezionePath_Universe
@@ -133,6 +138,7 @@ Public Class JoinPathSelectionControl
         TextBoxQueryPartizione.Clear()
         With DBDataSource.QueryBuildingInfo
             .PartizioneOGemmazioneCorrente = Nothing
+            JoinPathClusterPartizionato = .JoinPathClusterCorrente
             PannelloRelationshipsControl1.GruppoRelazioniDaEvidenziare = Nothing
             If .JoinPathClusterCorrente IsNot Nothing AndAlso .JoinPathClusterCorrente.UnaJoinPath IsNot Nothing Then
                 PannelloRelationshipsControl1.GruppoRelazioniDaEvidenziare = .JoinPathClusterCorrente.DBRelationships
@@ -151,7 +157,12 @@ Public Class JoinPathSelectionControl
                     TreeViewPartizioni.Nodes.Add(Nodo)
                 Next
                 TreeViewPartizioni.ExpandAll()
-                If TreeViewPartizioni.Nodes.Count > 0 Then TreeViewPartizioni.SelectedNode = TreeViewPartizioni.Nodes(0)
+                If TreeViewPartizioni.Nodes.Count > 0 Then
+                    ' Set here too: a tree view without its handle yet raises no AfterSelect.
+                    .PartizioneOGemmazioneCorrente = DirectCast(TreeViewPartizioni.Nodes(0).Tag, IOggettoConQueryProcessor)
+                    TextBoxQueryPartizione.Text = .PartizioneOGemmazioneCorrente.DBQuery.QueryText
+                    TreeViewPartizioni.SelectedNode = TreeViewPartizioni.Nodes(0)
+                End If
             End If
         End With
         PannelloRelationshipsControl1.Draw()
@@ -159,7 +170,8 @@ Public Class JoinPathSelectionControl
 
     Private Sub TreeViewPartizioni_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeViewPartizioni.AfterSelect
         Dim PartizioneOGemmazione As IOggettoConQueryProcessor = TryCast(e.Node.Tag, IOggettoConQueryProcessor)
-        If PartizioneOGemmazione Is Nothing Then Exit Sub
+        ' Under Mono a tree view selects its node again when it gets its handle: that is no choice.
+        If PartizioneOGemmazione Is Nothing OrElse PartizioneOGemmazione Is DBDataSource.QueryBuildingInfo.PartizioneOGemmazioneCorrente Then Exit Sub
         DBDataSource.QueryBuildingInfo.PartizioneOGemmazioneCorrente = PartizioneOGemmazione
         TextBoxQueryPartizione.Text = PartizioneOGemmazione.DBQuery.QueryText
         If Initialized Then DBDataSource.SegnalaModificatoImpostaStepEProgresso()
@@ -169,7 +181,7 @@ Public Class JoinPathSelectionControl
     ''' The user chose another relationship set (RelationshipSetSelectorForm has made it current).
     ''' </summary>
     Private Sub JoinPathClusterCorrente_Changed(ByVal sender As Object, ByVal e As EventArgs)
-        If Not Initialized Then Exit Sub
+        If Not Initialized OrElse DBDataSource.QueryBuildingInfo.JoinPathClusterCorrente Is JoinPathClusterPartizionato Then Exit Sub
         MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf JoinPathClusterCorrente_Changed_IC, Initialized)
     End Sub
 

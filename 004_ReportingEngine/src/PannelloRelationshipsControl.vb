@@ -883,9 +883,11 @@ Public Class PannelloRelationshipsControl
         End If
     End Sub
 
+    ''' <summary>
+    ''' A new size is no change of the design: the steps of a wizard that follow it stay as they are.
+    ''' </summary>
     Public Sub PictureBox1_SizeChanged_IC()
         Me.Draw()
-        Me.Status_RemoteNotificationStatusChanged.Invoke(Me, System.EventArgs.Empty)
     End Sub
 
     Private Sub ToolStripMenuItemMapOfRelationships_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemMapOfRelationships.Click
