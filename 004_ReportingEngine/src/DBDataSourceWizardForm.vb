@@ -2,10 +2,11 @@ Imports AppBasics
 
 ''' <summary>
 ''' Wizard that builds a data source (J46). Its steps: the designer (objects, relationships and
-''' fields: QueryDesignControl), the join path (JoinPathSelectionControl), the query
-''' (QueryManualRefinementsControl) and the custom transform (ProgrammaticETLControl). Save writes
-''' the data source to its .ds file or, when the wizard edits a data source embedded in a report
-''' (EmbeddedEditing), hands it back through DataSource_Saved only.
+''' fields: QueryDesignControl), the join path (JoinPathSelectionControl), the conditions
+''' (QueryConditionsControl), the query (QueryManualRefinementsControl) and the custom transform
+''' (ProgrammaticETLControl). Save writes the data source to its .ds file or, when the wizard edits
+''' a data source embedded in a report (EmbeddedEditing), hands it back through DataSource_Saved
+''' only.
 ''' </summary>
 Public Class DBDataSourceWizardForm
     Inherits DBDataSourceWizardFormBase
@@ -23,12 +24,13 @@ Public Class DBDataSourceWizardForm
 
     Friend WithEvents QueryDesignControl1 As New QueryDesignControl
     Friend WithEvents JoinPathSelectionControl1 As New JoinPathSelectionControl
+    Friend WithEvents QueryConditionsControl1 As New QueryConditionsControl
     Friend WithEvents QueryManualRefinementsControl1 As New QueryManualRefinementsControl
     Friend WithEvents ProgrammaticETLControl1 As New ProgrammaticETLControl
     Friend WithEvents ButtonViewData As New System.Windows.Forms.Button With {.Size = New Size(95, 26), .Text = "View data"}
 
     Public Sub New()
-        CostruisciFinestra(New Control() {QueryDesignControl1, JoinPathSelectionControl1, QueryManualRefinementsControl1, ProgrammaticETLControl1}, New Button() {ButtonViewData}, "DBDataSourceWizardForm", "Data source")
+        CostruisciFinestra(New Control() {QueryDesignControl1, JoinPathSelectionControl1, QueryConditionsControl1, QueryManualRefinementsControl1, ProgrammaticETLControl1}, New Button() {ButtonViewData}, "DBDataSourceWizardForm", "Data source")
     End Sub
 
     Protected Overrides ReadOnly Property DataSourceInEdit As DBDataSource
@@ -56,6 +58,9 @@ Public Class DBDataSourceWizardForm
         JoinPathSelectionControl1.ProjectSettings = ProjectSettings
         JoinPathSelectionControl1.DBDataSource = DBDataSource
         JoinPathSelectionControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
+        QueryConditionsControl1.ProjectSettings = ProjectSettings
+        QueryConditionsControl1.DBDataSource = DBDataSource
+        QueryConditionsControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
         QueryManualRefinementsControl1.ProjectSettings = ProjectSettings
         QueryManualRefinementsControl1.DBDataSource = DBDataSource
         QueryManualRefinementsControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
@@ -64,8 +69,9 @@ Public Class DBDataSourceWizardForm
         ProgrammaticETLControl1.MessagingSystemForWinforms = MessagingSystemForWinforms
         AggiungiStep("1. Design", QueryDesignControl1)
         AggiungiStep("2. Join path", JoinPathSelectionControl1)
-        AggiungiStep("3. Query", QueryManualRefinementsControl1)
-        AggiungiStep("4. Transform", ProgrammaticETLControl1)
+        AggiungiStep("3. Conditions", QueryConditionsControl1)
+        AggiungiStep("4. Query", QueryManualRefinementsControl1)
+        AggiungiStep("5. Transform", ProgrammaticETLControl1)
     End Sub
 
     Protected Overrides Sub AggiungiAlProject(ByVal InformationAboutFile As InformationAboutFile)

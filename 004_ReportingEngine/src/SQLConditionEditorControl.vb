@@ -89,7 +89,25 @@ Imports System.Windows.Forms
         Initialized = True
     End Sub
 
+    ''' <summary>
+    ''' Keeps the grid points holding a control, with the condition's text or the operator, in
+    ''' QueryBuildingInfo for Restore_SQLConditionEditorControl.
+    ''' </summary>
     Public Sub Backup_SQLConditionEditorControl()
+        If Me.PuntiGriglia Is Nothing Then Return
+        With Me.DBDataSource.QueryBuildingInfo
+            If .RuntimeRetrievalInfo_QueryBuildingInfo Is Nothing Then .RuntimeRetrievalInfo_QueryBuildingInfo = New RuntimeRetrievalInfo_QueryBuildingInfo
+            .RuntimeRetrievalInfo_QueryBuildingInfo.PuntiGrigliaConControlli = New List(Of PuntoGriglia)
+            For Each PuntoGriglia As PuntoGriglia In Me.PuntiGriglia
+                If PuntoGriglia.ControlloAssociato Is Nothing Then Continue For
+                If TypeOf PuntoGriglia.ControlloAssociato Is ControlloCondizione Then
+                    PuntoGriglia.Condizione = CType(PuntoGriglia.ControlloAssociato, ControlloCondizione).TextBoxCondition.Text
+                Else
+                    PuntoGriglia.OperatoreCorrente = CType(PuntoGriglia.ControlloAssociato, ControlloOperatore).OperatoreCorrente
+                End If
+                .RuntimeRetrievalInfo_QueryBuildingInfo.PuntiGrigliaConControlli.Add(PuntoGriglia)
+            Next
+        End With
     End Sub
 
     Public Sub Restore_SQLConditionEditorControl()
