@@ -151,8 +151,9 @@ Public Class TextFileEditControl
     Private Sub InteractiveControls2(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBoxTesto.TextChanged
         If Not Initialized Then Exit Sub
         With StringaEDrawStyle
-            ' RichTextBox breaks lines with LF only, so "a" LF "b" is stored as "a" CR LF "b".
-            .Stringa = RichTextBoxTesto.Text.Replace(vbLf, vbNewLine)
+            ' RichTextBox breaks lines with LF only (with CR LF under Mono), so "a" LF "b" and
+            ' "a" CR LF "b" are both stored as "a" CR LF "b".
+            .Stringa = RichTextBoxTesto.Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbNewLine)
             ' Both notification handlers must be assigned before the first edit after
             ' initialization, since they are invoked without a null check.
             Stringa_RemoteNotificationStatusChanged.Invoke(Me.StringaEDrawStyle, EventArgs.Empty)
