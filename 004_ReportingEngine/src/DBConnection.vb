@@ -254,10 +254,23 @@ Imports System.Text
     End Function
 
     ''' <summary>
+    ''' The words PostgreSQL reserves: as a name they must be delimited (order, user, group ...).
+    ''' </summary>
+    Private Shared ReadOnly ParoleRiservatePostgreSQL As New HashSet(Of String)((
+        "all analyse analyze and any array as asc asymmetric authorization binary both case cast check collate collation " &
+        "column concurrently constraint create cross current_catalog current_date current_role current_schema current_time " &
+        "current_timestamp current_user default deferrable desc distinct do else end except false fetch for foreign freeze " &
+        "from full grant group having ilike in initially inner intersect into is isnull join lateral leading left like limit " &
+        "localtime localtimestamp natural not notnull null offset on only or order outer overlaps placing primary references " &
+        "returning right select session_user similar some symmetric system_user table tablesample then to trailing true " &
+        "union unique user using variadic verbose when where window with").Split(" "c), StringComparer.Ordinal)
+
+    ''' <summary>
     ''' Delimits a name for SQL text in the dialect of the connection: [x] for SQL Server and
     ''' Access, `x` for MySQL, "x" for the others; a delimiter inside the name is doubled. With
     ''' SempreDelimita False the name is delimited only when it needs it (a name the database
-    ''' would not read back as written), and a name already delimited is returned as it is.
+    ''' would not read back as written, or a word PostgreSQL reserves), and a name already
+    ''' delimited is returned as it is.
     ''' </summary>
     Public Function DelimitaNome(Nome As String, SempreDelimita As Boolean) As String
         Dim Sinistro As String, Destro As String
@@ -278,9 +291,25 @@ Imports System.Text
             Else
                 NomeSemplice = "^[A-Za-z_][A-Za-z0-9_]*$"
             End If
-            If System.Text.RegularExpressions.Regex.IsMatch(Nome, NomeSemplice) Then Return Nome
+            If System.Text.RegularExpressions.Regex.IsMatch(Nome, NomeSemplice) AndAlso Not (SintassiPostgreSQL() AndAlso ParoleRiservatePostgreSQL.Contains(Nome)) Then Return Nome
         End If
         Return Sinistro & Nome.Replace(Destro, Destro & Destro) & Destro
+    End Function
+
+    ''' <summary>
+    ''' The SQL expression Espressione as text, NULL as the empty string, in the dialect of the
+    ''' connection: iif/IsNull/cstr for Access, ISNULL/CAST for SQL Server, IFNULL/CAST for MySQL,
+    ''' COALESCE/CAST for the others.
+    ''' </summary>
+    Public Function EspressioneComeTesto(Espressione As String) As String
+        Select Case TypeOfConnection_Inferred
+            Case TypeOfConnection.Access, TypeOfConnection.AccessOdbc, TypeOfConnection.Excel, TypeOfConnection.MSExcel92
+                Return "iif(IsNull(" & Espressione & "),"""",cstr(" & Espressione & "))"
+        End Select
+        If SintassiSQLServerAccess() Then Return "ISNULL(CAST(" & Espressione & " AS nvarchar(max)),'')"
+        If SintassiMySQL() Then Return "IFNULL(CAST(" & Espressione & " AS CHAR),'')"
+        If SintassiPostgreSQL() Then Return "COALESCE(CAST(" & Espressione & " AS varchar),'')"
+        Return "COALESCE(CAST(" & Espressione & " AS VARCHAR(4000)),'')"
     End Function
 
     ''' <summary>

@@ -185,10 +185,8 @@ Public Class UnionQueryMaker
 
                             If Me.CheckBoxConvertAllToText.Checked Then
                                 ' Null becomes an empty string and any other value becomes text,
-                                ' so every branch yields text columns.
-                                SbSelect.Append(vbNewLine & AppBasics.VariabiliGlobali.G_MyTab & "iif(IsNull(" & _
-                                                         DbConnectionUnica.DelimitaNome(FieldNameInObjectSQL, True) & _
-                                                         "),""""" & ",cstr(" & DbConnectionUnica.DelimitaNome(FieldNameInObjectSQL, True) & "))" & Asstring & ",")
+                                ' in the connection's dialect, so every branch yields text columns.
+                                SbSelect.Append(vbNewLine & AppBasics.VariabiliGlobali.G_MyTab & DbConnectionUnica.EspressioneComeTesto(DbConnectionUnica.DelimitaNome(FieldNameInObjectSQL, True)) & Asstring & ",")
                             Else
                                 SbSelect.Append(vbNewLine & AppBasics.VariabiliGlobali.G_MyTab & DbConnectionUnica.DelimitaNome(FieldNameInObjectSQL, True) & Asstring & ",")
                             End If
@@ -202,9 +200,7 @@ Public Class UnionQueryMaker
                         If DBObject.DBFields.ListaKey_Oggetti.ContainsKey(FieldNameInObjectSQL) Then
 
                             If Me.CheckBoxConvertAllToText.Checked Then
-                                SbSelect.Append("iif(IsNull(" & _
-                                                         DbConnectionUnica.DelimitaNome(FieldNameInObjectSQL, True) & _
-                                                         "),""""" & ",cstr(" & DbConnectionUnica.DelimitaNome(FieldNameInObjectSQL, True) & "))" & Asstring & ",")
+                                SbSelect.Append(DbConnectionUnica.EspressioneComeTesto(DbConnectionUnica.DelimitaNome(FieldNameInObjectSQL, True)) & Asstring & ",")
                             Else
                                 SbSelect.Append(DbConnectionUnica.DelimitaNome(FieldNameInObjectSQL, True) & ",")
                             End If
