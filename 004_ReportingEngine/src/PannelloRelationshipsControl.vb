@@ -623,7 +623,11 @@ Public Class PannelloRelationshipsControl
                 Return
         End Select
 
+        ' The objects on the panel are set out on the ellipse, so that those just placed do not
+        ' all lie at the same spot.
+        Me.PosizionaAlfabeticamenteSecondoEllisse()
         Me.CreaDistruggiMiniature_DeterminaTipiFieldsNewObjects(False, Me.ParentForm)
+        Me.RiposizionaMiniatureSuPannello()
         Me.ReloadTreeViewDBObjectsApplyingCurrentTypeOfDBObjectFiltering()
 
         If Not Me.UniverseOfDBItemsUsed Is Me.UniverseOfDBItemsComplete Then DirectCast(Me.UniverseOfDBItemsUsed, UniverseOfDBItemsUsed).FillUpdateUniverseOfDBItemsUsed(Me.UniverseOfDBItemsComplete, True)
