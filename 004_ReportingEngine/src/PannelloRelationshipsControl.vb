@@ -384,6 +384,7 @@ Public Class PannelloRelationshipsControl
                 ' shows in both places.
                 DBObject.RemoveAllTreeNodes()
             Next
+            Me.InfoDragDrop.DeEvidenziaTutto()
         End If
 
         Dim ListaTuttiDBObjectsSenzaFields As List(Of DBObject)
@@ -1126,9 +1127,9 @@ Public Class PannelloRelationshipsControl
             'drag and drop
             If .dragBoxFromMouseDown <> Rectangle.Empty Then
 
-                ' DoDragDrop blocks until the drop ends. PictureBox1_DragDrop_IC therefore still
-                ' sees the highlighted nodes in InfoDragDrop.NodiEvidenziati, and DeEvidenziaTutto
-                ' clears them only after the drop is done. Keep this order.
+                ' Under Mono the drop can arrive after DoDragDrop has returned, so the highlighted
+                ' nodes in InfoDragDrop.NodiEvidenziati, which PictureBox1_DragDrop_IC places, stay
+                ' highlighted here: the drop clears them, or the next click.
                 If Not .dragBoxFromMouseDown.Contains(e.X, e.Y) Then
 
                     ' Reset the drag rectangle when the mouse pointer has
@@ -1138,9 +1139,6 @@ Public Class PannelloRelationshipsControl
                     ' Start the drag-and-drop operation with a cursor change
                     ' and a drag-and-drop effect.
                     If Not .TreeViewMouseDown Is Nothing Then .TreeViewMouseDown.DoDragDrop(Me.InfoDragDrop.TreeViewMouseDown.SelectedNode.Text, DragDropEffects.All)
-
-                    'Passato questo punto il mouse alzato tornerà semplicemente al padre senza aver toccato il TreeViewMouseUp
-                    .DeEvidenziaTutto()
                 End If
 
 
