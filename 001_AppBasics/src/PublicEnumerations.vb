@@ -1385,7 +1385,6 @@ Public Module PublicEnumerations
     DesignerLoadTask
     JoinPathDisplayerInDesignerQuery
     JoinPathDisplayerInDesignerLoadTask
-    OnModuleActivation
     SelezionePath_SpecificDBObject
     SelezionePath_Universe
     UniverseOfDBItems_Viewer
@@ -1393,6 +1392,7 @@ Public Module PublicEnumerations
     Query = DesignerQuery
     DBDesigner = DesignerQuery
     LoadTask = DesignerLoadTask
+    OnModuleActivation = DesignerLoadTask
   End Enum
 
   Public Enum WorkingModeDBReader

@@ -175,6 +175,8 @@ Public Class LoadTaskDesignControl
 				End If
 			End With
 			Dim DBObjectDataSource As DBObject_QueryResult = DBDataSource.DBObjectResultingFromQueryOrETL
+			' The transformed result of a data source has no name of its own: it takes the file's.
+			If DBObjectDataSource.Name_DBObject Is Nothing Then DBObjectDataSource.Name_DBObject = IO.Path.GetFileNameWithoutExtension(NomeFile)
 			DBObjectDataSource.VirtualDBObjectProperties.DBDataSourceRemota = DBDataSource
 			With DBLoadTask.QueryBuildingInfo.UniverseOfDBItemsComplete
 				If .DBObjects.ContainsKey(DBObjectDataSource.KeyDBObject) Then
