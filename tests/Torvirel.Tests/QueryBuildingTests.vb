@@ -1,0 +1,152 @@
+Imports ReportingEngine
+Imports AppBasics.PublicEnumerations
+Imports System.Text
+Imports System.Windows.Forms
+
+''' <summary>
+''' The data source's query built by the wizard (issue 9): the objects and fields of the design,
+''' the relationship set DBDataSource.SelectionExaminationAndPossibleGeneration finds, the
+''' partition GeneratorePartizioniJoinPath makes of it and the conditions of SQLConditionEditorControl,
+''' written by the partition's QueryProcessor as the Query step writes them. Each test builds its own
+''' schema, with customers, a table named "order" and products, on the database TORVIREL_PG names.
+''' </summary>
+Public Class QueryBuildingTests
+    Implements IDisposable
+
+    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
+
+    Private ReadOnly Ms As New MessagingSystem
+    Private ReadOnly Schema As String = "tvquery_" & Guid.NewGuid.ToString("N").Substring(0, 12)
+    Private ReadOnly Connessione As DBConnection
+    Private ReadOnly DataSource As DBDataSource
+
+    Public Sub New()
+        Procedures_Application.CaricamentoVariabiliGlobali()
+        Connessione = New DBConnection With {.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET, .StringaConnessione = StringaConnessione}
+        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
+        Esegui("CREATE SCHEMA " & Schema)
+        Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, name varchar(40), city varchar(40))")
+        Esegui("CREATE TABLE " & Schema & ".""order"" (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), amount numeric(10,2))")
+        Esegui("CREATE TABLE " & Schema & ".products (id integer PRIMARY KEY, name varchar(40))")
+        For Each Cliente As Object() In {New Object() {1, "Anna", "Rome"}, New Object() {2, "Bruno", "Milan"}, New Object() {3, "Carla", "Rome"}}
+            Esegui("INSERT INTO " & Schema & ".customers VALUES (@p0, @p1, @p2)", Cliente)
+        Next
+        For Each Ordine As Object() In {New Object() {10, 1, 3.5D}, New Object() {11, 1, 12D}, New Object() {12, 2, 25D}, New Object() {13, 3, 120D}}
+            Esegui("INSERT INTO " & Schema & ".""order"" VALUES (@p0, @p1, @p2)", Ordine)
+        Next
+        ' The data source as the wizard starts it: the connection's structure read, then restored.
+        Connessione.KeyAndOLEDBDataTypesOnFirstConnection(Ms)
+        DataSource = New DBDataSource(Ms, Connessione)
+        DataSource.ExtractionInfo = New ExtractionInfo(Connessione)
+        Call New DBExtractor(DataSource.ExtractionInfo).FillDBStructureUpdatingExistingUniverse(Ms, True, Nothing)
+        DataSource.Restore(Ms, New RuntimeLinks_DBDataSource(Nothing, Nothing))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Esegui("DROP SCHEMA " & Schema & " CASCADE")
+        Connessione.CloseConnectionIfApplicable(Ms)
+    End Sub
+
+    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
+        Connessione.ReOPENConnectionSeNecessario(Ms)
+        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
+            Comando.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The rows of a query, each as its values joined by "|", sorted.
+    ''' </summary>
+    Private Function Righe(TestoSQL As String) As List(Of String)
+        Dim Lette As New List(Of String)
+        Using Comando = Connessione.CreaComandoConParametri(TestoSQL)
+            Using Reader = Comando.ExecuteReader()
+                While Reader.Read()
+                    Dim Valori(Reader.FieldCount - 1) As Object
+                    Reader.GetValues(Valori)
+                    Lette.Add(String.Join("|", Valori.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture))))
+                End While
+            End Using
+        End Using
+        Lette.Sort(StringComparer.Ordinal)
+        Return Lette
+    End Function
+
+    Private Function Campo(Tabella As String, Nome As String) As DBField
+        Dim Oggetto As DBObject = DataSource.QueryBuildingInfo.UniverseOfDBItemsComplete.DBObjects.Values.Single(Function(o) o.NomeSchema = Schema AndAlso o.Name_DBObject = Tabella)
+        Return Oggetto.DBFields.ListaKey_Oggetti(Nome)
+    End Function
+
+    ''' <summary>
+    ''' What the design step leaves: the objects of the fields on the panel, the fields checked.
+    ''' </summary>
+    Private Sub Progetta(ParamArray Campi As DBField())
+        For Each DBField As DBField In Campi
+            DBField.DBObject.DBObjectRoleInDesigner = DBObjectRoleInDesigner.OnPanel
+            DBField.CheckedForInclusionInQuery = True
+        Next
+        With DataSource.QueryBuildingInfo
+            .UniverseOfDBItemsUsed.FillUpdateUniverseOfDBItemsUsed(.UniverseOfDBItemsComplete, True)
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub JoinPathWithACondition_OnAValuePicked_GivesTheQuery_ThatReadsTheRowsOfTheJoin()
+        Dim Citta As DBField = Campo("customers", "city")
+        Progetta(Campo("customers", "name"), Citta, Campo("order", "amount"))
+        Assert.Equal(PathGenerationResult.PathAlreadyPresent, DataSource.SelectionExaminationAndPossibleGeneration(Ms, New TreeView, New GroupBox, Nothing))
+        Dim Generatore As New GeneratorePartizioniJoinPath With {.DBDataSource = DataSource}
+        Generatore.CreaPartizioni_Visualizza(Ms, False)
+        Dim Partizione As IOggettoConQueryProcessor = Generatore.PartizioneResiduale
+
+        ' The value picked among the field's distinct values, in a condition ANDed with another.
+        Dim Valori As New RichTextBox
+        Citta.ScanDistinctSuRichTextBox(Ms, Nothing, Nothing, UseOfCustomQuery.UseStandardQuery, Citta.DBObject.DBConnectionEstrazione, Connessione, Valori, False, True)
+        Dim ValoriLetti As String() = Valori.Lines.Select(Function(l) l.Trim).Where(Function(l) l <> String.Empty).ToArray
+        Assert.Equal({"'Milan'", "'Rome'"}, ValoriLetti)
+        Dim Ammontare As String = Campo("order", "amount").NameFieldWithObject(False, NameUsageInSQL.SelectField)
+        DataSource.QueryBuildingInfo.RuntimeRetrievalInfo_QueryBuildingInfo = New RuntimeRetrievalInfo_QueryBuildingInfo With {.PuntiGrigliaConControlli = New List(Of PuntoGriglia) From {
+            New PuntoGriglia With {.IndiceGuidaOrizzontale = 0, .Condizione = Citta.NameFieldWithObject(False, NameUsageInSQL.SelectField) & " = " & ValoriLetti(1)},
+            New PuntoGriglia With {.IndiceGuidaOrizzontale = 1, .OperatoreCorrente = ListaOperatori.AND_Sql},
+            New PuntoGriglia With {.IndiceGuidaOrizzontale = 2, .Condizione = Ammontare & " >= 10"}}}
+        Using Finestra As New Form
+            Dim Editor As New SQLConditionEditorControl With {
+                .DBDataSource = DataSource,
+                .MessagingSystemForWinforms = New MessagingSystemForWinforms(Finestra, New ToolStripStatusLabel, New ToolStripStatusLabel, New ToolStripProgressBar, Nothing),
+                .CondizioniChanged = Sub(s, e) Return}
+            Editor.Initialize_SQLConditionEditorControl()
+            Editor.Restore_SQLConditionEditorControl()
+            Editor.AggiornaEspressioneLogicaEtIntepreta()
+        End Using
+
+        Dim Query As New StringBuilder
+        With DataSource.QueryBuildingInfo
+            Partizione.QueryProcessor.CondizionaQuerySQL(Ms, Query, .ReplicheQuerySuCondizioni, Partizione.DBQuery.QueryText, Connessione, .UniverseOfDBItemsUsed.DBRelationshipsTraCoppieDBObjects)
+        End With
+        Assert.Contains(Schema & ".""order""", Query.ToString)
+        Assert.Contains("INNER JOIN ", Query.ToString)
+        Assert.Equal({"Anna|Rome|12.00", "Carla|Rome|120.00"}, Righe(Query.ToString))
+    End Sub
+
+    <Fact>
+    Public Sub NoObject_OrObjectsWithNoRelationship_GiveTheProgramsMessage_AndNoRelationshipSet()
+        Progetta()
+        Assert.Equal(PathGenerationResult.NoDBObjectPresent, DataSource.SelectionExaminationAndPossibleGeneration(Ms, New TreeView, New GroupBox, Nothing))
+        Assert.Contains("No object selected", Ms.MultiLineTextForInfo.ToString)
+
+        Progetta(Campo("customers", "name"), Campo("products", "name"))
+        Assert.Equal(PathGenerationResult.IsolatedDBObjectPresent, DataSource.SelectionExaminationAndPossibleGeneration(Ms, New TreeView, New GroupBox, Nothing))
+        Assert.Contains("Isolated objects", Ms.MultiLineTextForInfo.ToString)
+        Assert.Null(DataSource.QueryBuildingInfo.JoinPathClusterCorrente)
+    End Sub
+
+    <Fact>
+    Public Sub UnionOfTheTablesConvertedToText_InPostgreSQLsDialect_Runs()
+        Dim Ordini As String = Campo("order", "amount").DBObject.NameSchemaObject
+        Assert.Equal(Schema & ".""order""", Ordini)
+        Dim Unione As String = "SELECT " & Connessione.EspressioneComeTesto(Connessione.DelimitaNome("id", True)) & " AS " & Connessione.DelimitaNome("user", False) & " FROM " & Schema & ".customers" &
+            " UNION SELECT " & Connessione.EspressioneComeTesto(Connessione.DelimitaNome("amount", True)) & " FROM " & Ordini
+        Assert.Equal({"1", "12.00", "120.00", "2", "25.00", "3", "3.50"}, Righe(Unione))
+    End Sub
+
+End Class
