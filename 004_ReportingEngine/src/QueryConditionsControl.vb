@@ -123,7 +123,9 @@ Public Class QueryConditionsControl
         Dim DBField As DBField = DBFieldScelto()
         If DBField Is Nothing Then Exit Sub
         DBField.SetupCustomQueryForDistinctExtraction(ParentForm, ProjectSettings, PublicEnumerations.UseOfCustomQuery.ExtractValuesForFiltering, DBField.DBObject.DBConnectionEstrazione)
-        DBDataSource.SegnalaModificatoImpostaStepEProgresso()
+        ' The field's custom query is saved with the data source; the query of the data source is
+        ' the same, so the later steps stay.
+        DBDataSource.StatusChanged = True
     End Sub
 
     Private Sub RichTextBoxValues_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles RichTextBoxValues.MouseDoubleClick
