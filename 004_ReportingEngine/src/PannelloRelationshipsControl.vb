@@ -384,6 +384,7 @@ Public Class PannelloRelationshipsControl
                 ' shows in both places.
                 DBObject.RemoveAllTreeNodes()
             Next
+            Me.InfoDragDrop.DeEvidenziaTutto()
         End If
 
         Dim ListaTuttiDBObjectsSenzaFields As List(Of DBObject)
@@ -623,7 +624,11 @@ Public Class PannelloRelationshipsControl
                 Return
         End Select
 
+        ' The objects on the panel are set out on the ellipse, so that those just placed do not
+        ' all lie at the same spot.
+        Me.PosizionaAlfabeticamenteSecondoEllisse()
         Me.CreaDistruggiMiniature_DeterminaTipiFieldsNewObjects(False, Me.ParentForm)
+        Me.RiposizionaMiniatureSuPannello()
         Me.ReloadTreeViewDBObjectsApplyingCurrentTypeOfDBObjectFiltering()
 
         If Not Me.UniverseOfDBItemsUsed Is Me.UniverseOfDBItemsComplete Then DirectCast(Me.UniverseOfDBItemsUsed, UniverseOfDBItemsUsed).FillUpdateUniverseOfDBItemsUsed(Me.UniverseOfDBItemsComplete, True)
@@ -883,9 +888,11 @@ Public Class PannelloRelationshipsControl
         End If
     End Sub
 
+    ''' <summary>
+    ''' A new size is no change of the design: the steps of a wizard that follow it stay as they are.
+    ''' </summary>
     Public Sub PictureBox1_SizeChanged_IC()
         Me.Draw()
-        Me.Status_RemoteNotificationStatusChanged.Invoke(Me, System.EventArgs.Empty)
     End Sub
 
     Private Sub ToolStripMenuItemMapOfRelationships_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemMapOfRelationships.Click
@@ -1120,9 +1127,9 @@ Public Class PannelloRelationshipsControl
             'drag and drop
             If .dragBoxFromMouseDown <> Rectangle.Empty Then
 
-                ' Under Mono DoDragDrop returns before the drop reaches the panel, so the highlighted
-                ' nodes in InfoDragDrop.NodiEvidenziati stay for PictureBox1_DragDrop_IC, which takes
-                ' them off the list; the next press clears what a drag let go elsewhere leaves.
+                ' Under Mono the drop can arrive after DoDragDrop has returned, so the highlighted
+                ' nodes in InfoDragDrop.NodiEvidenziati, which PictureBox1_DragDrop_IC places, stay
+                ' highlighted here: the drop clears them, or the next click.
                 If Not .dragBoxFromMouseDown.Contains(e.X, e.Y) Then
 
                     ' Reset the drag rectangle when the mouse pointer has
