@@ -562,36 +562,46 @@ Public Class Form1
     ''' re-armed.
     ''' </summary>
     Public Sub EsecuzioneEventi(ByVal EventiDaEseguire As List(Of ScheduledEvent))
-        ' Every element of the list must be a DailyEvent, because of the loop variable's type.
-        For Each Evento As DailyEvent In EventiDaEseguire
+        ' Daily and triggered events (the monitor's "Execute now > All") share ScheduledEvent.
+        For Each Evento As ScheduledEvent In EventiDaEseguire
             With Evento
                 If G_ProgramInformation.ExecutedToday.ContainsKey(.Key_ScheduledEvent) = False Then
                     G_ProgramInformation.ExecutedToday.Add(.Key_ScheduledEvent)
                 End If
             End With
         Next
-        ' All events in one batch are logged with the same timestamp.
-        Dim TimeEsecuzioneEventi As DateTime = Now
-        For Each DailyEvent As DailyEvent In EventiDaEseguire
-            Try
-                Me.MessagingSystemForWinforms.StoreMultiLineInfoText(TimeEsecuzioneEventi.ToShortDateString & " " & TimeEsecuzioneEventi.ToLongTimeString & " " & DailyEvent.Key_ScheduledEvent & vbNewLine)
-                Me.ExecuteEvent(DailyEvent)
-            Catch ex As Exception
-                Me.MessagingSystemForWinforms.StoreMultilineErrorText(AppBasics.Procedures_Application.ExpandException(ex))
-                DirectCast(DailyEvent, ScheduledEvent).LastExecutionHasErrors = True
-            End Try
-            Me.NotifyEvent(Me.MessagingSystemForWinforms, DailyEvent)
-            Try
-                Dim ProjectSettings As ReportingEngine.ProjectSettings = DirectCast(DailyEvent.ProjectSettings, ReportingEngine.ProjectSettings)
-                ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
-            Catch ex As Exception
-                Me.MessagingSystemForWinforms.StoreMultilineErrorText(AppBasics.Procedures_Application.ExpandException(ex))
-            End Try
-        Next
-        ' The lists are rebuilt after the project files have been saved, so the rebuilt events
-        ' reflect the state just stored.
-        Me.CreateListOfEventsForAllProjects(Me.MessagingSystemForWinforms)
-        Me.RiSchedula_RefreshMonitor(Me.MessagingSystemForWinforms)
+        ' The batch keeps a messaging loop open, so the loop of each ExecuteEvent is nested in it
+        ' and leaves the log text in place for NotifyEvent to mail.
+        Me.MessagingSystemForWinforms.StartMessagingLoop()
+        Try
+            ' All events in one batch are logged with the same timestamp.
+            Dim TimeEsecuzioneEventi As DateTime = Now
+            For Each Evento As ScheduledEvent In EventiDaEseguire
+                Try
+                    Me.MessagingSystemForWinforms.StoreMultiLineInfoText(TimeEsecuzioneEventi.ToShortDateString & " " & TimeEsecuzioneEventi.ToLongTimeString & " " & Evento.Key_ScheduledEvent & vbNewLine)
+                    Me.ExecuteEvent(Evento)
+                Catch ex As Exception
+                    Me.MessagingSystemForWinforms.StoreMultilineErrorText(AppBasics.Procedures_Application.ExpandException(ex))
+                    Evento.LastExecutionHasErrors = True
+                End Try
+                Me.NotifyEvent(Me.MessagingSystemForWinforms, Evento)
+                ' Only a daily event knows the project to save.
+                If TypeOf Evento Is DailyEvent Then
+                    Try
+                        Dim ProjectSettings As ReportingEngine.ProjectSettings = DirectCast(DirectCast(Evento, DailyEvent).ProjectSettings, ReportingEngine.ProjectSettings)
+                        ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystemForWinforms)
+                    Catch ex As Exception
+                        Me.MessagingSystemForWinforms.StoreMultilineErrorText(AppBasics.Procedures_Application.ExpandException(ex))
+                    End Try
+                End If
+            Next
+            ' The lists are rebuilt after the project files have been saved, so the rebuilt events
+            ' reflect the state just stored.
+            Me.CreateListOfEventsForAllProjects(Me.MessagingSystemForWinforms)
+            Me.RiSchedula_RefreshMonitor(Me.MessagingSystemForWinforms)
+        Finally
+            Me.MessagingSystemForWinforms.CloseMessagingLoop()
+        End Try
     End Sub
 
     Delegate Sub dExecuteEvent(ByVal ScheduledEvent As ScheduledEvent)
@@ -600,6 +610,7 @@ Public Class Form1
     ''' pool threads are marshalled to it.
     ''' </summary>
     Public Sub LocalExecutor(ByVal ScheduledEvent As ScheduledEvent)
+        If Me.Sospeso Then Exit Sub
         Me.Invoke(Me.ExecuteEvent2, New Object() {ScheduledEvent})
     End Sub
     Dim ExecuteEvent2 As New dExecuteEvent(AddressOf ExecuteEvent)
@@ -679,7 +690,9 @@ Public Class Form1
     ''' </summary>
     Public Sub NotifyEvent(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal ScheduledEvent As ScheduledEvent)
         With ScheduledEvent
-            If .ScheduledTaskProperties.SendEmailNotification = True Then
+            ' An event whose properties were never set up sends nothing, as ExecuteEvent runs no
+            ' report for it.
+            If .ScheduledTaskProperties IsNot Nothing AndAlso .ScheduledTaskProperties.SendEmailNotification = True Then
                 .InvioNotificaADestinatari(MessagingSystem, My.Resources.mail)
             Else
                 MessagingSystem.StoreMultiLineInfoText("Email Notification not selected by User")
@@ -708,7 +721,13 @@ Public Class Form1
                 .Show()
             End With
         Else
-            Me.ScheduledEventsMonitorForm.Activate()
+            ' A monitor hidden when the scheduler that owned it closed is shown again, owned by
+            ' this caller.
+            With Me.ScheduledEventsMonitorForm
+                .Owner = MessagingSystemForWinforms.OwnerForm
+                .Show()
+                .Activate()
+            End With
         End If
         Application.DoEvents()
         Me.CreateListOfEventsForAllProjects(MessagingSystemForWinforms)
@@ -738,6 +757,8 @@ Public Class Form1
         ' The timer is stopped so it cannot fire again during the batch. RiSchedula_RefreshMonitor
         ' re-arms it.
         Me.TimerProssimoEvento.Stop()
+        ' While suspended nothing runs; clearing Suspend in the monitor re-arms the timer.
+        If Me.Sospeso Then Exit Sub
         Dim ListaEsecuzione As New List(Of ScheduledEvent)
         ' The due events are copied into a separate list first, because EsecuzioneEventi clears
         ' and refills ProssimiDailyEvents.

@@ -189,9 +189,9 @@ Public Class ScheduledEventsMonitorForm
             .NameOfAssociatedFile_InformationAboutFile = Nothing
         End With
         ApriDialogSaveFileOggetto(MessagingSystemForWinforms, l_InformationAboutFile, True, False, Nothing)
-        'Questa routine controlla già che l.ListaFileLoad contenga un solo elemento
+        ' The save dialog leaves the chosen name in NameOfAssociatedFile_InformationAboutFile.
         If l_InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing Then Exit Sub
-        G_ProgramInformation.LogFileScheduler = l_InformationAboutFile.ListaFileLoad(0)
+        G_ProgramInformation.LogFileScheduler = l_InformationAboutFile.NameOfAssociatedFile_InformationAboutFile
         TextBoxFileLogFile.Text = G_ProgramInformation.LogFileScheduler
 
     End Sub

@@ -184,10 +184,10 @@ Partial Public Class ActivitySchedulerControl
             ScheduledTaskPropertiesEditorForm = New ScheduledTaskPropertiesEditorForm
             With ScheduledTaskPropertiesEditorForm
                 With ActivityScheduler.InformationAboutFile
-                    ' Only HTM and DTM are handled. HTM disables the report options tab, and any
-                    ' other type throws.
+                    ' HTM, DTM and load tasks are handled. HTM and load tasks disable the report
+                    ' options tab, and any other type throws.
                     Select Case .TypeOfFile
-                        Case PublicEnumerations.TypeOfFile.HTM
+                        Case PublicEnumerations.TypeOfFile.HTM, PublicEnumerations.TypeOfFile.LoadTask
                             ScheduledTaskPropertiesEditorForm.TabControlReportScheduleOption.Enabled = False
                         Case PublicEnumerations.TypeOfFile.DTM
                             ScheduledTaskPropertiesEditorForm.TabControlReportScheduleOption.Enabled = True

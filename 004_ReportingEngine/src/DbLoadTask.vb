@@ -207,6 +207,11 @@ Imports AppBasics.PublicEnumerations
     ''' the stored setting. EseguiLoadTask then reads the table list and repeats them.
     ''' </summary>
     Public Sub ExecutionSchedulerEvent(ByVal MessagingSystem As MessagingSystem, ByVal ScheduledEvent As ScheduledEvent)
+        ' A load task given no data source has no join path: nothing to load.
+        If QueryBuildingInfo Is Nothing OrElse QueryBuildingInfo.JoinPathClusterCorrente Is Nothing OrElse QueryBuildingInfo.JoinPathClusterCorrente.UnaJoinPath Is Nothing Then
+            MessagingSystem.StoreMultilineErrorText_AppendingToFile(vbNewLine & "The load task has no data source to load: add one in its design step", VariabiliGlobali.G_ProgramInformation.LogFileScheduler, VariabiliGlobali.G_ProgramInformation.LogFileEnabled)
+            Exit Sub
+        End If
         MessagingSystem.StoreMultiLineInfoText(vbNewLine & "Preliminary extraction of DB information")
 
 

@@ -536,9 +536,9 @@ Partial Public Class ReportDocument
             ' The upload sends a temporary copy. The Finally block deletes it whether or not the
             ' upload succeeds.
             NomeFileSorgenteTemporaneo = Procedures_Application.CopiaReportSuAreaTemporaneaPerUpload(MessagingSystem, Me.InformationAboutFile)
-            ' My.Computer.Network.UploadFile arguments: True shows the progress dialog, and 10000
-            ' is the connection timeout in milliseconds.
-            My.Computer.Network.UploadFile(NomeFileSorgenteTemporaneo, URLServer, ServerUpload_DTM.UserID, ServerUpload_DTM.Password, True, 10000)
+            ' As for the web upload, the progress dialog (showUI) appears only when a designer form
+            ' is attached; 10000 is the connection timeout in milliseconds.
+            My.Computer.Network.UploadFile(NomeFileSorgenteTemporaneo, URLServer, ServerUpload_DTM.UserID, ServerUpload_DTM.Password, Not (Me.ReportDesignerForm Is Nothing), 10000)
             MessagingSystem.StoreMultiLineInfoText_AppendingToFile(ControlChars.CrLf & "Source report uploaded to " & URLServer, G_ProgramInformation.LogFileScheduler, G_ProgramInformation.LogFileEnabled)
             If PlaySounds Then PlaySound(My.Resources.Upload)
 

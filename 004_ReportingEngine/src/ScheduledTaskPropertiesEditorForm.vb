@@ -4,8 +4,9 @@ Imports AppBasics
 ''' Editor of the ScheduledTaskProperties of a scheduled file: the mail sent after each run and,
 ''' in TabControlReportScheduleOption, where the produced page and the source report are saved
 ''' and uploaded. The caller disables TabControlReportScheduleOption for files that are not
-''' reports. Each change is stored at once and reported through
-''' ScheduledTaskProperties_RemoteNotificationStatusChanged; closing without OK undoes the changes.
+''' reports, and the form then leaves that tab out. Each change is stored at once and reported
+''' through ScheduledTaskProperties_RemoteNotificationStatusChanged; closing without OK undoes the
+''' changes.
 ''' </summary>
 Public Class ScheduledTaskPropertiesEditorForm
     Inherits System.Windows.Forms.Form
@@ -19,6 +20,7 @@ Public Class ScheduledTaskPropertiesEditorForm
 
     Private TabControlMain As New TabControl
     Public TabControlReportScheduleOption As New TabControl
+    Private TabPageReport As New TabPage("Report outputs")
 
     Private WithEvents CheckBoxSendEmailNotification As New CheckBox
     Private WithEvents TextBoxSenderAddress As New TextBox
@@ -62,7 +64,8 @@ Public Class ScheduledTaskPropertiesEditorForm
 
         ' Mail notification
         With PanelEmail
-            .Dock = DockStyle.Fill
+            .Dock = DockStyle.Top
+            .AutoSize = True
             .ColumnCount = 2
             .ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 130))
             .ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
@@ -72,10 +75,13 @@ Public Class ScheduledTaskPropertiesEditorForm
         CheckBoxAttachReport.Text = "Attach the report"
         CheckBoxAppendLog.Text = "Append the log"
         CheckBoxPlaySounds.Text = "Play sounds"
+        ' AcceptsReturn: Enter starts a new line here instead of pressing OK.
         TextBoxBody.Multiline = True
+        TextBoxBody.AcceptsReturn = True
         TextBoxBody.ScrollBars = ScrollBars.Vertical
         TextBoxBody.Height = 120
         TextBoxRecipientList.Multiline = True
+        TextBoxRecipientList.AcceptsReturn = True
         TextBoxRecipientList.ScrollBars = ScrollBars.Vertical
         TextBoxRecipientList.Height = 80
         AggiungiRiga(PanelEmail, String.Empty, CheckBoxSendEmailNotification)
@@ -87,6 +93,7 @@ Public Class ScheduledTaskPropertiesEditorForm
         AggiungiRiga(PanelEmail, String.Empty, CheckBoxAttachReport)
         AggiungiRiga(PanelEmail, String.Empty, CheckBoxAppendLog)
         AggiungiRiga(PanelEmail, String.Empty, CheckBoxPlaySounds)
+        AllargaControlli(PanelEmail)
         Dim TabPageEmail As New TabPage("Mail notification")
         TabPageEmail.Controls.Add(PanelEmail)
 
@@ -94,7 +101,6 @@ Public Class ScheduledTaskPropertiesEditorForm
         TabControlReportScheduleOption.Dock = DockStyle.Fill
         TabControlReportScheduleOption.TabPages.Add(CreaPaginaOutput("Web page (HTM)", CheckBoxSaveLocal_HTM, TextBoxLocalFile_HTM, CheckBoxUploadEnabled_HTM, TextBoxServerAddress_HTM, TextBoxTargetFilename_HTM, TextBoxUserID_HTM, TextBoxPassword_HTM))
         TabControlReportScheduleOption.TabPages.Add(CreaPaginaOutput("Source report (DTM)", CheckBoxSaveLocal_DTM, TextBoxLocalFile_DTM, CheckBoxUploadEnabled_DTM, TextBoxServerAddress_DTM, TextBoxTargetFilename_DTM, TextBoxUserID_DTM, TextBoxPassword_DTM))
-        Dim TabPageReport As New TabPage("Report outputs")
         TabPageReport.Controls.Add(TabControlReportScheduleOption)
 
         With TabControlMain
@@ -105,13 +111,17 @@ Public Class ScheduledTaskPropertiesEditorForm
             .TabPages.Add(TabPageReport)
         End With
 
+        ' Neither button validates: a validation on the way to it (which stores and tells the
+        ' scheduler) would take the click. OK stores everything when it closes.
         With ButtonOK
             .Text = "OK"
+            .CausesValidation = False
             .Location = New Point(388, 454)
             .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
         End With
         With ButtonCancel
             .Text = "Cancel"
+            .CausesValidation = False
             .Location = New Point(472, 454)
             .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
         End With
@@ -126,23 +136,20 @@ Public Class ScheduledTaskPropertiesEditorForm
         CancelButton = ButtonCancel
     End Sub
 
-    Private Shared Sub AggiungiRiga(ByVal Tabella As TableLayoutPanel, ByVal Etichetta As String, ByVal Controllo As Control)
-        Dim Label As New Label
-        Label.Text = Etichetta
-        Label.AutoSize = True
-        Label.Anchor = AnchorStyles.Left
-        Controllo.Anchor = AnchorStyles.Left Or AnchorStyles.Right
-        If TypeOf Controllo Is CheckBox Then Controllo.Width = 300
-        Tabella.RowCount += 1
-        Tabella.RowStyles.Add(New RowStyle(SizeType.AutoSize))
-        Tabella.Controls.Add(Label, 0, Tabella.RowCount - 1)
-        Tabella.Controls.Add(Controllo, 1, Tabella.RowCount - 1)
+    ''' <summary>
+    ''' The controls of the rows that AggiungiRiga added take the width of their column.
+    ''' </summary>
+    Private Shared Sub AllargaControlli(ByVal Tabella As TableLayoutPanel)
+        For Each Controllo As Control In Tabella.Controls
+            If Not TypeOf Controllo Is Label Then Controllo.Anchor = AnchorStyles.Left Or AnchorStyles.Right
+        Next
     End Sub
 
     Private Shared Function CreaPaginaOutput(ByVal Titolo As String, ByVal SaveLocal As CheckBox, ByVal LocalFile As TextBox, ByVal UploadEnabled As CheckBox, ByVal ServerAddress As TextBox, ByVal TargetFilename As TextBox, ByVal UserID As TextBox, ByVal Password As TextBox) As TabPage
         Dim Tabella As New TableLayoutPanel
         With Tabella
-            .Dock = DockStyle.Fill
+            .Dock = DockStyle.Top
+            .AutoSize = True
             .ColumnCount = 2
             .ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 130))
             .ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
@@ -158,6 +165,7 @@ Public Class ScheduledTaskPropertiesEditorForm
         AggiungiRiga(Tabella, "Target file name", TargetFilename)
         AggiungiRiga(Tabella, "User", UserID)
         AggiungiRiga(Tabella, "Password", Password)
+        AllargaControlli(Tabella)
         Dim TabPage As New TabPage(Titolo)
         TabPage.Controls.Add(Tabella)
         Return TabPage
@@ -167,6 +175,7 @@ Public Class ScheduledTaskPropertiesEditorForm
         MessagingSystemForWinforms = New MessagingSystemForWinforms(Me, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error, ToolStripProgressBar1, Nothing)
         Try
             MessagingSystemForWinforms.StartMessagingLoop()
+            If Not TabControlReportScheduleOption.Enabled Then TabControlMain.TabPages.Remove(TabPageReport)
             InteractiveInterfaceInfo = New InteractiveInterfaceInfo(Me, ScheduledTaskProperties, ScheduledTaskProperties_RemoteNotificationStatusChanged,
                                                                     AddressOf LoadClassToInterface,
                                                                     AddressOf StoreSettingsOfControlsRefreshWanted, AddressOf StoreSettingsOfControlsDoNotWantRefresh,
@@ -274,8 +283,9 @@ Public Class ScheduledTaskPropertiesEditorForm
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonOK.Click
-        ' Validating the focused text box stores what is still being typed in it.
-        Validate()
+        ' Marked changed, the closing stores every control, the text still being typed in too
+        ' (Validate, which Mono does not implement, is not needed for it).
+        ScheduledTaskProperties.StatusChanged = True
         DialogResult = DialogResult.OK
         Close()
     End Sub
