@@ -4,9 +4,9 @@ Imports AppBasics
 ''' Editor of the ScheduledTaskProperties of a scheduled file: the mail sent after each run and,
 ''' in TabControlReportScheduleOption, where the produced page and the source report are saved
 ''' and uploaded. The caller disables TabControlReportScheduleOption for files that are not
-''' reports, and the form then leaves that tab out. Each change is stored at once and reported
-''' through ScheduledTaskProperties_RemoteNotificationStatusChanged; closing without OK undoes the
-''' changes.
+''' reports, and the form then leaves that tab out. Each change is stored at once, and reported
+''' through ScheduledTaskProperties_RemoteNotificationStatusChanged on closing; closing without OK
+''' undoes the changes.
 ''' </summary>
 Public Class ScheduledTaskPropertiesEditorForm
     Inherits System.Windows.Forms.Form
@@ -111,17 +111,13 @@ Public Class ScheduledTaskPropertiesEditorForm
             .TabPages.Add(TabPageReport)
         End With
 
-        ' Neither button validates: a validation on the way to it (which stores and tells the
-        ' scheduler) would take the click. OK stores everything when it closes.
         With ButtonOK
             .Text = "OK"
-            .CausesValidation = False
             .Location = New Point(388, 454)
             .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
         End With
         With ButtonCancel
             .Text = "Cancel"
-            .CausesValidation = False
             .Location = New Point(472, 454)
             .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
         End With
@@ -232,8 +228,8 @@ Public Class ScheduledTaskPropertiesEditorForm
     End Sub
 
     ''' <summary>
-    ''' Everything here changes which events run and what they produce, so the scheduler is told
-    ''' at once.
+    ''' Everything here changes what the events produce, so the scheduler is told when the form
+    ''' closes (OK stores and tells it once; Cancel restores and tells it).
     ''' </summary>
     Private Sub StoreSettingsOfControlsRefreshWanted()
         With ScheduledTaskProperties
@@ -276,16 +272,16 @@ Public Class ScheduledTaskPropertiesEditorForm
     Private Sub InteractiveControls(ByVal sender As Object, ByVal e As EventArgs) _
         Handles CheckBoxSendEmailNotification.CheckedChanged, CheckBoxAttachReport.CheckedChanged, CheckBoxAppendLog.CheckedChanged, CheckBoxPlaySounds.CheckedChanged,
                 CheckBoxSaveLocal_HTM.CheckedChanged, CheckBoxUploadEnabled_HTM.CheckedChanged, CheckBoxSaveLocal_DTM.CheckedChanged, CheckBoxUploadEnabled_DTM.CheckedChanged,
-                TextBoxSenderAddress.Validated, TextBoxMailServer.Validated, TextBoxSubject.Validated, TextBoxBody.Validated, TextBoxRecipientList.Validated,
-                TextBoxLocalFile_HTM.Validated, TextBoxServerAddress_HTM.Validated, TextBoxTargetFilename_HTM.Validated, TextBoxUserID_HTM.Validated, TextBoxPassword_HTM.Validated,
-                TextBoxLocalFile_DTM.Validated, TextBoxServerAddress_DTM.Validated, TextBoxTargetFilename_DTM.Validated, TextBoxUserID_DTM.Validated, TextBoxPassword_DTM.Validated
-        If InteractiveInterfaceInfo IsNot Nothing Then InteractiveInterfaceInfo.StoreAll_RemoteReloadAndRefresh()
+                TextBoxSenderAddress.TextChanged, TextBoxMailServer.TextChanged, TextBoxSubject.TextChanged, TextBoxBody.TextChanged, TextBoxRecipientList.TextChanged,
+                TextBoxLocalFile_HTM.TextChanged, TextBoxServerAddress_HTM.TextChanged, TextBoxTargetFilename_HTM.TextChanged, TextBoxUserID_HTM.TextChanged, TextBoxPassword_HTM.TextChanged,
+                TextBoxLocalFile_DTM.TextChanged, TextBoxServerAddress_DTM.TextChanged, TextBoxTargetFilename_DTM.TextChanged, TextBoxUserID_DTM.TextChanged, TextBoxPassword_DTM.TextChanged
+        ' Stored as typed (nothing is left to store on leaving a box, which under Mono takes the
+        ' click that leaves it), and told to the scheduler only on closing: each telling saves the
+        ' project, reschedules and shows the event summary, which would take the focus.
+        If InteractiveInterfaceInfo IsNot Nothing Then InteractiveInterfaceInfo.StoreEverythingGettingFromInterface()
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonOK.Click
-        ' Marked changed, the closing stores every control, the text still being typed in too
-        ' (Validate, which Mono does not implement, is not needed for it).
-        ScheduledTaskProperties.StatusChanged = True
         DialogResult = DialogResult.OK
         Close()
     End Sub
