@@ -726,8 +726,9 @@ Public Class Form1
             End With
         Else
             ' A monitor hidden when the scheduler that owned it closed is shown again, owned by
-            ' this caller.
+            ' this caller (under Mono it still reads as visible, so Show alone would not map it).
             With Me.ScheduledEventsMonitorForm
+                .Hide()
                 .Owner = MessagingSystemForWinforms.OwnerForm
                 .Show()
                 .Activate()
