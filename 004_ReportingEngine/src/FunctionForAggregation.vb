@@ -1,4 +1,5 @@
 Imports AppBasics
+Imports AppBasics.PublicEnumerations
 
 <System.Serializable> _
 Public Class FunctionForAggregation
@@ -108,6 +109,36 @@ Public Class FunctionForAggregation
         Return G_sb.ToString.TrimStart(New Char() {" "c, ","c})
     End Function
 
+    ''' <summary>
+    ''' The statistic that a StatX_, CountX_ or QuantileX_ version names; the rest of its name only
+    ''' names a display form, so the value is the one of the base statistic. Any other version is
+    ''' returned as it is.
+    ''' </summary>
+    Private Function VersioneBase() As PublicEnumerations.AggregateFunctionVersion
+        Select Case AggregateFunctionVersion
+            Case AggregateFunctionVersion.StatX_Sum_Number, AggregateFunctionVersion.StatX_Sum_Text, AggregateFunctionVersion.StatX_Sum_Number_And_Slash, AggregateFunctionVersion.StatX_Sum_Parentheses_Decimal, AggregateFunctionVersion.StatX_Sum_Parentheses_Integer_DecimalsToThousands
+                Return AggregateFunctionVersion.Sum
+            Case AggregateFunctionVersion.StatX_Mean_Number, AggregateFunctionVersion.StatX_Mean_Text, AggregateFunctionVersion.StatX_Mean_Number_And_Slash, AggregateFunctionVersion.StatX_Mean_Parentheses_Decimal, AggregateFunctionVersion.StatX_Mean_Parentheses_Integer_DecimalsToThousands
+                Return AggregateFunctionVersion.Mean
+            Case AggregateFunctionVersion.StatX_Min_Number, AggregateFunctionVersion.StatX_Min_Text, AggregateFunctionVersion.StatX_Min_Number_And_Slash, AggregateFunctionVersion.StatX_Min_Parentheses_Decimal, AggregateFunctionVersion.StatX_Min_Parentheses_Integer_DecimalsToThousands
+                Return AggregateFunctionVersion.MinValue
+            Case AggregateFunctionVersion.StatX_Max_Number, AggregateFunctionVersion.StatX_Max_Text, AggregateFunctionVersion.StatX_Max_Number_And_Slash, AggregateFunctionVersion.StatX_Max_Parentheses_Decimal, AggregateFunctionVersion.StatX_Max_Parentheses_Integer_DecimalsToThousands
+                Return AggregateFunctionVersion.MaxValue
+            Case AggregateFunctionVersion.StatX_Prod_Number, AggregateFunctionVersion.StatX_Prod_Text
+                Return AggregateFunctionVersion.StatX_Prod_Number
+            Case AggregateFunctionVersion.StatX_Mode_Number, AggregateFunctionVersion.StatX_Mode_Text, AggregateFunctionVersion.StatX_Mode_Parentheses_Decimal, AggregateFunctionVersion.StatX_Mode_Parentheses_Integer_DecimalsToThousands
+                Return AggregateFunctionVersion.StatX_Mode_Number
+            Case AggregateFunctionVersion.StatX_Median_Number, AggregateFunctionVersion.QuantileX_Number, AggregateFunctionVersion.QuantileX_Text, AggregateFunctionVersion.QuantileX_Number_And_Slash, AggregateFunctionVersion.QuantileX_Parentheses_Decimal, AggregateFunctionVersion.QuantileX_Parentheses_Integer_DecimalsToThousands
+                Return AggregateFunctionVersion.Median
+            Case AggregateFunctionVersion.StatX_Variance
+                Return AggregateFunctionVersion.SampleVariance
+            Case AggregateFunctionVersion.StatX_Standard_Deviation
+                Return AggregateFunctionVersion.PopulationStandardDeviation
+            Case AggregateFunctionVersion.CountX_Count_Number, AggregateFunctionVersion.CountX_Count_Text, AggregateFunctionVersion.CountX_Count_Number_And_Slash, AggregateFunctionVersion.CountX_Count_Parenthesis_Decimal, AggregateFunctionVersion.CountX_Count_Parenthesis_Integer_DecimalsToThousands
+                Return AggregateFunctionVersion.CountNonNull
+        End Select
+        Return AggregateFunctionVersion
+    End Function
     Public Function CalcoloCountAll(ByVal MessagingSystem As AppBasics.MessagingSystem, ByVal Records As List(Of Object()), ByVal ReportFieldMeasure As ReportFieldMeasure) As Object
         Return Records.Count
     End Function
@@ -118,6 +149,7 @@ Public Class FunctionForAggregation
         Dim Record As Object()
         Dim ValueInRecord As Object
 
+        Dim Versione As PublicEnumerations.AggregateFunctionVersion = VersioneBase()
         For Each Record In Records
             ValueInRecord = Record(ReportFieldMeasure.FieldOrdinal)
             ' Only DBNull counts as a missing value; a Nothing entry is counted as having a value.
@@ -128,17 +160,17 @@ Public Class FunctionForAggregation
             End If
         Next
 
-        If Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountAbsoluteOnRecordsOrderedByEquallySpaced_Not_Null OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountX_Count_Number Then
+        If Versione = PublicEnumerations.AggregateFunctionVersion.CountAbsoluteOnRecordsOrderedByEquallySpaced_Not_Null Then
             Return NumerototaleRecordsConValore
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountAbsoluteOnRecordsOrderedByEquallySpaced_Null Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.CountAbsoluteOnRecordsOrderedByEquallySpaced_Null Then
             Return NumerototaleRecordsSenzaValore
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountPercentualOnRecordsOrderedByEquallySpaced_Null_Over_Not_Null Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.CountPercentualOnRecordsOrderedByEquallySpaced_Null_Over_Not_Null Then
             ' Percentages are computed with VB's "/" on integers, which yields a Double: 3 nulls
             ' out of 12 records give 25.
             Return 100 * NumerototaleRecordsSenzaValore / NumerototaleRecordsConValore
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountPercentualOnRecordsOrderedByEquallySpaced_Null_Over_Total Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.CountPercentualOnRecordsOrderedByEquallySpaced_Null_Over_Total Then
             Return 100 * NumerototaleRecordsSenzaValore / Records.Count
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.CountPercentualOnRecordsOrderedByEquallySpaced_Not_Null_Over_Total Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.CountPercentualOnRecordsOrderedByEquallySpaced_Not_Null_Over_Total Then
             Return 100 * NumerototaleRecordsConValore / Records.Count
 
         Else
@@ -163,7 +195,7 @@ Public Class FunctionForAggregation
         Next
         ListValues.Sort()
 
-        If Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.FirstQuartile Then
+        If VersioneBase() = PublicEnumerations.AggregateFunctionVersion.FirstQuartile Then
             ' Index pairs follow (n+k) \ d - 1 so an odd split picks one middle item twice and an
             ' even split averages two neighbours. First quartile, 8 values: indices 1 and 2; 5
             ' values: 1 and 1. Median, 4 values: 1 and 2; 5 values: 2 and 2. Third quartile, 8
@@ -171,10 +203,10 @@ Public Class FunctionForAggregation
             Indice0_Based_di_Inferiore = (ListValues.Count + 3) \ 4 - 1
             Indice0_Based_di_Superiore = (ListValues.Count + 4) \ 4 - 1
 
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.Median Then
+        ElseIf VersioneBase() = PublicEnumerations.AggregateFunctionVersion.Median Then
             Indice0_Based_di_Inferiore = (ListValues.Count + 1) \ 2 - 1
             Indice0_Based_di_Superiore = (ListValues.Count + 2) \ 2 - 1
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.ThirdQuartile Then
+        ElseIf VersioneBase() = PublicEnumerations.AggregateFunctionVersion.ThirdQuartile Then
             Indice0_Based_di_Inferiore = (3 * ListValues.Count + 3) \ 4 - 1
             Indice0_Based_di_Superiore = (3 * ListValues.Count + 4) \ 4 - 1
         Else
@@ -231,6 +263,8 @@ Public Class FunctionForAggregation
         Dim Min As Double = Double.MaxValue
         Dim Max As Double = Double.MinValue
 
+        Dim Prod As Double = 1
+        Dim Frequenze As New Dictionary(Of Double, Integer)
         Dim Record As Object()
         Dim ValueInField As Object
         Dim ValDbl As Double
@@ -246,6 +280,8 @@ Public Class FunctionForAggregation
                 If Min > ValDbl Then Min = ValDbl
                 If Max < ValDbl Then Max = ValDbl
                 N += 1
+                Prod *= ValDbl
+                If Frequenze.ContainsKey(ValDbl) Then Frequenze(ValDbl) += 1 Else Frequenze.Add(ValDbl, 1)
                 If ValDbl > 0 Then
                     SumPositiveValues += ValDbl
                     NumberOfPositiveValues += 1
@@ -257,41 +293,57 @@ Public Class FunctionForAggregation
         ' Variance,RelativeStandardVariancePerc,
         ' PopulationVariance, Population Variance, PopulationRelativeStandardVariancePerc
 
-        If Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.Sum OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.StatX_Sum_Number Then
+        Dim Versione As PublicEnumerations.AggregateFunctionVersion = VersioneBase()
+        If Versione = PublicEnumerations.AggregateFunctionVersion.Sum Then
             Return Sum
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.Mean OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.StatX_Mean_Number Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.Mean Then
             ' With no numeric values N is 0 and Sum is 0, so this Double division gives NaN rather
             ' than an exception.
             Return (Sum / N)
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.MinValue OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.StatX_Min_Number Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.MinValue Then
             Return Min
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.MaxValue OrElse Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.StatX_Max_Number Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.MaxValue Then
             Return Max
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.Delta Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.Delta Then
             Return Max - Min
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.MidRange Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.MidRange Then
             ' Worked example: Min 2 and Max 10 give 2 + 8 / 2 = 6.
             Return Min + (Max - Min) / 2.0
 
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.SumOfSquares Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.SumOfSquares Then
             Return Sum_of_sqrs
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.VarianceWithoutFactor_N_over_N_minus_1 Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.VarianceWithoutFactor_N_over_N_minus_1 Then
             If N > 0 Then Return (Sum_of_sqrs) / N Else Return 0
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.PopulationVariance Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.PopulationVariance Then
             If N > 0 Then Return Sum_of_sqrs - Sum * Sum / N Else Return 0
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.SampleVariance Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.SampleVariance Then
             ' Worked example for values 2 and 4: Sum 6, Sum_of_sqrs 20, N 2, giving (40 - 36) / 4
             ' = 1.
             If N > 0 Then Return (Sum_of_sqrs * N - Sum * Sum) / (N * N) Else Return 0
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.PopulationStandardDeviation Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.PopulationStandardDeviation Then
             If N > 0 Then Return Math.Sqrt((Sum_of_sqrs * N - Sum * Sum) / (N * N)) Else Return 0
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.RelativeStandardDeviationPercentualeOverMean Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.RelativeStandardDeviationPercentualeOverMean Then
             If Sum > 0 Then Return (100 * Math.Sqrt((Sum_of_sqrs * N - Sum * Sum) / Sum)) Else Return 0
 
-        ElseIf Me.AggregateFunctionVersion = PublicEnumerations.AggregateFunctionVersion.AverageOnPositiveValues_Excluding_Zero Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.AverageOnPositiveValues_Excluding_Zero Then
             ' Zero and negative values are left out of both the sum and the count: for 0, 4, 8 and
             ' -2 the result is 12 / 2 = 6.
             If NumberOfPositiveValues > 0 Then Return SumPositiveValues / NumberOfPositiveValues Else Return 0
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.StatX_Prod_Number Then
+            Return Prod
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.StatX_Mode_Number Then
+            ' The most frequent value; among equally frequent values, the first one read.
+            Dim Moda As Object = Nothing
+            Dim FrequenzaMassima As Integer = 0
+            For Each Coppia As KeyValuePair(Of Double, Integer) In Frequenze
+                If Coppia.Value > FrequenzaMassima Then
+                    Moda = Coppia.Key
+                    FrequenzaMassima = Coppia.Value
+                End If
+            Next
+            Return Moda
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.Median Then
+            Return CalcoliQuantili(MessagingSystem, Records, ReportFieldMeasure)
         Else
             Return Nothing
         End If
@@ -481,7 +533,8 @@ Public Class FunctionForAggregation
     End Sub
 
     Sub AfterRecordRead(ByVal MessagingSystem As AppBasics.MessagingSystem, ByRef Record As Object())
-        Records.Add(Record)
+        ' The reader hands the same buffer over for every record, so a copy is kept.
+        Records.Add(DirectCast(Record.Clone(), Object()))
         ' Each sampled value is also echoed into sb so the user can check the result against the
         ' raw values; DBNull is shown with the field's null symbol.
         Dim ValueInField As Object = Record(ReportFieldTest.FieldOrdinal)
