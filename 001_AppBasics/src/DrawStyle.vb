@@ -67,9 +67,13 @@ Imports System.Text
     <NonSerialized()> Public StringFormat As StringFormat
     Public KeyName_DrawStyle As String
     Public UserName_DrawStyle As String
-    Public CellBorderSize As Integer
+    ''' <summary>
+    ''' A new style has a one-pixel border and shows its background; the styles that want neither
+    ''' say so.
+    ''' </summary>
+    Public CellBorderSize As Integer = 1
     Public Font As Font
-    Public ShowBackColor As Boolean
+    Public ShowBackColor As Boolean = True
     Public TypeOfCellBorder As PublicEnumerations.TypeOfCellBorder
     Public CellPaddingTop As Integer
     Public CellPaddingBottom As Integer

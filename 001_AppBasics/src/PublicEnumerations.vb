@@ -1270,7 +1270,6 @@ Public Module PublicEnumerations
     HeaderFusion
     HeaderSection
     InfinitoNonDefinito
-    NoData
     NotANumber
     NoValue
     Total
@@ -1294,6 +1293,7 @@ Public Module PublicEnumerations
     TotalName = TotalReportLabel_Measure
     TotalNameGridFunction = TotalReportLabel_GridFunction
     Empty = BlankWithNoText
+    NoData = NoRecord
   End Enum
 
   Public Enum PositionRole
