@@ -22,9 +22,11 @@ Public Module FormProcedures
 
     ''' <summary>
     ''' A colour editor for the ColorSelectedForEdit colour at X, Y of Contenitore, with Testo beside it.
+    ''' Its frame shows it also when the colour is empty, as a style's border colour can be.
     ''' </summary>
     Public Sub AggiungiColore(ByVal Contenitore As Control, ByVal Testo As String, ByVal Controllo As DrawStyleColorEditorControl, ByVal ColorSelectedForEdit As PublicEnumerations.ColorSelectedForEdit, ByVal X As Integer, ByVal Y As Integer)
         Controllo.ColorSelectedForEdit = ColorSelectedForEdit
+        Controllo.BorderStyle = BorderStyle.FixedSingle
         Controllo.Location = New Point(X, Y)
         Contenitore.Controls.Add(Controllo)
         AggiungiEtichetta(Contenitore, Testo, X + 36, Y + 8)

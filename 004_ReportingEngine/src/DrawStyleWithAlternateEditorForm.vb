@@ -61,11 +61,11 @@ Public Class DrawStyleWithAlternateEditorForm
         GroupBoxMain.SetBounds(12, 68, 493, 190)
         FontChooserControlMain.Location = New Point(10, 20)
         GroupBoxMain.Controls.Add(FontChooserControlMain)
-        AggiungiColore(GroupBoxMain, "Text", ColorMain_Forecolor, PublicEnumerations.ColorSelectedForEdit.Forecolor, 270, 22)
-        AggiungiColore(GroupBoxMain, "Background", ColorMain_BackColor, PublicEnumerations.ColorSelectedForEdit.BackColor, 270, 58)
-        AggiungiColore(GroupBoxMain, "Border", ColorMain_BorderColor, PublicEnumerations.ColorSelectedForEdit.BorderColor, 270, 94)
+        AggiungiColore(GroupBoxMain, "Text", ColorMain_Forecolor, PublicEnumerations.ColorSelectedForEdit.Forecolor, 300, 22)
+        AggiungiColore(GroupBoxMain, "Background", ColorMain_BackColor, PublicEnumerations.ColorSelectedForEdit.BackColor, 300, 58)
+        AggiungiColore(GroupBoxMain, "Border", ColorMain_BorderColor, PublicEnumerations.ColorSelectedForEdit.BorderColor, 300, 94)
         CheckBoxShowBackColor.Text = "Show background"
-        CheckBoxShowBackColor.SetBounds(270, 130, 200, 20)
+        CheckBoxShowBackColor.SetBounds(300, 130, 180, 20)
         AggiungiEtichetta(GroupBoxMain, "Horizontal", 10, 123)
         ComboBoxAlignment.SetBounds(90, 120, 140, 21)
         AggiungiEtichetta(GroupBoxMain, "Vertical", 10, 153)
@@ -101,13 +101,6 @@ Public Class DrawStyleWithAlternateEditorForm
         Controls.AddRange(New Control() {ButtonOK, ButtonCancel, StatusStrip1})
         AcceptButton = ButtonOK
         CancelButton = ButtonCancel
-    End Sub
-
-    Private Shared Sub AggiungiColore(ByVal Contenitore As Control, ByVal Testo As String, ByVal Controllo As DrawStyleColorEditorControl, ByVal ColorSelectedForEdit As PublicEnumerations.ColorSelectedForEdit, ByVal X As Integer, ByVal Y As Integer)
-        Controllo.ColorSelectedForEdit = ColorSelectedForEdit
-        Controllo.Location = New Point(X, Y)
-        Contenitore.Controls.Add(Controllo)
-        AggiungiEtichetta(Contenitore, Testo, X + 38, Y + 8)
     End Sub
 
     Private Sub DrawStyleWithAlternateEditorForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load

@@ -140,56 +140,7 @@ Public Class DrawStyleWithAlternate_SelectorControl
     End Sub
 
     Public Sub ButtonAddNewStyle_Click_IC()
-        Dim NewDrawStyleWithAlternate As DrawStyleWithAlternate
-        ' A case-insensitive set of the names in use, so GeneraNuovoNome cannot return a name that
-        ' differs from an existing one only by case. If two existing styles already have such
-        ' names, Add throws and the command stops.
-        Dim UserName_DrawStyleWithAlternate As New Dictionary(Of String, Boolean)(StringComparer.InvariantCultureIgnoreCase)
-
-        'aggiungo quelli destinati ad essere cancellati così posso aggiungere nome 
-        'che potrebbero è vero che esistevano ma sono cancellati
-        For Each DrawStyleWithAlternate As DrawStyleWithAlternate In ReportGridVisual.ReportGridStyles.UserDrawStylesWithAlternate.ListaKey_Oggetti.Values
-            UserName_DrawStyleWithAlternate.Add(DrawStyleWithAlternate.UserName_DrawStyleWithAlternate, False)
-        Next
-
-        NewDrawStyleWithAlternate = New DrawStyleWithAlternate
-        With NewDrawStyleWithAlternate
-            .ReportGridVisual = Me.ReportGridVisual
-            .Descrizione = "User style"
-            .AlternateEnabled = True
-            .StyleCategory = StyleCategory.User
-            .DrawStyleMain = New DrawStyle
-            With .DrawStyleMain
-                .Alignment = StringAlignment.Far
-                .LineAlignment = StringAlignment.Center
-                .Font = New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Pixel)
-                .Forecolor = Color.Red
-                .BackColor = Color.Yellow
-                .TypeOfCellBorder = TypeOfCellBorder.Full
-                .OpacityPercentage_Forecolor = 100
-                .OpacityPercentage_BackColor = 100
-                .OpacityPercentage_BorderColor = 100
-                ' Run after font, colors and border are set, so the flags, brushes and pens
-                ' reflect those values.
-                .RecomputeFormatFlags_CreateBrushesAndPens()
-            End With
-            .CellRoleForAutomaticStyle = CellRole.NotSet
-            .DrawStyleAlternate = .DrawStyleMain.CreateCloneSetColors(MessagingSystemForWinforms, Color.Yellow, Color.Orange)
-
-            Dim Handlers As New RuntimeLinks_DrawStyle(Nothing)
-            .DrawStyleAlternate.Restore_DrawStyle(MessagingSystemForWinforms, Handlers)
-
-            ' The key is made unique against DictionaryOfKeys, and the display name against the
-            ' names collected above. Keys start with "STY" here and with "EF" for clones.
-            .DrawStyleWithAlternateKeyName = Procedures_Application.GeneraNuovoNome("STY", ReportGridVisual.ReportGridStyles.UserDrawStylesWithAlternate.DictionaryOfKeys, True)
-            .UserName_DrawStyleWithAlternate = Procedures_Application.GeneraNuovoNome("Style", UserName_DrawStyleWithAlternate, True)
-        End With
-
-        If ReportGridVisual.ReportGridStyles.UserDrawStylesWithAlternate.ListaKey_Oggetti.ContainsKey(NewDrawStyleWithAlternate.DrawStyleWithAlternateKeyName) = False Then
-            ' Position Count appends the style after the existing ones. The tree shows them by
-            ' name anyway, since it is Sorted.
-            ReportGridVisual.ReportGridStyles.UserDrawStylesWithAlternate.AddOrd(NewDrawStyleWithAlternate.DrawStyleWithAlternateKeyName, NewDrawStyleWithAlternate, ReportGridVisual.ReportGridStyles.UserDrawStylesWithAlternate.ListaKey_Oggetti.Count)
-        End If
+        Dim NewDrawStyleWithAlternate As DrawStyleWithAlternate = ReportGridVisual.ReportGridStyles.NuovoStileUtente(MessagingSystemForWinforms)
 
         Dim NuovoNodo As New TreeNode(NewDrawStyleWithAlternate.UserName_DrawStyleWithAlternate)
         NewDrawStyleWithAlternate.SetOnTreeNode(NuovoNodo, TreeViewDrawStyleWithAlternates)

@@ -238,6 +238,64 @@ Public Class ReportGridStyles
     End Sub
 
     ''' <summary>
+    ''' A new user style, red on yellow, with a key and a name of its own, added to the user styles.
+    ''' </summary>
+    Public Function NuovoStileUtente(ByVal MessagingSystem As MessagingSystem) As DrawStyleWithAlternate
+        Dim NewDrawStyleWithAlternate As DrawStyleWithAlternate
+        ' A case-insensitive set of the names in use, so GeneraNuovoNome cannot return a name that
+        ' differs from an existing one only by case. If two existing styles already have such
+        ' names, Add throws and the command stops.
+        Dim UserName_DrawStyleWithAlternate As New Dictionary(Of String, Boolean)(StringComparer.InvariantCultureIgnoreCase)
+
+        'aggiungo quelli destinati ad essere cancellati così posso aggiungere nome 
+        'che potrebbero è vero che esistevano ma sono cancellati
+        For Each DrawStyleWithAlternate As DrawStyleWithAlternate In UserDrawStylesWithAlternate.ListaKey_Oggetti.Values
+            UserName_DrawStyleWithAlternate.Add(DrawStyleWithAlternate.UserName_DrawStyleWithAlternate, False)
+        Next
+
+        NewDrawStyleWithAlternate = New DrawStyleWithAlternate
+        With NewDrawStyleWithAlternate
+            .ReportGridVisual = Me.ReportGridVisual
+            .Descrizione = "User style"
+            .AlternateEnabled = True
+            .StyleCategory = PublicEnumerations.StyleCategory.User
+            .DrawStyleMain = New DrawStyle
+            With .DrawStyleMain
+                .Alignment = StringAlignment.Far
+                .LineAlignment = StringAlignment.Center
+                .Font = New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Pixel)
+                .Forecolor = Color.Red
+                .BackColor = Color.Yellow
+                .TypeOfCellBorder = PublicEnumerations.TypeOfCellBorder.Full
+                .OpacityPercentage_Forecolor = 100
+                .OpacityPercentage_BackColor = 100
+                .OpacityPercentage_BorderColor = 100
+                ' Run after font, colors and border are set, so the flags, brushes and pens
+                ' reflect those values.
+                .RecomputeFormatFlags_CreateBrushesAndPens()
+            End With
+            .CellRoleForAutomaticStyle = PublicEnumerations.CellRole.NotSet
+            .DrawStyleAlternate = .DrawStyleMain.CreateCloneSetColors(MessagingSystem, Color.Yellow, Color.Orange)
+
+            Dim Handlers As New RuntimeLinks_DrawStyle(Nothing)
+            .DrawStyleAlternate.Restore_DrawStyle(MessagingSystem, Handlers)
+
+            ' The key is made unique against DictionaryOfKeys, and the display name against the
+            ' names collected above. Keys start with "STY" here and with "EF" for clones.
+            .DrawStyleWithAlternateKeyName = Procedures_Application.GeneraNuovoNome("STY", UserDrawStylesWithAlternate.DictionaryOfKeys, True)
+            .UserName_DrawStyleWithAlternate = Procedures_Application.GeneraNuovoNome("Style", UserName_DrawStyleWithAlternate, True)
+        End With
+
+        If UserDrawStylesWithAlternate.ListaKey_Oggetti.ContainsKey(NewDrawStyleWithAlternate.DrawStyleWithAlternateKeyName) = False Then
+            ' Position Count appends the style after the existing ones. The tree shows them by
+            ' name anyway, since it is Sorted.
+            UserDrawStylesWithAlternate.AddOrd(NewDrawStyleWithAlternate.DrawStyleWithAlternateKeyName, NewDrawStyleWithAlternate, UserDrawStylesWithAlternate.ListaKey_Oggetti.Count)
+        End If
+
+        Return NewDrawStyleWithAlternate
+    End Function
+
+    ''' <summary>
     ''' Builds the full set of built-in styles, one for each cell role, each with a main and an
     ''' alternate DrawStyle. The method ends by rebuilding the role lookup, so the lookup matches
     ''' the styles just built.
