@@ -140,6 +140,24 @@ Public Class AlarmInReportGrid
         End If
     End Function
 
+    ''' <summary>
+    ''' One condition editor per alarm: reused while it is open, made again once closed.
+    ''' </summary>
+    Public Sub EditAlarm(ByVal OwnerForm As Form, ByVal AlarmInReportGrid_RemoteNotificationStatusChanged As EventHandler)
+        If ConditionalFormatDefinerForm Is Nothing OrElse ConditionalFormatDefinerForm.IsDisposed Then
+            ConditionalFormatDefinerForm = New ConditionalFormatDefinerForm
+            With ConditionalFormatDefinerForm
+                .AlarmInReportGrid = Me
+                .AlarmInReportGrid_RemoteNotificationStatusChanged = AlarmInReportGrid_RemoteNotificationStatusChanged
+                .Owner = OwnerForm
+                .Show()
+            End With
+        Else
+            ConditionalFormatDefinerForm.Activate()
+        End If
+        Application.DoEvents()
+    End Sub
+
     Public Sub Backup() Implements IoggettoWithBackupRestore.Backup
     End Sub
 

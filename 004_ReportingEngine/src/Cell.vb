@@ -445,7 +445,7 @@ Partial Public Class Cell
     ''' </summary>
     Public Function VisualContent_Imposta(ByVal MessagingSystem As AppBasics.MessagingSystem, _
                                           ByVal NewValue As String) As Boolean
-        If StringComparer.InvariantCulture.Compare(Value.ToString, Value.ToString) <> 0 Then Return False
+        If StringComparer.InvariantCulture.Compare(Convert.ToString(Value), Convert.ToString(Value)) <> 0 Then Return False
 
 
         '### Gestione allarmi con modifica effetto allarme sul testo della cella

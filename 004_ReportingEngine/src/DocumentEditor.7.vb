@@ -59,14 +59,15 @@ Partial Public Class DocumentEditor
     End Sub
 
     ''' <summary>
-    ''' Field editors report here: the grid of the field is measured again and redrawn.
+    ''' Field editors report here when they want the grid redrawn: the columns of the field are
+    ''' fitted to its new contents and the grid is redrawn.
     ''' </summary>
     Private Sub ReportField_RemoteNotificationStatusChanged(ByVal ObjectChanged As Object, ByVal RemoteRealTimeEffectType As RemoteRealTimeEffectType)
-        If MessagingSystemForWinforms Is Nothing Then Exit Sub
+        If MessagingSystemForWinforms Is Nothing OrElse RemoteRealTimeEffectType = RemoteRealTimeEffectType.RefreshNotWanted Then Exit Sub
         MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(Sub()
                                                                                      Dim RF As ReportField = TryCast(ObjectChanged, ReportField)
                                                                                      If RF IsNot Nothing AndAlso RF.ReportGridVisual IsNot Nothing Then
-                                                                                         RF.ReportGridVisual.Update_ReportGrid(MessagingSystemForWinforms, False, WidthProcessing.OkeepTheStartingWidth, HeightProcessing.OKeepTheStartingHeight, False, False, False, False, Nothing)
+                                                                                         RF.ReportGridVisual.Update_ReportGrid(MessagingSystemForWinforms, False, WidthProcessing.Standard, HeightProcessing.Standard, True, False, False, False, RF)
                                                                                      End If
                                                                                      Ridisegna()
                                                                                  End Sub, Initialized)
@@ -253,7 +254,8 @@ Partial Public Class DocumentEditor
 #Region "Menu report grid"
 
     ''' <summary>
-    ''' Drill and roll-up commands act on the current cell, then the grid is regenerated.
+    ''' Drill and roll-up commands act on the current cell, then the grid is regenerated and its
+    ''' rows and columns fitted to their new contents, as on the first generation.
     ''' </summary>
     Private Sub EseguiDrill(ByVal DrillAction As DrillAction)
         Esegui(Sub()
@@ -262,6 +264,7 @@ Partial Public Class DocumentEditor
                    If Griglia Is Nothing OrElse Cella Is Nothing Then Exit Sub
                    ReportDesignerForm.ReportDocument.ApplyDrillActionToReport(MessagingSystemForWinforms, DrillAction, Griglia.KeyName_ObjectInReportDocument, Cella.RowColCoordinate)
                    Griglia.RegenerationReportGrid(MessagingSystemForWinforms)
+                   Griglia.Update_ReportGrid(MessagingSystemForWinforms, False, WidthProcessing.Standard, HeightProcessing.Standard, True, True, False, False, Nothing)
                    Ridisegna()
                End Sub)
     End Sub
@@ -433,7 +436,7 @@ Partial Public Class DocumentEditor
         Esegui(Sub()
                    Dim Cella As Cell = CurrentStateOfDocumentEditor.CellaCorrente
                    If Cella Is Nothing OrElse Cella.ReportField Is Nothing Then Exit Sub
-                   Cella.ReportField.EditReportField(FindForm(), ProjectSettings, AddressOf ReportField_RemoteNotificationStatusChanged)
+                   Cella.ReportField.EditReportField(FindForm(), AddressOf ReportField_RemoteNotificationStatusChanged)
                End Sub)
     End Sub
 
@@ -443,6 +446,123 @@ Partial Public Class DocumentEditor
                    If Cella Is Nothing OrElse Cella.DrawStyleWithAlternate Is Nothing Then Exit Sub
                    Cella.DrawStyleWithAlternate.EditStyle(FindForm(), AddressOf DrawStyleWithAlternate_RemoteNotificationStatusChanged)
                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The preset (automatic) and user styles of the grid, each opening its editor; a user style
+    ''' can be added or removed.
+    ''' </summary>
+    Private Sub MakeUpController_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemMakeUpController.Click
+        Esegui(Sub()
+                   Dim Griglia As ReportGridVisual = GrigliaCorrente()
+                   If Griglia Is Nothing Then Exit Sub
+                   Dim Preset As New ToolStripMenuItem("Preset styles")
+                   Dim Utente As New ToolStripMenuItem("User styles")
+                   Dim Rimozione As New ToolStripMenuItem("Remove user style")
+                   For Each Stile As DrawStyleWithAlternate In Griglia.ReportGridStyles.AutomaticDrawStylesWithAlternate.OrderedSequence
+                       Preset.DropDownItems.Add(VoceMenu(Stile.UserName_DrawStyleWithAlternate, Sub() Stile.EditStyle(FindForm(), AddressOf DrawStyleWithAlternate_RemoteNotificationStatusChanged)))
+                   Next
+                   For Each Stile As DrawStyleWithAlternate In Griglia.ReportGridStyles.UserDrawStylesWithAlternate.ListaKey_Oggetti.Values
+                       Utente.DropDownItems.Add(VoceMenu(Stile.UserName_DrawStyleWithAlternate, Sub() Stile.EditStyle(FindForm(), AddressOf DrawStyleWithAlternate_RemoteNotificationStatusChanged)))
+                       Rimozione.DropDownItems.Add(VoceMenu(Stile.UserName_DrawStyleWithAlternate, Sub()
+                                                                                                       Griglia.ReportGridStyles.RemoveStyleAnywhere(Stile.DrawStyleWithAlternateKeyName)
+                                                                                                       Griglia.Update_ReportGrid(MessagingSystemForWinforms, False, WidthProcessing.Standard, HeightProcessing.Standard, False, False, False, False, Nothing)
+                                                                                                       Ridisegna()
+                                                                                                   End Sub))
+                   Next
+                   Utente.Enabled = Utente.DropDownItems.Count > 0
+                   Rimozione.Enabled = Utente.Enabled
+                   MostraMenu(Preset, Utente, VoceMenu("New user style", Sub() Griglia.ReportGridStyles.NuovoStileUtente(MessagingSystemForWinforms).EditStyle(FindForm(), AddressOf DrawStyleWithAlternate_RemoteNotificationStatusChanged)), Rimozione)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The alerts of the current cell's field, in the order they are tried: a new one, or one of
+    ''' them to edit (its condition and effect) or to remove.
+    ''' </summary>
+    Private Sub AlarmAndPictureController_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemAlarmAndPictureController.Click
+        Esegui(Sub()
+                   Dim Cella As Cell = CurrentStateOfDocumentEditor.CellaCorrente
+                   If Cella Is Nothing OrElse Cella.ReportField Is Nothing Then Exit Sub
+                   Dim RF As ReportField = Cella.ReportField
+                   Dim Voci As New List(Of ToolStripItem)
+                   Voci.Add(VoceMenu("New alert on " & RF.UserName, Sub() NuovoAllarme(RF).EditAlarm(FindForm(), AddressOf AlarmInReportGrid_RemoteNotificationStatusChanged)))
+                   For Each Allarme As AlarmInReportGrid In RF.GerarchiaSegnalatori.OrderedSequence
+                       Dim Voce As New ToolStripMenuItem(Allarme.UserName_AlarmInReportGrid)
+                       Voce.DropDownItems.Add(VoceMenu("Edit", Sub() Allarme.EditAlarm(FindForm(), AddressOf AlarmInReportGrid_RemoteNotificationStatusChanged)))
+                       Voce.DropDownItems.Add(VoceMenu("Remove", Sub()
+                                                                     RF.ReportGridVisual.ReportGridPreferences.AlarmCollection.Remove(Allarme.KeyName_AlarmInReportGrid)
+                                                                     AlarmInReportGrid_RemoteNotificationStatusChanged(Allarme, EventArgs.Empty)
+                                                                 End Sub))
+                       Voci.Add(Voce)
+                   Next
+                   MostraMenu(Voci.ToArray)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A new alert of the grid, last in the alerts of RF.
+    ''' </summary>
+    Private Function NuovoAllarme(ByVal RF As ReportField) As AlarmInReportGrid
+        Dim Allarme As New AlarmInReportGrid
+        With RF.ReportGridVisual.ReportGridPreferences
+            Dim Nomi As New Dictionary(Of String, Boolean)(StringComparer.InvariantCultureIgnoreCase)
+            For Each Esistente As AlarmInReportGrid In .AlarmCollection.Values
+                Nomi(Esistente.UserName_AlarmInReportGrid) = False
+            Next
+            Allarme.ReportGridVisual = RF.ReportGridVisual
+            Allarme.KeyName_AlarmInReportGrid = Procedures_Application.GeneraNuovoNome("AL", .AlarmCollection.DictionaryOfKeys, True)
+            Allarme.UserName_AlarmInReportGrid = Procedures_Application.GeneraNuovoNome("Alert", Nomi, True)
+            .AlarmCollection.Add(Allarme.KeyName_AlarmInReportGrid, Allarme)
+        End With
+        RF.GerarchiaSegnalatori.AddSeq(Allarme.KeyName_AlarmInReportGrid)
+        Return Allarme
+    End Function
+
+    ''' <summary>
+    ''' An alert, its condition or its effect changed: the rows and columns are fitted to the
+    ''' cells, which may now show the alert's text or image, and the grid is redrawn.
+    ''' </summary>
+    Private Sub AlarmInReportGrid_RemoteNotificationStatusChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Esegui(Sub()
+                   With DirectCast(sender, AlarmInReportGrid).ReportGridVisual
+                       .StatusChanged = True
+                       .Update_ReportGrid(MessagingSystemForWinforms, False, WidthProcessing.Standard, HeightProcessing.Standard, True, True, False, False, Nothing)
+                   End With
+                   Ridisegna()
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The measures and grid functions of the grid, ticked when shown: a click shows or hides one.
+    ''' </summary>
+    Private Sub FieldVisibility_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemFieldVisibility.Click
+        Esegui(Sub()
+                   Dim Griglia As ReportGridVisual = GrigliaCorrente()
+                   If Griglia Is Nothing Then Exit Sub
+                   Dim Voci As New List(Of ToolStripItem)
+                   For Each RF As ReportField In Griglia.ReportGridEngine.OggettiMisureReportGridFieldUsatiInReport.OrderedSequence
+                       Dim Voce As ToolStripMenuItem = VoceMenu(RF.UserName, Sub()
+                                                                                  RF.InvisibleOnReportGrid = Not RF.InvisibleOnReportGrid
+                                                                                  Griglia.StatusChanged = True
+                                                                                  Griglia.Portions_Invalidate()
+                                                                                  Ridisegna()
+                                                                              End Sub)
+                       Voce.Checked = Not RF.InvisibleOnReportGrid
+                       Voci.Add(Voce)
+                   Next
+                   MostraMenu(Voci.ToArray)
+               End Sub)
+    End Sub
+
+    Private Function VoceMenu(ByVal Testo As String, ByVal Comando As GenericSub) As ToolStripMenuItem
+        Return New ToolStripMenuItem(Testo, Nothing, Sub(sender As Object, e As EventArgs) Esegui(Comando))
+    End Function
+
+    Private Sub MostraMenu(ByVal ParamArray Voci As ToolStripItem())
+        Dim Menu As New ContextMenuStrip
+        Menu.Items.AddRange(Voci)
+        Menu.Show(MousePosition)
     End Sub
 
     Private Sub CurrentCellInfo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemCurrentCellInfo.Click

@@ -29,6 +29,7 @@ Public Class MeasureEditorForm
     Private WithEvents NumericUpDownDecimalPlaces As New NumericUpDown
     Private WithEvents CheckBoxUseDigitSeparator As New CheckBox
 
+    Private WithEvents ButtonTotals As New Button
     Private WithEvents ButtonOK As New Button
     Private WithEvents ButtonCancel As New Button
     Private StatusStrip1 As New StatusStrip
@@ -78,7 +79,9 @@ Public Class MeasureEditorForm
         ButtonCancel.Location = New Point(423, 540)
         ToolStripStatusLabel_Error.ForeColor = Color.Red
         StatusStrip1.Items.AddRange(New ToolStripItem() {ToolStripProgressBar1, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error})
-        Controls.AddRange(New Control() {TextBoxUserName, TextBoxHeaderName, GroupBoxDBField, GroupBoxFunction, NumericUpDownDecimalPlaces, CheckBoxUseDigitSeparator, ButtonOK, ButtonCancel, StatusStrip1})
+        ButtonTotals.Text = "Totals..."
+        ButtonTotals.Location = New Point(12, 540)
+        Controls.AddRange(New Control() {TextBoxUserName, TextBoxHeaderName, GroupBoxDBField, GroupBoxFunction, NumericUpDownDecimalPlaces, CheckBoxUseDigitSeparator, ButtonTotals, ButtonOK, ButtonCancel, StatusStrip1})
         CancelButton = ButtonCancel
     End Sub
 
@@ -203,6 +206,17 @@ Public Class MeasureEditorForm
     ''' </summary>
     Private Sub SelettoreCambiato(ByVal sender As Object, ByVal e As EventArgs)
         If InteractiveInterfaceInfo IsNot Nothing Then InteractiveInterfaceInfo.NotifyOnly_RefreshWanted()
+    End Sub
+
+    ''' <summary>
+    ''' The totals of the field have their own editor, owned by this one.
+    ''' </summary>
+    Private Sub ButtonTotals_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonTotals.Click
+        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonTotals_Click_IC, Initialized)
+    End Sub
+
+    Public Sub ButtonTotals_Click_IC()
+        ReportField.EditTotals(Me, ReportField_RemoteNotificationStatusChanged)
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonOK.Click

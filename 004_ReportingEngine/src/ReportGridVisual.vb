@@ -597,7 +597,7 @@ Imports AppBasics.PublicEnumerations
                         If Cella.AlarmInReportGridAttivo IsNot Nothing Then Continue For
                         Dim Risultato As Object = Condizione.MethodInfo.Invoke(Condizione.IstanzaClasse_FunctionForGrid, New Object() {MessagingSystem, Cella})
                         If TypeOf Risultato Is Boolean AndAlso CBool(Risultato) Then
-                            If Not ImmaginePreparata Then
+                            If Not ImmaginePreparata AndAlso Allarme.AlarmEffect().ImageProperties IsNot Nothing Then
                                 Allarme.PrepareAlertImage()
                                 ImmaginePreparata = True
                             End If
