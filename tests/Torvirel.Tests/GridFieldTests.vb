@@ -1,0 +1,155 @@
+Imports ReportingEngine
+Imports AppBasics.PublicEnumerations
+
+''' <summary>
+''' Grid fields (issue 10): the aggregates of a measure on the rows of a PostgreSQL table, and the
+''' field properties form's "All measures". Each test builds its own schema on the database
+''' TORVIREL_PG names, as DatabaseTests does, and a plain table grid on it, as the program's "New
+''' ReportGrid from the same Data Source" does.
+''' </summary>
+Public Class GridFieldTests
+    Implements IDisposable
+
+    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
+
+    Private ReadOnly Ms As New MessagingSystem
+    Private ReadOnly Schema As String = "tvgrid_" & Guid.NewGuid.ToString("N").Substring(0, 12)
+    Private ReadOnly Connessione As DBConnection
+
+    Public Sub New()
+        Procedures_Application.CaricamentoVariabiliGlobali()
+        Connessione = New DBConnection With {.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET, .StringaConnessione = StringaConnessione}
+        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
+        Esegui("CREATE SCHEMA " & Schema)
+        Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, city varchar(20), amount numeric(10,2), qty integer)")
+        Dim Righe As Object()() = {New Object() {1, "Milano", 120.5D, 3}, New Object() {2, "Milano", 80D, 1}, New Object() {3, "Roma", 45.2D, 7},
+                                   New Object() {4, "Roma", 300D, 2}, New Object() {5, "Roma", 140D, DBNull.Value}, New Object() {6, "Torino", 12.1D, 5}}
+        For Each Riga As Object() In Righe
+            Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", Riga)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Esegui("DROP SCHEMA " & Schema & " CASCADE")
+        Connessione.CloseConnectionIfApplicable(Ms)
+    End Sub
+
+    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
+        Connessione.ReOPENConnectionSeNecessario(Ms)
+        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
+            Comando.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' City of each row, then the aggregates SQL computes for it.
+    ''' </summary>
+    Private Function PerCittaDaSQL(Espressioni As String) As Dictionary(Of String, Double())
+        Dim Risultato As New Dictionary(Of String, Double())
+        Connessione.ReOPENConnectionSeNecessario(Ms)
+        Using Comando = Connessione.CreaComandoConParametri("SELECT city, " & Espressioni & " FROM " & Schema & ".orders GROUP BY city")
+            Using Reader = Comando.ExecuteReader()
+                While Reader.Read()
+                    Risultato.Add(CStr(Reader.GetValue(0)), Enumerable.Range(1, Reader.FieldCount - 1).Select(Function(i) Convert.ToDouble(Reader.GetValue(i))).ToArray)
+                End While
+            End Using
+        End Using
+        Return Risultato
+    End Function
+
+    ''' <summary>
+    ''' A plain table grid on the query: one row per distinct value of its text columns, one
+    ''' column per numeric column, generated.
+    ''' </summary>
+    Private Function Griglia(Colonne As String) As ReportGridVisual
+        Dim DataSource As New DBDataSource(Ms, Connessione)
+        DataSource.DBQuery.QueryText = "SELECT " & Colonne & " FROM " & Schema & ".orders ORDER BY id"
+        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
+        Dim Risultato As New ReportGridVisual(Ms, ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing), DataSource)
+        Risultato.DisponiComeTabellaDati()
+        Risultato.RegenerationReportGrid(Ms)
+        Assert.Equal("", Ms.MultiLineTextForErrors.ToString.Trim)
+        Return Risultato
+    End Function
+
+    Private Shared Function Campo(Griglia As ReportGridVisual, Nome As String) As ReportField
+        Return Griglia.ReportGridEngine.OggettiFieldReport.Values.Single(Function(RF) RF.UserName = Nome)
+    End Function
+
+    ''' <summary>
+    ''' The value the measure shows in the row of each city.
+    ''' </summary>
+    Private Shared Function PerCitta(Griglia As ReportGridVisual, Misura As ReportField) As Dictionary(Of String, Object)
+        Dim Citta As ReportField = Campo(Griglia, "city")
+        Dim Risultato As New Dictionary(Of String, Object)
+        For Each CellaCitta As Cell In Citta.CelleValue.Keys.Select(Function(k) Citta.CelleValue.ValueFromKey(k))
+            Dim CellaMisura As Cell = Misura.CelleValue.Keys.Select(Function(k) Misura.CelleValue.ValueFromKey(k)).Single(Function(c) c.RowColCoordinate.Row = CellaCitta.RowColCoordinate.Row)
+            Risultato.Add(CStr(CellaCitta.Value), CellaMisura.Value)
+        Next
+        Return Risultato
+    End Function
+
+    <Fact>
+    Public Sub MeasureAggregates_GiveWhatSQLGivesPerCity_AndTheUserAggregateTestSumsEveryRecord()
+        Dim G As ReportGridVisual = Griglia("city, amount, qty")
+        Dim Importo As ReportFieldMeasure = DirectCast(Campo(G, "amount"), ReportFieldMeasure)
+        Dim SQL As Dictionary(Of String, Double()) = PerCittaDaSQL("sum(amount), count(qty), avg(amount), max(qty) * 1.0")
+        ' Each predefined version gives the statistic it names; "(text)" names only a display form.
+        Dim Versioni As New Dictionary(Of String, Integer) From {{"Sum", 0}, {"Mean (text)", 2}}
+        For Each Versione As KeyValuePair(Of String, Integer) In Versioni
+            Importo.FunctionForAggregationKeyName = Versione.Key
+            G.RegenerationReportGrid(Ms)
+            For Each Valore As KeyValuePair(Of String, Object) In PerCitta(G, Importo)
+                Assert.Equal(SQL(Valore.Key)(Versione.Value), CDbl(Valore.Value), 6)
+            Next
+        Next
+        Dim Quantita As ReportFieldMeasure = DirectCast(Campo(G, "qty"), ReportFieldMeasure)
+        For Each Versione As KeyValuePair(Of String, Integer) In New Dictionary(Of String, Integer) From {{"Count (number and slash)", 1}, {"Max", 3}}
+            Quantita.FunctionForAggregationKeyName = Versione.Key
+            G.RegenerationReportGrid(Ms)
+            For Each Valore As KeyValuePair(Of String, Object) In PerCitta(G, Quantita)
+                Assert.Equal(SQL(Valore.Key)(Versione.Value), CDbl(Valore.Value), 6)
+            Next
+        Next
+
+        ' The Test of a user aggregate runs it on the records read, which the reader hands over in
+        ' one buffer: every record must count, not the last one six times.
+        Dim Utente As New FunctionForAggregation With {.UserName_FunctionForAggregation = "Somma", .IsAUserFunction = True}
+        Utente.CodiceInternoFunzione = "Public Function Aggregate(ByVal MessagingSystem As MessagingSystem, ByVal Records As List(Of Object()), ByVal ReportFieldMeasure As ReportFieldMeasure) As Object" & vbCrLf &
+                                       "    Dim Totale As Double = 0" & vbCrLf &
+                                       "    For Each Record As Object() In Records : Totale += CDbl(Record(ReportFieldMeasure.FieldOrdinal)) : Next" & vbCrLf &
+                                       "    Return Totale" & vbCrLf & "End Function"
+        Ms.StartMessagingLoop()
+        Utente.TestCondizione_FunctionForAggregation(Ms, Importo)
+        Assert.Equal("", Ms.MultiLineTextForErrors.ToString.Trim)
+        Dim Messaggio As String = Ms.MultiLineTextForInfo.ToString
+        Dim Risultato As String = Messaggio.Substring(Messaggio.IndexOf("Result:") + 7).Split(ControlChars.Cr, ControlChars.Lf)(0)
+        Assert.Equal(SQL.Values.Sum(Function(v) v(0)), CDbl(Risultato), 6)
+        Ms.CloseMessagingLoop()
+    End Sub
+
+    <Fact>
+    Public Sub FieldPropertiesForm_AllMeasures_GivesTheDecimalsToTheOtherMeasureOnly()
+        Dim G As ReportGridVisual = Griglia("city, amount, qty")
+        Dim Importo As ReportField = Campo(G, "amount")
+        Dim Notifiche As New List(Of Object)
+        Importo.EditReportField(Nothing, Sub(Oggetto As Object, Effetto As RemoteRealTimeEffectType) Notifiche.Add(Oggetto))
+        Dim Modulo As ReportFieldPropertyForm = Importo.ReportFieldPropertyForm
+        Try
+            DirectCast(Modulo.Controls.Find("MyNumeric_UpDownDecimalPlaces", True).Single, System.Windows.Forms.NumericUpDown).Value = 0
+            System.Windows.Forms.Application.DoEvents()
+            Assert.Equal(0, Importo.DecimalPlaces)
+            DirectCast(Modulo.Controls.Find("ButtonDecimalPlacesApplyAllMeasures", True).Single, System.Windows.Forms.Button).PerformClick()
+            System.Windows.Forms.Application.DoEvents()
+        Finally
+            DirectCast(Modulo.Controls.Find("ButtonOK", True).Single, System.Windows.Forms.Button).PerformClick()
+        End Try
+
+        Dim Quantita As ReportField = Campo(G, "qty")
+        Assert.Equal(0, Quantita.DecimalPlaces)
+        Assert.Equal(Procedures_Application.NumberFormatString(0, Quantita.UseDigitSeparator), Quantita.NumericalFormatString)
+        Assert.Contains(Quantita, Notifiche)
+        Assert.Equal(2, Campo(G, "city").DecimalPlaces)
+    End Sub
+
+End Class
