@@ -199,10 +199,14 @@ Public Class MeterEditorForm
     Private Sub StoreSettingsOfControlsDoNotWantRefresh()
     End Sub
 
+    ''' <summary>
+    ''' A meter is drawn with its symbol, so the layout is chosen once a symbol is loaded.
+    ''' </summary>
     Private Sub Display_InternalProcessing_NoEventRaising()
         With ReportField.ImageMeter.ImagePropertiesSymbolImage
             PictureBoxSymbol.Image = .ImmagineOriginale
             LabelSymbolFile.Text = .Name_ImageFileAssociatedWithImageProperties
+            ComboBoxMeterLayout.Enabled = .ImmagineOriginale IsNot Nothing
         End With
     End Sub
 
