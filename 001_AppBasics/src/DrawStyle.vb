@@ -68,11 +68,14 @@ Imports System.Text
     Public KeyName_DrawStyle As String
     Public UserName_DrawStyle As String
     ''' <summary>
-    ''' A new style has a one-pixel border and shows its background; the styles that want neither
-    ''' say so.
+    ''' A new style has a one-pixel border; the styles that want none say so.
     ''' </summary>
     Public CellBorderSize As Integer = 1
     Public Font As Font
+    ''' <summary>
+    ''' A new style paints its background unless it is told not to, as the grid's automatic styles
+    ''' (white headers on colour, labels and spacers set to False) expect.
+    ''' </summary>
     Public ShowBackColor As Boolean = True
     Public TypeOfCellBorder As PublicEnumerations.TypeOfCellBorder
     Public CellPaddingTop As Integer

@@ -670,14 +670,14 @@ Public Module PublicEnumerations
     VariabiliStringa
     VariabiliNumeriche
     VariabiliData
-    AggregationOverGridCells
-    All
-    BidimensionalGridAndCard
-    Grid
     NonNumericTutti
     NumericNessuno
     NumericTutti
     Tutti = QualunqueDBField
+    AggregationOverGridCells = QualunqueDBField
+    All = QualunqueDBField
+    BidimensionalGridAndCard = QualunqueDBField
+    Grid = QualunqueDBField
   End Enum
 
   ''' <summary>
@@ -1261,17 +1261,8 @@ Public Module PublicEnumerations
     CellaFusioneFormulaInConstruction
     CellaFusioneHeaderSectionInConstruction
     CellDensity
-    Errore
-    ErrorInFunction
-    EvaluationError
-    FormatError
     HeaderFusion
     HeaderSection
-    InfinitoNonDefinito
-    NotANumber
-    NoValue
-    Total
-    Value
     DatoDiDimensione = ValueDimension
     DatoDiMeasure = ValueMeasure
     DatoDiGridFunction = ValueFunctionForGrid
@@ -1291,7 +1282,16 @@ Public Module PublicEnumerations
     TotalName = TotalReportLabel_Measure
     TotalNameGridFunction = TotalReportLabel_GridFunction
     Empty = BlankWithNoText
+    Errore = CellValueTypeInfinityOrNaN
+    FormatError = CellValueTypeInfinityOrNaN
+    ErrorInFunction = CellValueTypeInfinityOrNaN
+    EvaluationError = CellValueTypeInfinityOrNaN
+    InfinitoNonDefinito = CellValueTypeInfinityOrNaN
+    NotANumber = CellValueTypeInfinityOrNaN
     NoData = NoRecord
+    NoValue = NothingValue
+    Value = ValueFunctionForGrid
+    Total = TotalFunctionForGrid
     BlockText = ValueMeasure
     BlockValue = ValueFunctionForGrid
   End Enum
