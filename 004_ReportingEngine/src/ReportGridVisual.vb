@@ -202,10 +202,10 @@ Imports AppBasics.PublicEnumerations
     ''' <summary>
     ''' Rebuilds every cell from the data source: the placement is taken from the grid designer
     ''' when it is open, the engine reads the records (from the stored repository with
-    ''' UseRecordInRepositoryToRegenerate) and lays out the final blocks. Row heights and column
-    ''' widths stored in block identifiers equal to the previous ones are kept; the others are
-    ''' measured. Grid functions, styles and sizes are then computed and the linked charts and
-    ''' gauges updated.
+    ''' UseRecordInRepositoryToRegenerate) and lays out the final blocks. Row heights stored in
+    ''' block identifiers equal to the previous ones are kept, and so are column widths the user
+    ''' set (LarghezzeImpostateAMano); the others are measured. Grid functions, styles and sizes
+    ''' are then computed and the linked charts and gauges updated.
     ''' </summary>
     Public Sub RegenerationReportGrid(ByVal MessagingSystem As MessagingSystem, Optional ByVal QueryParametersOverride As ListX(Of QueryParameter) = Nothing, Optional ByVal UseRecordInRepositoryToRegenerate As Boolean = False)
         If SliceAndDiceForm IsNot Nothing AndAlso Not SliceAndDiceForm.IsDisposed Then
@@ -241,14 +241,15 @@ Imports AppBasics.PublicEnumerations
                 End With
             End With
 
-            RiprendiMisureMemorizzate(BlockIdentifiersRiga, NewBlockIdentifiersRiga)
-            RiprendiMisureMemorizzate(BlockIdentifiersColonna, NewBlockIdentifiersColonna)
-            RiprendiMisureMemorizzate(BlockIdentifiersPerTotaliRiga, NewBlockIdentifiersPerTotaliRiga)
-            RiprendiMisureMemorizzate(BlockIdentifiersPerTotaliColonna, NewBlockIdentifiersPerTotaliColonna)
-            RiprendiMisureMemorizzate(BlockIdentifiersRigaPerHeaders, NewBlockIdentifiersRigaPerHeaders)
-            RiprendiMisureMemorizzate(BlockIdentifiersColonnaPerHeaders, NewBlockIdentifiersColonnaPerHeaders)
-            RiprendiMisureMemorizzate(BlockIdentifiersRigaPerHeaders_SectionsVert, NewBlockIdentifiersRigaPerHeaders_SectionsVert)
-            RiprendiMisureMemorizzate(BlockIdentifiersColonnaPerHeaders_SectionsHoriz, NewBlockIdentifiersColonnaPerHeaders_SectionsHoriz)
+            Dim LarghezzeTenute As HashSet(Of BlockIdentifier) = LarghezzeImpostateAMano(MessagingSystem)
+            RiprendiMisureMemorizzate(BlockIdentifiersRiga, NewBlockIdentifiersRiga, LarghezzeTenute)
+            RiprendiMisureMemorizzate(BlockIdentifiersColonna, NewBlockIdentifiersColonna, LarghezzeTenute)
+            RiprendiMisureMemorizzate(BlockIdentifiersPerTotaliRiga, NewBlockIdentifiersPerTotaliRiga, LarghezzeTenute)
+            RiprendiMisureMemorizzate(BlockIdentifiersPerTotaliColonna, NewBlockIdentifiersPerTotaliColonna, LarghezzeTenute)
+            RiprendiMisureMemorizzate(BlockIdentifiersRigaPerHeaders, NewBlockIdentifiersRigaPerHeaders, LarghezzeTenute)
+            RiprendiMisureMemorizzate(BlockIdentifiersColonnaPerHeaders, NewBlockIdentifiersColonnaPerHeaders, LarghezzeTenute)
+            RiprendiMisureMemorizzate(BlockIdentifiersRigaPerHeaders_SectionsVert, NewBlockIdentifiersRigaPerHeaders_SectionsVert, LarghezzeTenute)
+            RiprendiMisureMemorizzate(BlockIdentifiersColonnaPerHeaders_SectionsHoriz, NewBlockIdentifiersColonnaPerHeaders_SectionsHoriz, LarghezzeTenute)
 
             CelleReportGrid = NewSetOfCells
             BlockIdentifiersRiga = NewBlockIdentifiersRiga
@@ -273,16 +274,17 @@ Imports AppBasics.PublicEnumerations
 
     ''' <summary>
     ''' A new block identifier equal to an old one takes the sizes and chart settings the old one
-    ''' stored.
+    ''' stored; the column width only when the old one is among LarghezzeTenute, else its column is
+    ''' fitted to the new contents.
     ''' </summary>
-    Private Sub RiprendiMisureMemorizzate(ByVal Vecchi As SortedListX(Of BlockIdentifier, BloccoReport), ByVal Nuovi As SortedListX(Of BlockIdentifier, BloccoReport))
+    Private Sub RiprendiMisureMemorizzate(ByVal Vecchi As SortedListX(Of BlockIdentifier, BloccoReport), ByVal Nuovi As SortedListX(Of BlockIdentifier, BloccoReport), ByVal LarghezzeTenute As HashSet(Of BlockIdentifier))
         If Vecchi Is Nothing OrElse Vecchi.Count = 0 Then Exit Sub
         For Each Nuovo As BlockIdentifier In Nuovi.Keys
             Dim Indice As Integer = Vecchi.IndexOfKey(Nuovo)
             If Indice < 0 Then Continue For
             With Vecchi.Keys(Indice)
                 Nuovo.Altezza_BlockIdentifierRiga = .Altezza_BlockIdentifierRiga
-                Nuovo.Larghezza_BlockIdentifierColonna = .Larghezza_BlockIdentifierColonna
+                If LarghezzeTenute.Contains(Vecchi.Keys(Indice)) Then Nuovo.Larghezza_BlockIdentifierColonna = .Larghezza_BlockIdentifierColonna
                 Nuovo.RowBlockSpacing = .RowBlockSpacing
                 Nuovo.ColBlockSpacing = .ColBlockSpacing
                 If Nuovo.SettingsForLabelChart Is Nothing Then Nuovo.SettingsForLabelChart = .SettingsForLabelChart
@@ -291,10 +293,82 @@ Imports AppBasics.PublicEnumerations
     End Sub
 
     ''' <summary>
+    ''' The block identifier in which Cell.StoreRowAndColumnSizesInBlockIdentifiers keeps the width
+    ''' of the cell's column; Nothing for the roles that keep none there.
+    ''' </summary>
+    Private Shared Function BlockIdentifierDellaLarghezza(ByVal MessagingSystem As MessagingSystem, ByVal Cell As Cell) As BlockIdentifier
+        With Cell
+            Select Case .PositionRoleDaCellRole_Compute(MessagingSystem)
+                Case PositionRole.ColumnCell, PositionRole.MeasureOnTwoAxes
+                    Return .BlockIdentifierColonna
+                Case PositionRole.TotalLabelOnColumnCell, PositionRole.TotalLabelOnTwoAxes
+                    Return .BlockIdentifierPerTotaleColonna
+                Case PositionRole.TitleVerticalRowCell
+                    Return .BlockIdentifierColonnaHeader
+                Case PositionRole.TitleSectionHoriz
+                    Return .BlockIdentifierColonnaHeaderSectionHoriz
+            End Select
+        End With
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The column of the cells that keep their width in each block identifier. A block stands for
+    ''' several columns when it holds more than one measure, or when it is the grand total under
+    ''' every column of a data table; the width it keeps is then only the one stored last, and it
+    ''' maps to Nothing.
+    ''' </summary>
+    Private Function ColonnaDiOgniBlockIdentifier(ByVal MessagingSystem As MessagingSystem) As Dictionary(Of BlockIdentifier, ColonnaGrid)
+        Dim Colonne As New Dictionary(Of BlockIdentifier, ColonnaGrid)
+        For Each Cell As Cell In CelleReportGrid.Values
+            Dim BlockIdentifier As BlockIdentifier = BlockIdentifierDellaLarghezza(MessagingSystem, Cell)
+            If BlockIdentifier Is Nothing Then Continue For
+            Dim Colonna As ColonnaGrid = Nothing
+            If Not Colonne.TryGetValue(BlockIdentifier, Colonna) Then
+                Colonne.Add(BlockIdentifier, Cell.ColonnaGrid())
+            ElseIf Colonna IsNot Cell.ColonnaGrid() Then
+                Colonne(BlockIdentifier) = Nothing
+            End If
+        Next
+        Return Colonne
+    End Function
+
+    ''' <summary>
+    ''' The block identifiers of the current cells whose width the next generation keeps: those of
+    ''' one column that is not as wide as its contents measure (Update_ReportGrid fitting it), so
+    ''' whose width the user set: a dragged column edge, columns made as wide as one of them. A
+    ''' width measured from the contents is measured again on the new contents.
+    ''' </summary>
+    Private Function LarghezzeImpostateAMano(ByVal MessagingSystem As MessagingSystem) As HashSet(Of BlockIdentifier)
+        Dim Tenute As New HashSet(Of BlockIdentifier)
+        If CelleReportGrid.Count = 0 Then Return Tenute
+        Dim LarghezzeMisurate As New Dictionary(Of ColonnaGrid, Integer)
+        For Each Cell As Cell In CelleReportGrid.Values
+            With Cell
+                If .CellRole = CellRole.RowSpace OrElse .CellRole = CellRole.ColSpace OrElse .DrawStyleUsato Is Nothing Then Continue For
+                Try
+                    Dim Larghezza As Integer = Math.Min(.DrawStyleUsato.CellBorderSize + .DrawStyleUsato.CellPaddingLeft + .NecessaryWidth(MessagingSystem) + .DrawStyleUsato.CellPaddingRight + .DrawStyleUsato.CellBorderSize, _
+                                                        ReportDocument.ReportPageSettings.SizeAreaTraMargini.Width - 10)
+                    Dim Massima As Integer = 0
+                    LarghezzeMisurate.TryGetValue(.ColonnaGrid(), Massima)
+                    LarghezzeMisurate(.ColonnaGrid()) = Math.Max(Massima, Larghezza)
+                Catch ex As Exception
+                    ' A cell that can no longer be measured leaves its column to be fitted anew.
+                End Try
+            End With
+        Next
+        For Each Coppia As KeyValuePair(Of BlockIdentifier, ColonnaGrid) In ColonnaDiOgniBlockIdentifier(MessagingSystem)
+            Dim Misurata As Integer
+            If Coppia.Value IsNot Nothing AndAlso LarghezzeMisurate.TryGetValue(Coppia.Value, Misurata) AndAlso Coppia.Value.LarghezzaMax <> Misurata Then Tenute.Add(Coppia.Key)
+        Next
+        Return Tenute
+    End Function
+
+    ''' <summary>
     ''' One row and one column for every index up to the largest used by a cell. A row or column
-    ''' takes the largest size stored in the block identifiers of its cells; one with no stored
-    ''' size is measured (NeedsRemeasure). Spacer rows and columns take the block spacing of the
-    ''' preferences when nothing is stored.
+    ''' takes the largest size stored in the block identifiers of its cells (a width only from a
+    ''' block of that one column); one with no stored size is measured (NeedsRemeasure). Spacer
+    ''' rows and columns take the block spacing of the preferences when nothing is stored.
     ''' </summary>
     Private Sub RicreaRigheEColonne(ByVal MessagingSystem As MessagingSystem)
         Dim MaxRow As Integer = -1
@@ -315,6 +389,7 @@ Imports AppBasics.PublicEnumerations
             ColonnaGrid.NeedsRemeasure = True
             ColonneGrid.AddSeq(C, ColonnaGrid)
         Next
+        Dim ColonneDeiBlocchi As Dictionary(Of BlockIdentifier, ColonnaGrid) = ColonnaDiOgniBlockIdentifier(MessagingSystem)
         For Each Cell As Cell In CelleReportGrid.Values
             With Cell
                 Dim Altezza As Integer = 0
@@ -322,31 +397,23 @@ Imports AppBasics.PublicEnumerations
                 Select Case .PositionRoleDaCellRole_Compute(MessagingSystem)
                     Case PositionRole.RowCell
                         If .BlockIdentifierRiga IsNot Nothing Then Altezza = .BlockIdentifierRiga.Altezza_BlockIdentifierRiga
-                    Case PositionRole.ColumnCell
-                        If .BlockIdentifierColonna IsNot Nothing Then Larghezza = .BlockIdentifierColonna.Larghezza_BlockIdentifierColonna
                     Case PositionRole.MeasureOnTwoAxes
                         If .BlockIdentifierRiga IsNot Nothing Then Altezza = .BlockIdentifierRiga.Altezza_BlockIdentifierRiga
-                        If .BlockIdentifierColonna IsNot Nothing Then Larghezza = .BlockIdentifierColonna.Larghezza_BlockIdentifierColonna
                     Case PositionRole.TotalLabelOnRowCell
                         If .BlockIdentifierPerTotaleRiga IsNot Nothing Then Altezza = .BlockIdentifierPerTotaleRiga.Altezza_BlockIdentifierRiga
-                    Case PositionRole.TotalLabelOnColumnCell
-                        If .BlockIdentifierPerTotaleColonna IsNot Nothing Then Larghezza = .BlockIdentifierPerTotaleColonna.Larghezza_BlockIdentifierColonna
                     Case PositionRole.TotalLabelOnTwoAxes
                         If .BlockIdentifierPerTotaleRiga IsNot Nothing Then Altezza = .BlockIdentifierPerTotaleRiga.Altezza_BlockIdentifierRiga
-                        If .BlockIdentifierPerTotaleColonna IsNot Nothing Then Larghezza = .BlockIdentifierPerTotaleColonna.Larghezza_BlockIdentifierColonna
                     Case PositionRole.TitleHorizontalColumnCell
                         If .BlockIdentifierRigaHeader IsNot Nothing Then Altezza = .BlockIdentifierRigaHeader.Altezza_BlockIdentifierRiga
-                    Case PositionRole.TitleVerticalRowCell
-                        If .BlockIdentifierColonnaHeader IsNot Nothing Then Larghezza = .BlockIdentifierColonnaHeader.Larghezza_BlockIdentifierColonna
                     Case PositionRole.TitleSectionVert
                         If .BlockIdentifierRigaHeaderSectionVert IsNot Nothing Then Altezza = .BlockIdentifierRigaHeaderSectionVert.Altezza_BlockIdentifierRiga
-                    Case PositionRole.TitleSectionHoriz
-                        If .BlockIdentifierColonnaHeaderSectionHoriz IsNot Nothing Then Larghezza = .BlockIdentifierColonnaHeaderSectionHoriz.Larghezza_BlockIdentifierColonna
                     Case PositionRole.RowSpacing
                         Altezza = If(.BlockIdentifierRiga_Spacing IsNot Nothing AndAlso .BlockIdentifierRiga_Spacing.RowBlockSpacing > 0, .BlockIdentifierRiga_Spacing.RowBlockSpacing, ReportGridPreferences.BlockRowSpacing)
                     Case PositionRole.ColSpacing
                         Larghezza = If(.BlockIdentifierColonna_Spacing IsNot Nothing AndAlso .BlockIdentifierColonna_Spacing.ColBlockSpacing > 0, .BlockIdentifierColonna_Spacing.ColBlockSpacing, ReportGridPreferences.BlockColSpacing)
                 End Select
+                Dim BlockIdentifierLarghezza As BlockIdentifier = BlockIdentifierDellaLarghezza(MessagingSystem, Cell)
+                If BlockIdentifierLarghezza IsNot Nothing AndAlso ColonneDeiBlocchi(BlockIdentifierLarghezza) IsNot Nothing Then Larghezza = BlockIdentifierLarghezza.Larghezza_BlockIdentifierColonna
                 If Altezza > 0 Then
                     With .RigaGrid()
                         .AltezzaMax = Math.Max(.AltezzaMax, Altezza)

@@ -138,4 +138,34 @@ Public Class GridDesignerTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Generated again after a new order: the column whose edge the user dragged keeps its width,
+    ''' every other column holds its widest new value whole.
+    ''' </summary>
+    <Fact>
+    Public Sub GenerateAgain_KeepsADraggedWidth_AndFitsTheOtherColumnsToTheirNewValues()
+        Using Slice As SliceAndDiceForm = ApriSliceAndDice()
+            Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
+            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
+            Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
+            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
+            Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+            Dim ColonnaBook As Integer = Griglia.CelleReportGrid.Values.Single(Function(C) C.CellValueType <> CellValueType.ReportFieldHeader AndAlso "Book".Equals(C.Value)).RowColCoordinate.Col
+            Dim Appiglio As New AppiglioVerticale With {.ReportGridVisual = Griglia, .ColonnaGridLeft = Griglia.ColonneGrid.OrderedSequence(ColonnaBook)}
+            Appiglio.Move(Ms, 25)
+            Dim LarghezzaTrascinata As Integer = Griglia.ColonneGrid.OrderedSequence(ColonnaBook).LarghezzaMax
+
+            Esegui("INSERT INTO " & Schema & ".orders VALUES (6, 2, 'Pen', 98765.43)")
+            Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+
+            Assert.Contains(98770.68D, Valori(Griglia, CellValueType.DatoDiMeasure))
+            Assert.Equal(LarghezzaTrascinata, Griglia.ColonneGrid.OrderedSequence(ColonnaBook).LarghezzaMax)
+            For Each Cella As Cell In Griglia.CelleReportGrid.Values.Where(Function(C) C.RowColCoordinate.Col <> ColonnaBook)
+                With Cella.DrawStyleUsato
+                    Assert.True(Cella.ColonnaGrid.LarghezzaMax >= 2 * .CellBorderSize + .CellPaddingLeft + Cella.NecessaryWidth(Ms) + .CellPaddingRight, Cella.TextualValueDisplayedInCell_Create(Ms, False))
+                End With
+            Next
+        End Using
+    End Sub
+
 End Class
