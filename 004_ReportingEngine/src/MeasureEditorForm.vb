@@ -58,7 +58,7 @@ Public Class MeasureEditorForm
 
         Dim GroupBoxFunction As New GroupBox
         GroupBoxFunction.Text = "Aggregate function"
-        GroupBoxFunction.SetBounds(12, 244, 486, 200)
+        GroupBoxFunction.SetBounds(12, 244, 486, 230)
         RadioButtonPredefinied.Text = "Predefined"
         RadioButtonPredefinied.SetBounds(8, 18, 120, 20)
         RadioButtonUserDefined.Text = "User defined"
@@ -67,11 +67,11 @@ Public Class MeasureEditorForm
         FunForAggr_Slc_Butts1.Location = New Point(1, 42)
         GroupBoxFunction.Controls.AddRange(New Control() {RadioButtonPredefinied, RadioButtonUserDefined, FunForAggr_Slc1, FunForAggr_Slc_Butts1})
 
-        AggiungiEtichetta(Me, "Decimal places", 12, 455)
-        NumericUpDownDecimalPlaces.SetBounds(110, 452, 50, 20)
+        AggiungiEtichetta(Me, "Decimal places", 12, 485)
+        NumericUpDownDecimalPlaces.SetBounds(110, 482, 50, 20)
         NumericUpDownDecimalPlaces.Maximum = 15
         CheckBoxUseDigitSeparator.Text = "Thousands separator"
-        CheckBoxUseDigitSeparator.SetBounds(180, 452, 200, 20)
+        CheckBoxUseDigitSeparator.SetBounds(180, 482, 200, 20)
 
         ButtonOK.Text = "OK"
         ButtonOK.Location = New Point(340, 540)
@@ -190,10 +190,18 @@ Public Class MeasureEditorForm
         FunForAggr_Slc1.Visible = Not ReportField.UseUserFunction
     End Sub
 
+    ''' <summary>
+    ''' A user-defined aggregate chosen before any is defined is stored without refreshing the
+    ''' grid, which could not be generated; defining or picking one (SelettoreCambiato) refreshes it.
+    ''' </summary>
     Private Sub InteractiveControls(ByVal sender As Object, ByVal e As EventArgs) _
         Handles TextBoxHeaderName.Validated, RadioButtonUserDefined.CheckedChanged, NumericUpDownDecimalPlaces.ValueChanged, CheckBoxUseDigitSeparator.CheckedChanged
         If InteractiveInterfaceInfo Is Nothing Then Exit Sub
-        InteractiveInterfaceInfo.StoreAll_RemoteReloadAndRefresh()
+        If RadioButtonUserDefined.Checked AndAlso ReportField.FunctionForAggregation_UserDefined Is Nothing Then
+            InteractiveInterfaceInfo.StoreAll_NoPropagation()
+        Else
+            InteractiveInterfaceInfo.StoreAll_RemoteReloadAndRefresh()
+        End If
         If Initialized Then InizializzaSelettoreFunzioni()
     End Sub
 

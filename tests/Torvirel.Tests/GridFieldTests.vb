@@ -152,4 +152,53 @@ Public Class GridFieldTests
         Assert.Equal(2, Campo(G, "city").DecimalPlaces)
     End Sub
 
+    Private Shared Iterator Function Discendenti(Controllo As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)
+        For Each Figlio As System.Windows.Forms.Control In Controllo.Controls
+            Yield Figlio
+            For Each Nipote As System.Windows.Forms.Control In Discendenti(Figlio)
+                Yield Nipote
+            Next
+        Next
+    End Function
+
+    ''' <summary>
+    ''' "User defined" chosen in the measure editor before any user aggregate exists waits: the
+    ''' grid is asked to generate again only once New has defined one, and then gives the sums.
+    ''' </summary>
+    <Fact>
+    Public Sub MeasureEditor_UserDefined_WaitsForAnAggregateBeforeTheGridIsGeneratedAgain()
+        Dim G As ReportGridVisual = Griglia("city, amount")
+        Dim Importo As ReportFieldMeasure = DirectCast(Campo(G, "amount"), ReportFieldMeasure)
+        Dim Errori As New List(Of String)
+        Dim Rigenerazioni As Integer = 0
+        Importo.EditReportField(Nothing, Nothing, Sub(Oggetto As Object, Effetto As RemoteRealTimeEffectType)
+                                                      If Effetto <> RemoteRealTimeEffectType.RefreshWanted Then Exit Sub
+                                                      Rigenerazioni += 1
+                                                      Try
+                                                          G.RegenerationReportGrid(Ms)
+                                                      Catch ex As Exception
+                                                          Errori.Add(ex.Message)
+                                                      End Try
+                                                  End Sub)
+        Dim Modulo As MeasureEditorForm = Importo.MeasureEditorForm
+        Dim Pulsante = Function(Testo As String) Discendenti(Modulo).Single(Function(C) C.Text = Testo)
+        Try
+            DirectCast(Pulsante("User defined"), System.Windows.Forms.RadioButton).Checked = True
+            System.Windows.Forms.Application.DoEvents()
+            Assert.True(Importo.UseUserFunction)
+            Assert.Equal(0, Rigenerazioni)
+            DirectCast(Pulsante("New"), System.Windows.Forms.Button).PerformClick()
+            System.Windows.Forms.Application.DoEvents()
+            Assert.NotNull(Importo.FunctionForAggregation_UserDefined)
+            Assert.NotEqual(0, Rigenerazioni)
+        Finally
+            DirectCast(Pulsante("OK"), System.Windows.Forms.Button).PerformClick()
+        End Try
+        Assert.Empty(Errori)
+        Dim SQL As Dictionary(Of String, Double()) = PerCittaDaSQL("sum(amount)")
+        For Each Valore As KeyValuePair(Of String, Object) In PerCitta(G, Importo)
+            Assert.Equal(SQL(Valore.Key)(0), CDbl(Valore.Value), 6)
+        Next
+    End Sub
+
 End Class
