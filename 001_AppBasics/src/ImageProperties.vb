@@ -56,6 +56,10 @@ Imports System.Windows.Forms
         ' Valore 7 in 0..10 with 0..5 symbols gives 3.5, so three whole symbols and a 0.5
         ' remainder.
         TuttoNumerosi = Math.Max(0, MinNumSymbols + (MaxNumSymbols - MinNumSymbols) * NumMetrici)
+        ' Under Mono the image is drawn through cairo, which aborts the program on an image over
+        ' 32767 pixels wide: a value far above Max gets the symbols that width holds (no cell is
+        ' wider than a page anyway).
+        If SizeImmagineRidimensionata.Width > 0 Then TuttoNumerosi = Math.Min(TuttoNumerosi, 32767 \ SizeImmagineRidimensionata.Width)
         NumMetriciIntero = Math.Floor(TuttoNumerosi)
 
         Dim RestoMetricoDecimale As Double

@@ -152,6 +152,24 @@ Public Class GridFieldTests
         Assert.Equal(2, Campo(G, "city").DecimalPlaces)
     End Sub
 
+    ''' <summary>
+    ''' A meter whose range ends far below the values (the editor starts at 0 to 1000) is drawn
+    ''' with no more symbols than one image can hold under Mono, where a wider image aborts the
+    ''' program; every value cell keeps its meter.
+    ''' </summary>
+    <Fact>
+    Public Sub Meter_OfValuesFarAboveItsRange_IsDrawnAsWideAsAnImageCanBe()
+        Dim G As ReportGridVisual = Griglia("city, amount")
+        Dim Importo As ReportField = Campo(G, "amount")
+        Importo.ImageMeter = New ImageMeter(Importo) With {.MeterLayout = MeterLayout.MeterLayout_VDx, .ValoreMax = 0.01}
+        Importo.ImageMeter.ImagePropertiesSymbolImage = New ImageProperties With {.ImmagineOriginale = New Bitmap(12, 12), .SizeImmagineRidimensionata = New Size(12, 12)}
+        G.Update_ReportGrid(Ms, False, WidthProcessing.Standard, HeightProcessing.Standard, True, False, False, False, Importo)
+        Assert.Equal("", Ms.MultiLineTextForErrors.ToString.Trim)
+        Dim Immagini As List(Of Bitmap) = Importo.CelleValue.Keys.Select(Function(k) Importo.CelleValue.ValueFromKey(k).MeterImg).ToList
+        Assert.Equal(3, Immagini.Count)
+        Assert.All(Immagini, Sub(Immagine) Assert.InRange(Immagine.Width, 1, 32767))
+    End Sub
+
     Private Shared Iterator Function Discendenti(Controllo As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)
         For Each Figlio As System.Windows.Forms.Control In Controllo.Controls
             Yield Figlio
