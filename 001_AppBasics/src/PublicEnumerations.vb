@@ -1828,11 +1828,11 @@ Public Module PublicEnumerations
     TopInner
     Middle
     Bottom
-    SuBarraLabel_InterniAdAssenonAllineati
-    SuCilindroSotto
-    SuOttimoPercoloSuNode
-    SuSferaInterno_CilindroInterno_AssenonAllineati
-    SuSferaSotto
+    SuSferaSotto = TopLine
+    SuCilindroSotto = TopOuter
+    SuBarraLabel_InterniAdAssenonAllineati = TopInner
+    SuOttimoPercoloSuNode = Middle
+    SuSferaInterno_CilindroInterno_AssenonAllineati = Bottom
     TOP = TopLine
     INSIDE_TOP = TopOuter
     INSIDE_BOTTOM = TopInner

@@ -95,6 +95,7 @@ Imports System.Windows.Forms
         DrawStyleBoundingBox = New DrawStyle
         With DrawStyleBoundingBox
             .BackColor = Color.Ivory
+            .OpacityPercentage_BackColor = 100
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With
         DrawStyleAxis = New DrawStyle
@@ -115,6 +116,8 @@ Imports System.Windows.Forms
             .Forecolor = Color.Black
             .ShowBackColor = False
             .Font = New Font(Drawing.FontFamily.GenericSansSerif, 9, GraphicsUnit.Pixel)
+            .OpacityPercentage_Forecolor = 100
+            .OpacityPercentage_BackColor = 100
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With
         DrawStyleValues = New DrawStyle
@@ -125,6 +128,8 @@ Imports System.Windows.Forms
             .Forecolor = Color.Black
             .ShowBackColor = False
             .Font = New Font(Drawing.FontFamily.GenericSansSerif, 9, FontStyle.Regular, GraphicsUnit.Pixel)
+            .OpacityPercentage_Forecolor = 100
+            .OpacityPercentage_BackColor = 100
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With
     End Sub

@@ -152,4 +152,34 @@ Public Class ReportDesignerTests
         Assert.Equal(40.0, CDbl(Scala.LinkedCellInfo.AssociatedCell.Value))
     End Sub
 
+    ''' <summary>
+    ''' A bar chart linked to the grid writes its labels (the products, left of the bars) and its
+    ''' values (right of the longest bar) in black: with no bar borders, the text is all the
+    ''' black there is.
+    ''' </summary>
+    <Fact>
+    Public Sub BarChartLinkedToGrid_WritesLabelsAndValues()
+        Dim Documento As ReportDocument = NuovoReport()
+        Dim Griglia As ReportGridVisual = AggiungiGriglia(Documento)
+        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(100, 500), Nothing, Griglia, Nothing)
+        Dim Grafico As MultichartLinkedToGrid = Documento.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid).Single
+        Grafico.TipoMultichartLinkedToGrid = TipoMultichartLinkedToGrid.Histogram2D
+        Grafico.CreateChartOfCurrentTypeIfNecessary(Ms)
+        Grafico.Histogram2D.DrawBorder = False
+        Grafico.Crea_Bitmap_DaVettoriale(Ms)
+        Dim Immagine As Bitmap = DirectCast(Grafico.Image, Bitmap)
+        Dim NeriLabel, NeriValori As Integer
+        For X As Integer = 0 To Immagine.Width - 1
+            For Y As Integer = 0 To Immagine.Height - 1
+                Dim Colore As Color = Immagine.GetPixel(X, Y)
+                If Colore.A > 128 AndAlso Colore.R < 100 AndAlso Colore.G < 100 AndAlso Colore.B < 100 Then
+                    If X < Grafico.Histogram2D.PosizioneArrivoLabels Then NeriLabel += 1
+                    If X >= Grafico.Histogram2D.QuotaSuperiore Then NeriValori += 1
+                End If
+            Next
+        Next
+        Assert.True(NeriLabel > 0, "no label drawn")
+        Assert.True(NeriValori > 0, "no value drawn")
+    End Sub
+
 End Class
