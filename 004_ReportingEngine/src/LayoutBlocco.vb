@@ -40,8 +40,10 @@ Public Class LayoutBlocco
 #Region "Misure interne del blocco"
     Private BlocchiRiga As New List(Of BloccoReport)
     Private BlocchiColonna As New List(Of BloccoReport)
-    Private DimensioniColonna As New List(Of ReportFieldDimension)
-    Private DimensioniRiga As New List(Of ReportFieldDimension)
+    ' The dimensions of the axis and, where the designer placed them among them, the spacers:
+    ' a spacer takes a column (a row) of its own, with only its header cell.
+    Private DimensioniColonna As New List(Of ReportField)
+    Private DimensioniRiga As New List(Of ReportField)
     Private MisureColonna As New List(Of ReportField)
     Private MisureRiga As New List(Of ReportField)
     Private MisureCross As New List(Of ReportField)
@@ -100,14 +102,8 @@ Public Class LayoutBlocco
             End If
         End If
 
-        DimensioniColonna = New List(Of ReportFieldDimension)
-        For Each RFD As ReportFieldDimension In Engine.OggettiFieldReportDimensionsColonnaESezioniVerticali.OrderedSequence
-            If RFD.DisposizioneReportField <> DisposizioneReportField.SezioneVerticale Then DimensioniColonna.Add(RFD)
-        Next
-        DimensioniRiga = New List(Of ReportFieldDimension)
-        For Each RFD As ReportFieldDimension In Engine.OggettiFieldReportDimensionsRigaESezioniOrizzontali.OrderedSequence
-            If RFD.DisposizioneReportField <> DisposizioneReportField.SezioneOrizzontale Then DimensioniRiga.Add(RFD)
-        Next
+        DimensioniColonna = DimensioniESpaziatori(Engine.OggettiFieldReportColonna_Filter)
+        DimensioniRiga = DimensioniESpaziatori(Engine.OggettiFieldReportRiga_Filter)
         MisureColonna = New List(Of ReportField)(Engine.OggettiFieldReportMeasuresValueStackGridFunctionColonna.OrderedSequence)
         MisureRiga = New List(Of ReportField)(Engine.OggettiFieldReportMeasuresValueStackGridFunctionRiga.OrderedSequence)
         MisureCross = New List(Of ReportField)(Engine.OggettiFieldReportMeasuresValueStackGridFunctionCross.OrderedSequence)
@@ -151,6 +147,17 @@ Public Class LayoutBlocco
         Dim Altezza As Integer = LivelliSezioniVerticali + RigheHeader + RigheMisureRiga + BlocchiRiga.Count * AltezzaBloccoRiga + LivelliTotaliVerticali * AltezzaLivelloTotali
         SizeBloccoVisualeCompleto = New Size(Math.Max(1, Larghezza), Math.Max(1, Altezza))
     End Sub
+
+    ''' <summary>
+    ''' The dimensions and spacers of one axis (its _Filter list), in the designer's order.
+    ''' </summary>
+    Private Function DimensioniESpaziatori(ByVal Fields As SequentialSubsetOfDictionaryX(Of String, ReportField)) As List(Of ReportField)
+        Dim L As New List(Of ReportField)
+        For Each RF As ReportField In Fields.OrderedSequence
+            If RF.TipoReportField = TipoReportField.Dimension OrElse RF.TipoReportField = TipoReportField.Spacing Then L.Add(RF)
+        Next
+        Return L
+    End Function
 
     ''' <summary>
     ''' One slot per measure or grid function; a value stack takes one slot per member.
@@ -318,6 +325,7 @@ Public Class LayoutBlocco
             Dim Nodo As New NodoBloccoOggettiFieldsMeasures
             Nodo.BloccoPerCalcolo = BloccoRiga
             For K As Integer = 0 To DimensioniColonna.Count - 1
+                If DimensioniColonna(K).TipoReportField = TipoReportField.Spacing Then Continue For
                 Dim NewCell As Cell = NuovaCellaDimensione(MessagingSystem, DimensioniColonna(K), CellRole.CellColumnDimension, BloccoRiga, New RowColCoordinate(Riga, ColonnaContenuto + K))
                 NewCell.AlternatingVertical = BloccoRiga.AlternatingVertical
                 Nodo.Add_UpdateBlockIdentifierRiga(NewCell, NewBlockIdentifiersRiga)
@@ -334,6 +342,7 @@ Public Class LayoutBlocco
             Dim Nodo As New NodoBloccoOggettiFieldsMeasures
             Nodo.BloccoPerCalcolo = BloccoColonna
             For K As Integer = 0 To DimensioniRiga.Count - 1
+                If DimensioniRiga(K).TipoReportField = TipoReportField.Spacing Then Continue For
                 Dim NewCell As Cell = NuovaCellaDimensione(MessagingSystem, DimensioniRiga(K), CellRole.CellRowDimension, BloccoColonna, New RowColCoordinate(RigaContenuto + K, Colonna))
                 NewCell.AlternatingHorizontal = BloccoColonna.AlternatingHorizontal
                 Nodo.Add_UpdateBlockIdentifierColonna(MessagingSystem, NewCell, NewBlockIdentifiersColonna)
@@ -441,7 +450,7 @@ Public Class LayoutBlocco
         Dim RigaNomi As Integer = RigaContenuto + DimensioniRiga.Count
 
         For K As Integer = 0 To DimensioniColonna.Count - 1
-            AggiungiHeaderColonna(NewSetOfCells, NewBlockIdentifiersRigaPerHeaders, DimensioniColonna(K), CellRole.CellHeaderColumnDimension, New RowColCoordinate(RigaNomi, ColonnaContenuto + K))
+            AggiungiHeaderColonna(NewSetOfCells, NewBlockIdentifiersRigaPerHeaders, DimensioniColonna(K), If(DimensioniColonna(K).TipoReportField = TipoReportField.Spacing, CellRole.CellSpacerObjectColHeader, CellRole.CellHeaderColumnDimension), New RowColCoordinate(RigaNomi, ColonnaContenuto + K))
         Next
         Dim Slot As Integer = 0
         For Each Membro As ReportField In MembriEspansi(MisureColonna)
@@ -461,7 +470,7 @@ Public Class LayoutBlocco
         Dim ColonnaNomi As Integer = ColonnaInizioBlocchiColonna - 1
         If ColonnaNomi >= ColonnaContenuto Then
             For K As Integer = 0 To DimensioniRiga.Count - 1
-                AggiungiHeaderRiga(NewSetOfCells, NewBlockIdentifiersColonnaPerHeaders, DimensioniRiga(K), CellRole.CellHeaderRowDimension, New RowColCoordinate(RigaContenuto + K, ColonnaNomi))
+                AggiungiHeaderRiga(NewSetOfCells, NewBlockIdentifiersColonnaPerHeaders, DimensioniRiga(K), If(DimensioniRiga(K).TipoReportField = TipoReportField.Spacing, CellRole.CellSpacerObjectRowHeader, CellRole.CellHeaderRowDimension), New RowColCoordinate(RigaContenuto + K, ColonnaNomi))
             Next
             Slot = 0
             For Each Membro As ReportField In MembriEspansi(MisureRiga)

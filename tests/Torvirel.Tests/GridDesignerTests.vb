@@ -138,4 +138,31 @@ Public Class GridDesignerTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A spacer inserted from the menu of the Vertical components, before city, takes a column of
+    ''' its own: its header cell, in the row of the field names, just left of city's.
+    ''' </summary>
+    <Fact>
+    Public Sub Spacer_InsertedBeforeCity_TakesAColumnOfItsOwn()
+        Using Slice As SliceAndDiceForm = ApriSliceAndDice()
+            Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
+            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
+            Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
+            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
+            ' The right button on city, then Insert Spacer from the menu it opens.
+            Dim Colonne As TreeView = Controllo(Of TreeView)(Slice, "TreeViewVariabiliColonne")
+            Colonne.SelectedNode = Colonne.Nodes(0)
+            Dim Premuto As Reflection.MethodInfo = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Premuto.Invoke(Colonne, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+            Colonne.ContextMenuStrip.Items("ToolStripMenuItemInsertSpacer").PerformClick()
+            Assert.Equal({"Spacer", "city"}, Nomi(Slice, "TreeViewVariabiliColonne").Select(Function(N) N.TrimEnd("0123456789".ToCharArray)).ToArray)
+            Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+
+            Dim Spaziatore As Cell = Griglia.CelleReportGrid.Values.Single(Function(C) C.CellRole = CellRole.CellSpacerObjectColHeader)
+            Dim City As Cell = Griglia.CelleReportGrid.Values.Single(Function(C) C.CellRole = CellRole.CellHeaderColumnDimension)
+            Assert.Equal({City.RowColCoordinate.Row, City.RowColCoordinate.Col - 1}, {Spaziatore.RowColCoordinate.Row, Spaziatore.RowColCoordinate.Col})
+            Assert.Equal(New Decimal() {5.25D, 14.5D, 32D}, Valori(Griglia, CellValueType.DatoDiMeasure))
+        End Using
+    End Sub
+
 End Class
