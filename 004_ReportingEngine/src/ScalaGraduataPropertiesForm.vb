@@ -5,6 +5,7 @@ Public Class ScalaGraduataPropertiesForm
     Public ScalaGraduata_RemoteNotificationStatusChanged As Delegates_AppBasics.HandlerRealTimeInteraction
     Private MessagingSystemForWinforms As MessagingSystemForWinforms
     Friend InteractiveInterfaceInfo As InteractiveInterfaceInfo
+    Private RuntimeLinks_ScalaGraduata As RuntimeLinks_ScalaGraduata
     Private Initialized As Boolean
 
     Public Sub New()
@@ -24,12 +25,13 @@ Public Class ScalaGraduataPropertiesForm
 
             ' Links for the layer's children are created in the mode that redirects them to the
             ' parent MultiGauge.
-            Dim RuntimeLinks_ScalaGraduata As RuntimeLinks_ScalaGraduata = _
+            RuntimeLinks_ScalaGraduata = _
                ScalaGraduata.CreateRuntimeLinksForChilds_LayerGauge(AppBasics.PublicEnumerations.ChildRuntimeLinksCreationMode.RuntimeLinksRedirectedToFather, ScalaGraduata.MultiGauge)
 
             InteractiveInterfaceInfo = New InteractiveInterfaceInfo(Me, ScalaGraduata, ScalaGraduata_RemoteNotificationStatusChanged, AddressOf LoadClassToInterface, _
                        AddressOf StoreSettingsOfControlsRefreshWanted, AddressOf StoreSettingsOfControlsDoNotWantRefresh, AddressOf Display_InternalProcessing_NoEventRaising, _
                        MessagingSystemForWinforms, AddressOf ClosingOK, RuntimeLinks_ScalaGraduata)
+            AddHandler InteractiveInterfaceInfo.ObjectRestoredToOriginal, AddressOf InteractiveInterfaceInfo_ObjectRestoredToOriginal
             InteractiveInterfaceInfo.LoadClassToInterfaceFirstTime_PrepareClone()
 
             ' Only set when every step above succeeds; any exception is shown as multiline error
@@ -183,6 +185,17 @@ Public Class ScalaGraduataPropertiesForm
 
         End With
 
+    End Sub
+
+    ''' <summary>
+    ''' Cancel copies the members of the copy taken at load back into the scale, so its rulers and
+    ''' linked cell info still point at that copy, whose used range was never computed (the
+    ''' numbers show 0), and the linked cell is not set. They are bound to the scale again and the
+    ''' cell is looked up.
+    ''' </summary>
+    Private Sub InteractiveInterfaceInfo_ObjectRestoredToOriginal(ByVal InteractiveInterfaceInfo As InteractiveInterfaceInfo)
+        ScalaGraduata.Restore(MessagingSystemForWinforms, RuntimeLinks_ScalaGraduata)
+        ScalaGraduata.ManageLinkToGridCell(MessagingSystemForWinforms, False)
     End Sub
 
     Private Sub ButtonLinkedCell_Click(sender As System.Object, e As System.EventArgs) Handles ButtonLinkedCell.Click
