@@ -60,6 +60,7 @@ Imports AppBasics.P_AppBasics_Constants
             Else
                 .BackColor = Color.Orange
             End If
+            .OpacityPercentage_BackColor = 100
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With
         Hand_Length = 90

@@ -31,6 +31,7 @@ Imports AppBasics.Delegates_AppBasics
         With DrawStyleText
             .Font = New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Pixel)
             .Forecolor = Color.LightCyan
+            .OpacityPercentage_Forecolor = 100
             .ShowBackColor = False
             .RecomputeFormatFlags_CreateBrushesAndPens()
         End With
