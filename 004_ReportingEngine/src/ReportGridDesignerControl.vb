@@ -562,7 +562,6 @@ Partial Public Class ReportGridDesignerControl
         End While
         Dim Spacer As New ReportFieldSpacing(ReportGridVisual)
         ImpostaNuovoField(Spacer, "SP", "Spacer")
-        Spacer.HeaderName = String.Empty
         AggiungiField(Spacer, TreeViewCorrente, NodoSuccessivo)
     End Sub
 
