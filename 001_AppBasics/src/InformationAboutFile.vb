@@ -473,6 +473,13 @@ Imports System.IO
                 TitoloDialog = Stringa & "text file"
                 DirectoryDiDefaultInRootApplicazione = Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)
 
+            Case PublicEnumerations.TypeOfFile.ReportingDumpFile
+                EstensioneProprietaria = ".sql"
+                NomeTipoFileProprietari = "SQL scripts"
+                NomeOpzionaleSaveFile = "Dump"
+                TitoloDialog = Stringa & "SQL script (load task dump)"
+                DirectoryDiDefaultInRootApplicazione = Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)
+
             Case PublicEnumerations.TypeOfFile.Any
                 ' Leaves every field as it was; see the note on the dialog filter for Any.
                 Exit Sub

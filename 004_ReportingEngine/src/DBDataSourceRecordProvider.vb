@@ -555,8 +555,9 @@ Public Class DBDataSourceRecordProvider
                             ' never copied.
                             Comando.Append(.PreviousSeparatorForCreateOrInsertCommand & "NULL")
 
-                        Case TipoSintetico.text
-                            ' Single quotes are doubled: O'Brien becomes 'O''Brien'.
+                        Case Else
+                            ' Text, and values of any other type (ETL fields, inet, arrays), are
+                            ' written as text. Single quotes are doubled: O'Brien becomes 'O''Brien'.
                             Dim Testo As String = Values(.PosizioneInListaTEMP).ToString.Replace("'", "''")
                             Comando.Append(.PreviousSeparatorForCreateOrInsertCommand & "'" & Testo & "'")
 

@@ -321,7 +321,7 @@ Public Class LoadAndJoinProcessControl
                 Dim InformationAboutFile As New InformationAboutFile
 
                 With InformationAboutFile
-                    .TypeOfFile = PublicEnumerations.TypeOfFile.HTML
+                    .TypeOfFile = PublicEnumerations.TypeOfFile.ReportingDumpFile
                     .NameOfAssociatedFile_InformationAboutFile = Nothing
                 End With
 
@@ -409,7 +409,7 @@ Public Class LoadAndJoinProcessControl
         Dim InformationAboutFile As InformationAboutFile = New InformationAboutFile
 
         With InformationAboutFile
-            .TypeOfFile = PublicEnumerations.TypeOfFile.HTML
+            .TypeOfFile = PublicEnumerations.TypeOfFile.ReportingDumpFile
             .NameOfAssociatedFile_InformationAboutFile = Nothing
         End With
 

@@ -493,7 +493,7 @@ Public Class WebDocument
 
 						End With
 
-						.TipoIO = TipoIO.Binary
+						.TipoIO = TipoIO.Text
 						.WriteBOM = True
 						.BodyString = My.Resources.Readme_Transparency
 						.Scrivi(MessagingSystem, False, False, False, Nothing)
@@ -517,7 +517,7 @@ Public Class WebDocument
 
 						End With
 
-						.TipoIO = TipoIO.Binary
+						.TipoIO = TipoIO.Text
 						.WriteBOM = False
 						.BodyString = My.Resources.pngbehavior
 						.Scrivi(MessagingSystem, False, False, False, Nothing)
