@@ -699,7 +699,11 @@ Public Module PublicEnumerations
     NonImpostato
     Orizzontale
     Verticale
-    SlidingRiquadroAutoScroll
+    ''' <summary>
+    ''' The export option forms' column list: controls stacked one under the other in a frame
+    ''' that scrolls, as Verticale lays them out.
+    ''' </summary>
+    SlidingRiquadroAutoScroll = Verticale
   End Enum
 
   Public Enum DimensioneLabelChart

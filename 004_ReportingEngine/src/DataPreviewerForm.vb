@@ -24,6 +24,8 @@ Public Class DataPreviewerForm
     Friend WithEvents PanelBottom As System.Windows.Forms.Panel
     Friend WithEvents LabelRecords As System.Windows.Forms.Label
     Friend WithEvents ButtonRefresh As System.Windows.Forms.Button
+    Friend WithEvents ButtonExportText As System.Windows.Forms.Button
+    Friend WithEvents ButtonExportExcel As System.Windows.Forms.Button
     Friend WithEvents ButtonClose As System.Windows.Forms.Button
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
@@ -39,6 +41,8 @@ Public Class DataPreviewerForm
         Me.PanelBottom = New System.Windows.Forms.Panel
         Me.LabelRecords = New System.Windows.Forms.Label
         Me.ButtonRefresh = New System.Windows.Forms.Button
+        Me.ButtonExportText = New System.Windows.Forms.Button
+        Me.ButtonExportExcel = New System.Windows.Forms.Button
         Me.ButtonClose = New System.Windows.Forms.Button
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
         Me.ToolStripProgressBar1 = New System.Windows.Forms.ToolStripProgressBar
@@ -60,7 +64,19 @@ Public Class DataPreviewerForm
         With Me.LabelRecords
             .Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
             .Location = New Point(10, 12)
-            .Size = New Size(500, 20)
+            .Size = New Size(300, 20)
+        End With
+        With Me.ButtonExportText
+            .Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            .Location = New Point(320, 7)
+            .Size = New Size(95, 26)
+            .Text = "Export text..."
+        End With
+        With Me.ButtonExportExcel
+            .Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            .Location = New Point(420, 7)
+            .Size = New Size(95, 26)
+            .Text = "Export EXCEL..."
         End With
         With Me.ButtonRefresh
             .Anchor = AnchorStyles.Top Or AnchorStyles.Right
@@ -77,7 +93,7 @@ Public Class DataPreviewerForm
         With Me.PanelBottom
             .Size = New Size(705, 40)
             .Dock = DockStyle.Bottom
-            .Controls.AddRange(New Control() {Me.LabelRecords, Me.ButtonRefresh, Me.ButtonClose})
+            .Controls.AddRange(New Control() {Me.LabelRecords, Me.ButtonExportText, Me.ButtonExportExcel, Me.ButtonRefresh, Me.ButtonClose})
         End With
 
         Me.ToolStripProgressBar1.Size = New Size(100, 16)
@@ -187,6 +203,26 @@ Public Class DataPreviewerForm
         DBDataSource.AskQueryParameters()
         Query_DataTableQuickPreview()
         MostraRecords()
+    End Sub
+
+    Private Sub ButtonExportText_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonExportText.Click
+        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonExportText_Click_IC, Initialized)
+    End Sub
+
+    ''' <summary>
+    ''' The records of the data source (all of them, or the subset its options choose, not only the
+    ''' ones shown) written to a text file.
+    ''' </summary>
+    Public Sub ButtonExportText_Click_IC()
+        TextExportWriter.EsportaConOpzioni(MessagingSystemForWinforms, Me, DBDataSource)
+    End Sub
+
+    Private Sub ButtonExportExcel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonExportExcel.Click
+        If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonExportExcel_Click_IC, Initialized)
+    End Sub
+
+    Public Sub ButtonExportExcel_Click_IC()
+        SpreadsheetMLWriter.EsportaConOpzioni(MessagingSystemForWinforms, Me, DBDataSource, Nothing, Sub(Mittente, Argomenti) DBDataSource.StatusChanged = True)
     End Sub
 
     Private Sub ButtonClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonClose.Click

@@ -421,6 +421,17 @@ Partial Public Class DocumentEditor
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The grid written as an XML Spreadsheet, with the options of its data source's result.
+    ''' </summary>
+    Private Sub ExportToEXCEL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemExportToEXCEL.Click
+        Esegui(Sub()
+                   Dim Griglia As ReportGridVisual = GrigliaCorrente()
+                   If Griglia Is Nothing Then Exit Sub
+                   SpreadsheetMLWriter.EsportaConOpzioni(MessagingSystemForWinforms, FindForm(), Griglia.ReportGridEngine.DBDataSource, Griglia, Sub(Mittente, Argomenti) ReportDesignerForm.ReportDocument.ReportChanged_StatusOnly())
+               End Sub)
+    End Sub
+
     Private Sub RenderAsGraphicMeter_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItemRenderAsGraphicMeter.Click
         Esegui(Sub()
                    Dim Cella As Cell = CurrentStateOfDocumentEditor.CellaCorrente
