@@ -595,7 +595,13 @@ Public Module Procedures_Application
             Return False
         End If
 
-        System.Diagnostics.Process.Start("""" & FileName & """")
+        Try
+            System.Diagnostics.Process.Start("""" & FileName & """")
+        Catch ex As System.ComponentModel.Win32Exception
+            ' No program is associated with the file here; it stays where it was written.
+            MessagingSystem.StoreMultiLineInfoText("No program could open " & FileName & " (" & ex.Message & ")")
+            Return False
+        End Try
         Return True
 
     End Function
@@ -612,7 +618,12 @@ Public Module Procedures_Application
             MessagingSystem.StoreMultiLineInfoText("File " & FileName & " not found or not accessible")
             Return False
         End If
-        System.Diagnostics.Process.Start("EXCEL", """" & FileName & """")
+        Try
+            System.Diagnostics.Process.Start("EXCEL", """" & FileName & """")
+        Catch ex As System.ComponentModel.Win32Exception
+            MessagingSystem.StoreMultiLineInfoText("EXCEL could not be started (" & ex.Message & "). The file is " & FileName)
+            Return False
+        End Try
         Return True
     End Function
 

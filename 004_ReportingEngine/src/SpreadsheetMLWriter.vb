@@ -213,13 +213,7 @@ Public Class SpreadsheetMLWriter
             EsportaReportGrid(MessagingSystem, ReportGridVisual, NomeFile)
         End If
         MessagingSystem.StatusLineSend("XML Spreadsheet written: " & NomeFile)
-        If DBObject_QueryResult.VirtualDBObjectProperties.ShowExcelFileAfterExport Then
-            Try
-                Procedures_Application.ApriFileEXCEL(MessagingSystem, NomeFile)
-            Catch ex As System.ComponentModel.Win32Exception
-                MessagingSystem.StoreMultiLineInfoText("EXCEL could not be started (" & ex.Message & "). The file is " & NomeFile)
-            End Try
-        End If
+        If DBObject_QueryResult.VirtualDBObjectProperties.ShowExcelFileAfterExport Then Procedures_Application.ApriFileEXCEL(MessagingSystem, NomeFile)
     End Sub
 
 End Class

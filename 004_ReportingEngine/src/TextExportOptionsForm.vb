@@ -41,13 +41,14 @@ Public Class TextExportOptionsForm
     Friend ToolStripStatusLabel_Error As New ToolStripStatusLabel With {.ForeColor = Color.Red}
 
     Public Sub New()
+        ' Sized before the anchored controls are added, so they keep the places given above.
+        ClientSize = New Size(656, 420)
         ComboBoxLineBreak.Items.AddRange({"CR LF (Windows)", "LF (Unix)"})
         GroupBoxColumnSizes.Controls.AddRange(New Control() {SliderControl1, ButtonScanFieldSizes})
         StatusStrip1.Items.AddRange(New ToolStripItem() {ToolStripProgressBar1, ToolStripStatusLabel_Status, ToolStripStatusLabel_Error})
         Controls.AddRange(New Control() {RadioButtonCSV, RadioButtonCSVSeparator, TextBoxSeparator, RadioButtonSpacedColumns, New Label With {.Text = "Line break:", .Location = New Point(230, 16), .AutoSize = True}, ComboBoxLineBreak,
                                          CheckBoxWriteFieldNames, CheckBoxTruncate, CheckBoxShowFile, New Label With {.Text = "Null filling:", .Location = New Point(15, 123), .AutoSize = True}, TextBoxNullFilling,
                                          New Label With {.Text = "Binary filling:", .Location = New Point(230, 123), .AutoSize = True}, TextBoxBinaryFilling, GroupBoxColumnSizes, ButtonOK, ButtonCancel, StatusStrip1})
-        ClientSize = New Size(656, 420)
         AcceptButton = ButtonOK
         CancelButton = ButtonCancel
         StartPosition = FormStartPosition.CenterParent

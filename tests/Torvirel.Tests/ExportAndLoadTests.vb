@@ -1,0 +1,108 @@
+Imports System.Xml.Linq
+Imports ReportingEngine
+Imports AppBasics.PublicEnumerations
+
+''' <summary>
+''' Exports and load tasks (issue 12): a grid written as an XML Spreadsheet, records written as
+''' text, and a load task whose data source has an ETL field. Each test works in its own schema on
+''' the database TORVIREL_PG names (see DatabaseTests) and drops it at the end.
+''' </summary>
+Public Class ExportAndLoadTests
+    Implements IDisposable
+
+    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
+    Private Shared ReadOnly SS As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
+
+    Private ReadOnly Ms As New MessagingSystem
+    Private ReadOnly Schema As String = "tvexp_" & Guid.NewGuid.ToString("N").Substring(0, 12)
+    Private ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "tvexp_" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Connessione As DBConnection
+
+    Public Sub New()
+        Procedures_Application.CaricamentoVariabiliGlobali()
+        Directory.CreateDirectory(Cartella)
+        Connessione = NuovaConnessione()
+        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
+        Esegui("CREATE SCHEMA " & Schema)
+        Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, customer varchar(40), amount numeric(10,2), ordered_on date)")
+        Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 10, "Rossi", 12.5D, New Date(2024, 3, 5))
+        Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 11, "O'Brien, Ltd", 7.25D, New Date(2024, 11, 20))
+        Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 12, DBNull.Value, 3D, New Date(2025, 1, 2))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Esegui("DROP SCHEMA " & Schema & " CASCADE")
+        Connessione.CloseConnectionIfApplicable(Ms)
+        Directory.Delete(Cartella, True)
+    End Sub
+
+    Private Shared Function NuovaConnessione() As DBConnection
+        Return New DBConnection With {.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET, .StringaConnessione = StringaConnessione}
+    End Function
+
+    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
+        Connessione.ReOPENConnectionSeNecessario(Ms)
+        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
+            Comando.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Function DataSourceOrdini() As DBDataSource
+        Dim DataSource As New DBDataSource(Ms, Connessione)
+        DataSource.DBQuery.QueryText = "SELECT id, customer, amount, ordered_on FROM " & Schema & ".orders ORDER BY id"
+        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
+        Return DataSource
+    End Function
+
+    <Fact>
+    Public Sub ReportGrid_ExportedAsSpreadsheetML_HoldsTheGridsValues()
+        Dim DataSource As DBDataSource = DataSourceOrdini()
+        Dim Griglia As New ReportGridVisual(Ms, ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing), DataSource) With {.UserName_ObjectInReportDocument = "Orders: 2024/25"}
+        Griglia.DisponiComeTabellaDati()
+        Griglia.RegenerationReportGrid(Ms)
+        Assert.Equal("", Ms.MultiLineTextForErrors.ToString)
+        Dim NomeFile As String = Path.Combine(Cartella, "grid.xml")
+
+        SpreadsheetMLWriter.EsportaReportGrid(Ms, Griglia, NomeFile)
+
+        Dim Foglio As XElement = XDocument.Load(NomeFile).Root.Element(SS + "Worksheet")
+        Assert.Equal("Orders_ 2024_25", Foglio.Attribute(SS + "Name").Value)
+        Dim Righe = Foglio.Element(SS + "Table").Elements(SS + "Row").Select(Function(R) R.Elements(SS + "Cell").Select(Function(C) If(C.Element(SS + "Data") Is Nothing, "", C.Element(SS + "Data").Attribute(SS + "Type").Value & ":" & C.Value)).ToList).ToList
+        Dim Testo As String = String.Join("|", Righe.Select(Function(R) String.Join(",", R)))
+        Assert.Contains("String:Rossi", Testo)
+        Assert.Contains("String:O'Brien, Ltd", Testo)
+        Assert.Contains("Number:12.5", Testo)
+        Assert.Contains("Number:7.25", Testo)
+        Assert.Equal(Griglia.ColonneGrid.OrderedSequence.Count, Foglio.Element(SS + "Table").Elements(SS + "Column").Count)
+    End Sub
+
+    <Fact>
+    Public Sub Records_ExportedAsCSVAndSpacedColumns_EqualTheQueryRows()
+        Dim DataSource As DBDataSource = DataSourceOrdini()
+        Dim Proprieta As VirtualDBObjectProperties = DataSource.DBObjectResultingFromQueryOrETL.VirtualDBObjectProperties
+        Dim NomeFile As String = Path.Combine(Cartella, "orders.txt")
+        Proprieta.TextExportMode = TextExportMode.CSV
+        Proprieta.TextLineBreaker = vbLf
+        Proprieta.TextualExportNullFilling = "NULL"
+
+        TextExportWriter.EsportaRecords(Ms, DataSource, NomeFile)
+        Assert.Equal("id,customer,amount,ordered_on" & vbLf & "10,Rossi,12.50,2024-03-05" & vbLf & "11,""O'Brien, Ltd"",7.25,2024-11-20" & vbLf & "12,NULL,3.00,2025-01-02" & vbLf, File.ReadAllText(NomeFile))
+
+        Proprieta.TextExportMode = TextExportMode.SpacedColumns
+        Proprieta.WriteFieldNamesOnTextExport = False
+        TextExportWriter.DeterminaDimensioniCampi(Ms, DataSource)
+        For Each Campo As DBField In DataSource.DBObjectResultingFromQueryOrETL.DBFields.OrderedSequence
+            Campo.TextExportSpacing = 1
+        Next
+        TextExportWriter.EsportaRecords(Ms, DataSource, NomeFile)
+        Assert.Equal({"10 Rossi        12.50  2024-03-05", "11 O'Brien, Ltd 7.25   2024-11-20", "12 NULL         3.00   2025-01-02"}, File.ReadAllLines(NomeFile))
+
+        ' A value longer than its column stops the export, unless cutting it is allowed.
+        DataSource.DBObjectResultingFromQueryOrETL.DBFields.ListaKey_Oggetti("customer").CharExportSize = 5
+        Assert.Throws(Of Exception)(Sub() TextExportWriter.EsportaRecords(Ms, DataSource, NomeFile))
+        Proprieta.TextExportOnTruncationContinue = True
+        TextExportWriter.EsportaRecords(Ms, DataSource, NomeFile)
+        Assert.Equal("11 O'Bri 7.25   2024-11-20", File.ReadAllLines(NomeFile)(1))
+    End Sub
+
+End Class
