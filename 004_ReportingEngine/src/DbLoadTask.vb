@@ -345,12 +345,12 @@ Imports AppBasics.PublicEnumerations
 
     ''' <summary>
     ''' Only the join target is checked, against the run-wide ActionIfTableExists rather than a
-    ''' per-table setting. Throws when the table exists and that setting is DoNotTouchTable.
-    ''' Otherwise returns True.
+    ''' per-table setting. Throws when the table exists and that setting is DoNotTouchTable or
+    ''' StopAndWarn ("Stop Process" in the wizard). Otherwise returns True.
     ''' </summary>
     Private Function CheckEsistenzaTableTarget(ByVal MessagingSystem As MessagingSystem, ByVal ListaTabellePreesistentiSuServer As Dictionary(Of String, Boolean), ByVal NomeNewTable As String) As Boolean
         If ListaTabellePreesistentiSuServer.ContainsKey(NomeNewTable) = True Then
-            If UploadProcessProperties.ActionIfTableExists = PublicEnumerations.ActionIfTableExists.DoNotTouchTable Then
+            If UploadProcessProperties.ActionIfTableExists = PublicEnumerations.ActionIfTableExists.DoNotTouchTable OrElse UploadProcessProperties.ActionIfTableExists = PublicEnumerations.ActionIfTableExists.StopAndWarn Then
                 Dim MessaggioStop As String = vbNewLine & "Target table " & NomeNewTable & " already exists. Set ""Drop existing table"" on the current panel to remove it"
                 Throw New Exception(MessaggioStop)
             End If

@@ -92,11 +92,6 @@ Public Class LoadAndJoinProcessControl
                     .Initialize_TextFileEditControl(MessagingSystemForWinforms)
                 End With
 
-                ' Leaving here skips setting Initialized, so every change handler keeps ignoring
-                ' events. The log box is already set up by this point.
-                If DBLoadTask.QueryBuildingInfo.JoinPathClusterCorrente Is Nothing Then Exit Sub
-                If DBLoadTask.QueryBuildingInfo.JoinPathClusterCorrente.UnaJoinPath Is Nothing Then Exit Sub
-
                 With TextFileEditControl1
 
                     .StringaEDrawStyle.Stringa = String.Empty
@@ -199,12 +194,10 @@ Public Class LoadAndJoinProcessControl
                     RadioButtonDropIfExisting.Checked = True
                 Case PublicEnumerations.ActionIfTableExists.InsertDoNotCreateTable
                     RadioButtonTryToInsert.Checked = True
-                Case PublicEnumerations.ActionIfTableExists.StopAndWarn
+                Case PublicEnumerations.ActionIfTableExists.StopAndWarn, PublicEnumerations.ActionIfTableExists.DoNotTouchTable
+                    ' DoNotTouchTable, the default, stops the task on an existing target table
+                    ' as StopAndWarn does.
                     RadioButtonStopIfExisting.Checked = True
-                Case Else
-                    ' Any other value ends the reload here, leaving the destination controls as
-                    ' they were.
-                    Exit Sub
             End Select
 
             RadioButtonToDumpFile.Checked = .DumpFileMode
@@ -314,6 +307,15 @@ Public Class LoadAndJoinProcessControl
     End Sub
 
     Sub ButtonStartTask_Click_IC()
+
+        With DBLoadTask
+            ' With no join path there are no tables to copy and no join query to run.
+            If .QueryBuildingInfo.JoinPathClusterCorrente Is Nothing OrElse .QueryBuildingInfo.JoinPathClusterCorrente.UnaJoinPath Is Nothing OrElse
+               Not (.UploadProcessProperties.UploadTables OrElse .UploadProcessProperties.RunTheJoin) Then
+                MessagingSystemForWinforms.StoreMultiLineInfoText("Nothing to run: add the data sources to load, choose how they join, and check ""Upload selected tables"" or ""Run the join creating the target table"".")
+                Exit Sub
+            End If
+        End With
 
         Try
             If DBLoadTask.UploadProcessProperties.DumpFileMode Then
