@@ -558,7 +558,16 @@ Public Class DBDataSourceRecordProvider
                         Case Else
                             ' Text, and values of any other type (ETL fields, inet, arrays), are
                             ' written as text. Single quotes are doubled: O'Brien becomes 'O''Brien'.
-                            Dim Testo As String = Values(.PosizioneInListaTEMP).ToString.Replace("'", "''")
+                            ' An array is written as PostgreSQL writes one: {1,2,3}.
+                            Dim Testo As String = ValoreCampo.ToString
+                            If TypeOf ValoreCampo Is Array Then
+                                Dim Elementi As New List(Of String)
+                                For Each Elemento As Object In DirectCast(ValoreCampo, Array)
+                                    Elementi.Add(Convert.ToString(Elemento, Globalization.CultureInfo.InvariantCulture))
+                                Next
+                                Testo = "{" & String.Join(",", Elementi) & "}"
+                            End If
+                            Testo = Testo.Replace("'", "''")
                             Comando.Append(.PreviousSeparatorForCreateOrInsertCommand & "'" & Testo & "'")
 
                     End Select
