@@ -1,6 +1,7 @@
 Imports System.Xml.Linq
 Imports ReportingEngine
 Imports AppBasics.PublicEnumerations
+Imports System.Windows.Forms
 
 ''' <summary>
 ''' Exports and load tasks (issue 12): a grid written as an XML Spreadsheet, records written as
@@ -103,6 +104,48 @@ Public Class ExportAndLoadTests
         Proprieta.TextExportOnTruncationContinue = True
         TextExportWriter.EsportaRecords(Ms, DataSource, NomeFile)
         Assert.Equal("11 O'Bri 7.25   2024-11-20", File.ReadAllLines(NomeFile)(1))
+    End Sub
+
+    <Fact>
+    Public Sub LoadTask_OfADataSourceWithETLFields_CopiesItsRowsIntoTheTarget()
+        ' The sample transformation gives two fields: the id and a text made of id and customer.
+        Dim Origine As New DBDataSource(Ms, Connessione)
+        Origine.DBQuery.QueryText = "SELECT id, customer FROM " & Schema & ".orders ORDER BY id"
+        Origine.ETLTransformEnabled = True
+        Assert.True(Origine.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
+        Dim Tabella As DBObject_QueryResult = Origine.DBObjectResultingFromQueryOrETL
+        Tabella.Name_DBObject = Schema & "_loaded"
+        Tabella.VirtualDBObjectProperties.DBDataSourceRemota = Origine
+        Tabella.DBObjectRoleInDesigner = DBObjectRoleInDesigner.Table
+        For Each Campo As DBField In Tabella.DBFields.OrderedSequence
+            Campo.CheckedForInclusionInQuery = True
+        Next
+
+        ' As the wizard does: the data source is an object of the task, its fields in use give the join path.
+        Dim Compito As New DBLoadTask(Ms, NuovaConnessione())
+        Compito.Restore(Ms, New RuntimeLinks_DBDataSource(Nothing, Nothing))
+        With Compito.QueryBuildingInfo
+            .UniverseOfDBItemsComplete.DBObjects.Add(Tabella.KeyDBObject, Tabella)
+            .UniverseOfDBItemsUsed.FillUpdateUniverseOfDBItemsUsed(.UniverseOfDBItemsComplete, False)
+        End With
+        Compito.SelectionExaminationAndPossibleGeneration(Ms, New TreeView, New GroupBox, Nothing)
+        Compito.UploadProcessProperties.RunTheJoin = False
+        Dim Righe As New List(Of String)
+        Try
+            Compito.EseguiLoadTask(Ms, False, Nothing)
+            Assert.Equal("", Ms.MultiLineTextForErrors.ToString)
+            Connessione.ReOPENConnectionSeNecessario(Ms)
+            Using Comando = Connessione.CreaComandoConParametri("SELECT * FROM " & Schema & "_loaded ORDER BY 1")
+                Using Reader = Comando.ExecuteReader()
+                    While Reader.Read()
+                        Righe.Add(Reader.GetValue(0).ToString & "|" & Reader.GetValue(1).ToString)
+                    End While
+                End Using
+            End Using
+        Finally
+            Esegui("DROP TABLE IF EXISTS " & Schema & "_loaded")
+        End Try
+        Assert.Equal({"10|10, Rossi", "11|11, O'Brien, Ltd", "12|"}, Righe)
     End Sub
 
 End Class
