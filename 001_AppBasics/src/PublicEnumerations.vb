@@ -670,14 +670,14 @@ Public Module PublicEnumerations
     VariabiliStringa
     VariabiliNumeriche
     VariabiliData
-    AggregationOverGridCells
-    All
-    BidimensionalGridAndCard
-    Grid
     NonNumericTutti
     NumericNessuno
     NumericTutti
     Tutti = QualunqueDBField
+    AggregationOverGridCells = QualunqueDBField
+    All = QualunqueDBField
+    BidimensionalGridAndCard = QualunqueDBField
+    Grid = QualunqueDBField
   End Enum
 
   ''' <summary>
@@ -1265,18 +1265,8 @@ Public Module PublicEnumerations
     CellaFusioneFormulaInConstruction
     CellaFusioneHeaderSectionInConstruction
     CellDensity
-    Errore
-    ErrorInFunction
-    EvaluationError
-    FormatError
     HeaderFusion
     HeaderSection
-    InfinitoNonDefinito
-    NoData
-    NotANumber
-    NoValue
-    Total
-    Value
     DatoDiDimensione = ValueDimension
     DatoDiMeasure = ValueMeasure
     DatoDiGridFunction = ValueFunctionForGrid
@@ -1296,6 +1286,16 @@ Public Module PublicEnumerations
     TotalName = TotalReportLabel_Measure
     TotalNameGridFunction = TotalReportLabel_GridFunction
     Empty = BlankWithNoText
+    Errore = CellValueTypeInfinityOrNaN
+    FormatError = CellValueTypeInfinityOrNaN
+    ErrorInFunction = CellValueTypeInfinityOrNaN
+    EvaluationError = CellValueTypeInfinityOrNaN
+    InfinitoNonDefinito = CellValueTypeInfinityOrNaN
+    NotANumber = CellValueTypeInfinityOrNaN
+    NoData = NoRecord
+    NoValue = NothingValue
+    Value = ValueFunctionForGrid
+    Total = TotalFunctionForGrid
     BlockText = ValueMeasure
     BlockValue = ValueFunctionForGrid
   End Enum
@@ -1389,7 +1389,6 @@ Public Module PublicEnumerations
     DesignerLoadTask
     JoinPathDisplayerInDesignerQuery
     JoinPathDisplayerInDesignerLoadTask
-    OnModuleActivation
     SelezionePath_SpecificDBObject
     SelezionePath_Universe
     UniverseOfDBItems_Viewer
@@ -1397,6 +1396,7 @@ Public Module PublicEnumerations
     Query = DesignerQuery
     DBDesigner = DesignerQuery
     LoadTask = DesignerLoadTask
+    OnModuleActivation = DesignerLoadTask
   End Enum
 
   Public Enum WorkingModeDBReader
