@@ -279,9 +279,12 @@ Public MustInherit Class DBDataSourceWizardFormBase
             Dim NuovoFile As Boolean = SaveAs OrElse .InformationAboutFile.NameOfAssociatedFile_InformationAboutFile Is Nothing
             Dim Salvato As Boolean
             If SaveAs Then
+                ' The old file's entry (the project's own, for an object opened from it) is left
+                ' alone: SaveMyObject renames the entry it is given, so it gets the new one.
                 Dim InformationAboutFileNuovo As New InformationAboutFile
                 InformationAboutFileNuovo.TypeOfFile = TypeOfFileSalvato
-                Salvato = CentralizzatoreIO.SaveMyObject(MessagingSystemForWinforms, PublicEnumerations.SaveType.SaveAs, True, DataSourceInEdit, InformationAboutFileNuovo, False, .InformationAboutFile)
+                InformationAboutFileNuovo.SAVEAS_LastFolder = .InformationAboutFile.SAVEAS_LastFolder
+                Salvato = CentralizzatoreIO.SaveMyObject(MessagingSystemForWinforms, PublicEnumerations.SaveType.SaveAs, True, DataSourceInEdit, InformationAboutFileNuovo, False, InformationAboutFileNuovo)
                 If Salvato Then .InformationAboutFile = InformationAboutFileNuovo
             ElseIf NuovoFile Then
                 .InformationAboutFile.TypeOfFile = TypeOfFileSalvato
