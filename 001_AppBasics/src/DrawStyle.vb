@@ -67,7 +67,10 @@ Imports System.Text
     <NonSerialized()> Public StringFormat As StringFormat
     Public KeyName_DrawStyle As String
     Public UserName_DrawStyle As String
-    Public CellBorderSize As Integer
+    ''' <summary>
+    ''' A new style has a one-pixel border; the styles that want none say so.
+    ''' </summary>
+    Public CellBorderSize As Integer = 1
     Public Font As Font
     ''' <summary>
     ''' A new style paints its background unless it is told not to, as the grid's automatic styles
