@@ -227,7 +227,7 @@ Imports AppBasics.PublicEnumerations
         Dim Now_Inizio As Date = Now
         MessagingSystem.StoreMultiLineInfoText(vbNewLine & vbNewLine & "Task started " & Now_Inizio.ToLongDateString & " " & Now_Inizio.ToLongTimeString)
 
-        ' In dump mode the writer is started on NameFileDump and handed to the task.
+        ' In dump mode the writer is started on NameFileDump, handed to the task and ended after it.
         If UploadProcessProperties.DumpFileMode = True Then
             Dim BufferedTextWriter As BufferedTextWriter
 
@@ -240,7 +240,12 @@ Imports AppBasics.PublicEnumerations
             With BufferedTextWriter
                 .StartBufferedTextWriter(MessagingSystem, InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
             End With
-            EseguiLoadTask(MessagingSystem, True, BufferedTextWriter)
+            ' The writer keeps the script in its buffer until it is ended, also when the task fails.
+            Try
+                EseguiLoadTask(MessagingSystem, True, BufferedTextWriter)
+            Finally
+                BufferedTextWriter.EndBufferedTextWriter(MessagingSystem)
+            End Try
         Else
             EseguiLoadTask(MessagingSystem, False, Nothing)
         End If
