@@ -227,7 +227,7 @@ Imports AppBasics.PublicEnumerations
         Dim Now_Inizio As Date = Now
         MessagingSystem.StoreMultiLineInfoText(vbNewLine & vbNewLine & "Task started " & Now_Inizio.ToLongDateString & " " & Now_Inizio.ToLongTimeString)
 
-        ' In dump mode the writer is started on NameFileDump and handed to the task.
+        ' In dump mode the writer is started on NameFileDump, handed to the task and ended after it.
         If UploadProcessProperties.DumpFileMode = True Then
             Dim BufferedTextWriter As BufferedTextWriter
 
@@ -240,7 +240,12 @@ Imports AppBasics.PublicEnumerations
             With BufferedTextWriter
                 .StartBufferedTextWriter(MessagingSystem, InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
             End With
-            EseguiLoadTask(MessagingSystem, True, BufferedTextWriter)
+            ' The writer keeps the script in its buffer until it is ended, also when the task fails.
+            Try
+                EseguiLoadTask(MessagingSystem, True, BufferedTextWriter)
+            Finally
+                BufferedTextWriter.EndBufferedTextWriter(MessagingSystem)
+            End Try
         Else
             EseguiLoadTask(MessagingSystem, False, Nothing)
         End If
@@ -350,12 +355,12 @@ Imports AppBasics.PublicEnumerations
 
     ''' <summary>
     ''' Only the join target is checked, against the run-wide ActionIfTableExists rather than a
-    ''' per-table setting. Throws when the table exists and that setting is DoNotTouchTable.
-    ''' Otherwise returns True.
+    ''' per-table setting. Throws when the table exists and that setting is DoNotTouchTable or
+    ''' StopAndWarn ("Stop Process" in the wizard). Otherwise returns True.
     ''' </summary>
     Private Function CheckEsistenzaTableTarget(ByVal MessagingSystem As MessagingSystem, ByVal ListaTabellePreesistentiSuServer As Dictionary(Of String, Boolean), ByVal NomeNewTable As String) As Boolean
         If ListaTabellePreesistentiSuServer.ContainsKey(NomeNewTable) = True Then
-            If UploadProcessProperties.ActionIfTableExists = PublicEnumerations.ActionIfTableExists.DoNotTouchTable Then
+            If UploadProcessProperties.ActionIfTableExists = PublicEnumerations.ActionIfTableExists.DoNotTouchTable OrElse UploadProcessProperties.ActionIfTableExists = PublicEnumerations.ActionIfTableExists.StopAndWarn Then
                 Dim MessaggioStop As String = vbNewLine & "Target table " & NomeNewTable & " already exists. Set ""Drop existing table"" on the current panel to remove it"
                 Throw New Exception(MessaggioStop)
             End If
