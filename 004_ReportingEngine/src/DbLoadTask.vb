@@ -322,9 +322,9 @@ Imports AppBasics.PublicEnumerations
     End Function
 
     ''' <summary>
-    ''' For an existing table, DropTable and TruncateTable get data,
-    ''' DoNotChangeExistingTableStructure_Value does not, and DoNotTouchTable does only in dump
-    ''' mode. A table that does not exist gets data whenever InsertDataIntoTable is set.
+    ''' For an existing table, DropTable, TruncateTable and AccodaSovrapponendo (the default: the
+    ''' rows are appended to the table as it is) get data, DoNotChangeExistingTableStructure_Value
+    ''' does not, and DoNotTouchTable does only in dump mode. A table that does not exist gets data whenever InsertDataIntoTable is set.
     ''' </summary>
     Public Function DataInsertToBeDone(ByVal DBObject_QueryResult As DBObject_QueryResult, ByVal ListaTabellePreesistentiSuServer As Dictionary(Of String, Boolean), ByVal DumpFileMode As Boolean) As Boolean
         ' Caso che io non sto eseguendo le check preliminari poichè produco un dump
@@ -341,7 +341,7 @@ Imports AppBasics.PublicEnumerations
                     Select Case .VirtualDBObjectProperties.ActionIfTableExists
                         Case PublicEnumerations.ActionIfTableExists.DoNotChangeExistingTableStructure_Value
                             Return False
-                        Case PublicEnumerations.ActionIfTableExists.DropTable, PublicEnumerations.ActionIfTableExists.TruncateTable
+                        Case PublicEnumerations.ActionIfTableExists.DropTable, PublicEnumerations.ActionIfTableExists.TruncateTable, PublicEnumerations.ActionIfTableExists.AccodaSovrapponendo
                             Return True
                         Case PublicEnumerations.ActionIfTableExists.DoNotTouchTable
                             If DumpFileMode = False Then Return False Else Return True ' altrimenti non posso visionare dump file

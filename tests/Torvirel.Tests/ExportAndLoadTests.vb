@@ -107,7 +107,7 @@ Public Class ExportAndLoadTests
     End Sub
 
     <Fact>
-    Public Sub LoadTask_OfADataSourceWithETLFields_CopiesItsRowsIntoTheTarget()
+    Public Sub LoadTask_OfADataSourceWithETLFields_CopiesItsRowsIntoTheTarget_AndAppendsThemOnTheNextRun()
         ' The sample transformation gives two fields: the id and a text made of id and customer.
         Dim Origine As New DBDataSource(Ms, Connessione)
         Origine.DBQuery.QueryText = "SELECT id, customer FROM " & Schema & ".orders ORDER BY id"
@@ -132,6 +132,8 @@ Public Class ExportAndLoadTests
         Compito.UploadProcessProperties.RunTheJoin = False
         Dim Righe As New List(Of String)
         Try
+            ' The second run finds the table made by the first: by default the rows are appended.
+            Compito.EseguiLoadTask(Ms, False, Nothing)
             Compito.EseguiLoadTask(Ms, False, Nothing)
             Assert.Equal("", Ms.MultiLineTextForErrors.ToString)
             Connessione.ReOPENConnectionSeNecessario(Ms)
@@ -145,7 +147,7 @@ Public Class ExportAndLoadTests
         Finally
             Esegui("DROP TABLE IF EXISTS " & Schema & "_loaded")
         End Try
-        Assert.Equal({"10|10, Rossi", "11|11, O'Brien, Ltd", "12|"}, Righe)
+        Assert.Equal({"10|10, Rossi", "10|10, Rossi", "11|11, O'Brien, Ltd", "11|11, O'Brien, Ltd", "12|", "12|"}, Righe)
     End Sub
 
 End Class
