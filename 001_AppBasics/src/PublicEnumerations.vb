@@ -699,7 +699,11 @@ Public Module PublicEnumerations
     NonImpostato
     Orizzontale
     Verticale
-    SlidingRiquadroAutoScroll
+    ''' <summary>
+    ''' The export option forms' column list: controls stacked one under the other in a frame
+    ''' that scrolls, as Verticale lays them out.
+    ''' </summary>
+    SlidingRiquadroAutoScroll = Verticale
   End Enum
 
   Public Enum DimensioneLabelChart
@@ -1385,7 +1389,6 @@ Public Module PublicEnumerations
     DesignerLoadTask
     JoinPathDisplayerInDesignerQuery
     JoinPathDisplayerInDesignerLoadTask
-    OnModuleActivation
     SelezionePath_SpecificDBObject
     SelezionePath_Universe
     UniverseOfDBItems_Viewer
@@ -1393,6 +1396,7 @@ Public Module PublicEnumerations
     Query = DesignerQuery
     DBDesigner = DesignerQuery
     LoadTask = DesignerLoadTask
+    OnModuleActivation = DesignerLoadTask
   End Enum
 
   Public Enum WorkingModeDBReader

@@ -207,6 +207,11 @@ Imports AppBasics.PublicEnumerations
     ''' the stored setting. EseguiLoadTask then reads the table list and repeats them.
     ''' </summary>
     Public Sub ExecutionSchedulerEvent(ByVal MessagingSystem As MessagingSystem, ByVal ScheduledEvent As ScheduledEvent)
+        ' A load task given no data source has no join path: nothing to load.
+        If QueryBuildingInfo Is Nothing OrElse QueryBuildingInfo.JoinPathClusterCorrente Is Nothing OrElse QueryBuildingInfo.JoinPathClusterCorrente.UnaJoinPath Is Nothing Then
+            MessagingSystem.StoreMultilineErrorText_AppendingToFile(vbNewLine & "The load task has no data source to load: add one in its design step", VariabiliGlobali.G_ProgramInformation.LogFileScheduler, VariabiliGlobali.G_ProgramInformation.LogFileEnabled)
+            Exit Sub
+        End If
         MessagingSystem.StoreMultiLineInfoText(vbNewLine & "Preliminary extraction of DB information")
 
 
@@ -222,7 +227,7 @@ Imports AppBasics.PublicEnumerations
         Dim Now_Inizio As Date = Now
         MessagingSystem.StoreMultiLineInfoText(vbNewLine & vbNewLine & "Task started " & Now_Inizio.ToLongDateString & " " & Now_Inizio.ToLongTimeString)
 
-        ' In dump mode the writer is started on NameFileDump and handed to the task.
+        ' In dump mode the writer is started on NameFileDump, handed to the task and ended after it.
         If UploadProcessProperties.DumpFileMode = True Then
             Dim BufferedTextWriter As BufferedTextWriter
 
@@ -235,7 +240,12 @@ Imports AppBasics.PublicEnumerations
             With BufferedTextWriter
                 .StartBufferedTextWriter(MessagingSystem, InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
             End With
-            EseguiLoadTask(MessagingSystem, True, BufferedTextWriter)
+            ' The writer keeps the script in its buffer until it is ended, also when the task fails.
+            Try
+                EseguiLoadTask(MessagingSystem, True, BufferedTextWriter)
+            Finally
+                BufferedTextWriter.EndBufferedTextWriter(MessagingSystem)
+            End Try
         Else
             EseguiLoadTask(MessagingSystem, False, Nothing)
         End If
@@ -312,9 +322,9 @@ Imports AppBasics.PublicEnumerations
     End Function
 
     ''' <summary>
-    ''' For an existing table, DropTable and TruncateTable get data,
-    ''' DoNotChangeExistingTableStructure_Value does not, and DoNotTouchTable does only in dump
-    ''' mode. A table that does not exist gets data whenever InsertDataIntoTable is set.
+    ''' For an existing table, DropTable, TruncateTable and AccodaSovrapponendo (the default: the
+    ''' rows are appended to the table as it is) get data, DoNotChangeExistingTableStructure_Value
+    ''' does not, and DoNotTouchTable does only in dump mode. A table that does not exist gets data whenever InsertDataIntoTable is set.
     ''' </summary>
     Public Function DataInsertToBeDone(ByVal DBObject_QueryResult As DBObject_QueryResult, ByVal ListaTabellePreesistentiSuServer As Dictionary(Of String, Boolean), ByVal DumpFileMode As Boolean) As Boolean
         ' Caso che io non sto eseguendo le check preliminari poichè produco un dump
@@ -331,7 +341,7 @@ Imports AppBasics.PublicEnumerations
                     Select Case .VirtualDBObjectProperties.ActionIfTableExists
                         Case PublicEnumerations.ActionIfTableExists.DoNotChangeExistingTableStructure_Value
                             Return False
-                        Case PublicEnumerations.ActionIfTableExists.DropTable, PublicEnumerations.ActionIfTableExists.TruncateTable
+                        Case PublicEnumerations.ActionIfTableExists.DropTable, PublicEnumerations.ActionIfTableExists.TruncateTable, PublicEnumerations.ActionIfTableExists.AccodaSovrapponendo
                             Return True
                         Case PublicEnumerations.ActionIfTableExists.DoNotTouchTable
                             If DumpFileMode = False Then Return False Else Return True ' altrimenti non posso visionare dump file
@@ -345,12 +355,12 @@ Imports AppBasics.PublicEnumerations
 
     ''' <summary>
     ''' Only the join target is checked, against the run-wide ActionIfTableExists rather than a
-    ''' per-table setting. Throws when the table exists and that setting is DoNotTouchTable.
-    ''' Otherwise returns True.
+    ''' per-table setting. Throws when the table exists and that setting is DoNotTouchTable or
+    ''' StopAndWarn ("Stop Process" in the wizard). Otherwise returns True.
     ''' </summary>
     Private Function CheckEsistenzaTableTarget(ByVal MessagingSystem As MessagingSystem, ByVal ListaTabellePreesistentiSuServer As Dictionary(Of String, Boolean), ByVal NomeNewTable As String) As Boolean
         If ListaTabellePreesistentiSuServer.ContainsKey(NomeNewTable) = True Then
-            If UploadProcessProperties.ActionIfTableExists = PublicEnumerations.ActionIfTableExists.DoNotTouchTable Then
+            If UploadProcessProperties.ActionIfTableExists = PublicEnumerations.ActionIfTableExists.DoNotTouchTable OrElse UploadProcessProperties.ActionIfTableExists = PublicEnumerations.ActionIfTableExists.StopAndWarn Then
                 Dim MessaggioStop As String = vbNewLine & "Target table " & NomeNewTable & " already exists. Set ""Drop existing table"" on the current panel to remove it"
                 Throw New Exception(MessaggioStop)
             End If
