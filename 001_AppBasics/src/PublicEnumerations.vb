@@ -699,7 +699,11 @@ Public Module PublicEnumerations
     NonImpostato
     Orizzontale
     Verticale
-    SlidingRiquadroAutoScroll
+    ''' <summary>
+    ''' The export option forms' column list: controls stacked one under the other in a frame
+    ''' that scrolls, as Verticale lays them out.
+    ''' </summary>
+    SlidingRiquadroAutoScroll = Verticale
   End Enum
 
   Public Enum DimensioneLabelChart
@@ -1828,11 +1832,11 @@ Public Module PublicEnumerations
     TopInner
     Middle
     Bottom
-    SuBarraLabel_InterniAdAssenonAllineati
-    SuCilindroSotto
-    SuOttimoPercoloSuNode
-    SuSferaInterno_CilindroInterno_AssenonAllineati
-    SuSferaSotto
+    SuSferaSotto = TopLine
+    SuCilindroSotto = TopOuter
+    SuBarraLabel_InterniAdAssenonAllineati = TopInner
+    SuOttimoPercoloSuNode = Middle
+    SuSferaInterno_CilindroInterno_AssenonAllineati = Bottom
     TOP = TopLine
     INSIDE_TOP = TopOuter
     INSIDE_BOTTOM = TopInner

@@ -555,9 +555,19 @@ Public Class DBDataSourceRecordProvider
                             ' never copied.
                             Comando.Append(.PreviousSeparatorForCreateOrInsertCommand & "NULL")
 
-                        Case TipoSintetico.text
-                            ' Single quotes are doubled: O'Brien becomes 'O''Brien'.
-                            Dim Testo As String = Values(.PosizioneInListaTEMP).ToString.Replace("'", "''")
+                        Case Else
+                            ' Text, and values of any other type (ETL fields, inet, arrays), are
+                            ' written as text. Single quotes are doubled: O'Brien becomes 'O''Brien'.
+                            ' An array is written as PostgreSQL writes one: {1,2,3}.
+                            Dim Testo As String = ValoreCampo.ToString
+                            If TypeOf ValoreCampo Is Array Then
+                                Dim Elementi As New List(Of String)
+                                For Each Elemento As Object In DirectCast(ValoreCampo, Array)
+                                    Elementi.Add(Convert.ToString(Elemento, Globalization.CultureInfo.InvariantCulture))
+                                Next
+                                Testo = "{" & String.Join(",", Elementi) & "}"
+                            End If
+                            Testo = Testo.Replace("'", "''")
                             Comando.Append(.PreviousSeparatorForCreateOrInsertCommand & "'" & Testo & "'")
 
                     End Select
