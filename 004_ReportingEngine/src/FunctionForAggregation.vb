@@ -1,5 +1,4 @@
 Imports AppBasics
-Imports AppBasics.PublicEnumerations
 
 <System.Serializable> _
 Public Class FunctionForAggregation
