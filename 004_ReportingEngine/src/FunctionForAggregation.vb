@@ -194,7 +194,8 @@ Public Class FunctionForAggregation
         Next
         ListValues.Sort()
 
-        If VersioneBase() = PublicEnumerations.AggregateFunctionVersion.FirstQuartile Then
+        Dim Versione As PublicEnumerations.AggregateFunctionVersion = VersioneBase()
+        If Versione = PublicEnumerations.AggregateFunctionVersion.FirstQuartile Then
             ' Index pairs follow (n+k) \ d - 1 so an odd split picks one middle item twice and an
             ' even split averages two neighbours. First quartile, 8 values: indices 1 and 2; 5
             ' values: 1 and 1. Median, 4 values: 1 and 2; 5 values: 2 and 2. Third quartile, 8
@@ -202,10 +203,10 @@ Public Class FunctionForAggregation
             Indice0_Based_di_Inferiore = (ListValues.Count + 3) \ 4 - 1
             Indice0_Based_di_Superiore = (ListValues.Count + 4) \ 4 - 1
 
-        ElseIf VersioneBase() = PublicEnumerations.AggregateFunctionVersion.Median Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.Median Then
             Indice0_Based_di_Inferiore = (ListValues.Count + 1) \ 2 - 1
             Indice0_Based_di_Superiore = (ListValues.Count + 2) \ 2 - 1
-        ElseIf VersioneBase() = PublicEnumerations.AggregateFunctionVersion.ThirdQuartile Then
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.ThirdQuartile Then
             Indice0_Based_di_Inferiore = (3 * ListValues.Count + 3) \ 4 - 1
             Indice0_Based_di_Superiore = (3 * ListValues.Count + 4) \ 4 - 1
         Else
