@@ -8,19 +8,10 @@ Imports AppBasics.PublicEnumerations
 ''' drops it at the end.
 ''' </summary>
 Public Class DatabaseTests
-    Implements IDisposable
-
-    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
-
-    Private ReadOnly Ms As New MessagingSystem
-    Private ReadOnly Schema As String = "tvtest_" & Guid.NewGuid.ToString("N").Substring(0, 12)
-    Private ReadOnly Connessione As DBConnection
+    Inherits SchemaDiProva
 
     Public Sub New()
-        Procedures_Application.CaricamentoVariabiliGlobali()
-        Connessione = NuovaConnessione(StringaConnessione)
-        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
-        Esegui("CREATE SCHEMA " & Schema)
+        MyBase.New("tvtest_")
         Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, name varchar(40))")
         Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), amount numeric(10,2), ordered_on timestamp)")
         Esegui("INSERT INTO " & Schema & ".customers VALUES (@p0, @p1)", 1, "Rossi")
@@ -28,25 +19,6 @@ Public Class DatabaseTests
         Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 10, 1, 12.5D, New Date(2024, 3, 5, 9, 5, 7))
         Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 11, 2, 7.25D, New Date(2024, 11, 20, 18, 30, 0))
         Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 12, 2, 3D, New Date(2025, 1, 2, 0, 0, 0))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Esegui("DROP SCHEMA " & Schema & " CASCADE")
-        Connessione.CloseConnectionIfApplicable(Ms)
-    End Sub
-
-    Private Shared Function NuovaConnessione(Stringa As String) As DBConnection
-        Dim Connessione As New DBConnection
-        Connessione.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET
-        Connessione.StringaConnessione = Stringa
-        Return Connessione
-    End Function
-
-    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
-        Connessione.ReOPENConnectionSeNecessario(Ms)
-        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
-            Comando.ExecuteNonQuery()
-        End Using
     End Sub
 
     Private Function Conta(Tabella As String) As Integer
@@ -60,10 +32,7 @@ Public Class DatabaseTests
     End Function
 
     Private Function DataSourceOrdini() As DBDataSource
-        Dim DataSource As New DBDataSource(Ms, Connessione)
-        DataSource.DBQuery.QueryText = "SELECT id, customer_id, amount, ordered_on FROM " & Schema & ".orders ORDER BY id"
-        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
-        Return DataSource
+        Return DataSourceSu("SELECT id, customer_id, amount, ordered_on FROM " & Schema & ".orders ORDER BY id")
     End Function
 
     <Fact>
@@ -114,10 +83,7 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub GetRecords_ETL_PassesEachRecordThroughTheGeneratedSampleTransformation()
-        Dim DataSource As New DBDataSource(Ms, Connessione)
-        DataSource.DBQuery.QueryText = "SELECT id, name FROM " & Schema & ".customers ORDER BY id"
-        DataSource.ETLTransformEnabled = True
-        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
+        Dim DataSource As DBDataSource = DataSourceSu("SELECT id, name FROM " & Schema & ".customers ORDER BY id", True)
         Dim Provider As New DBDataSourceRecordProvider With {
             .WorkingMode = WorkingModeDBReader.Reader,
             .DBObject_QueryResult = DataSource.DBObjectResultingFromQueryOrETL,

@@ -6,53 +6,31 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' Exports and load tasks (issue 12): a grid written as an XML Spreadsheet, records written as
 ''' text, and a load task whose data source has an ETL field. Each test works in its own schema on
-''' the database TORVIREL_PG names (see DatabaseTests) and drops it at the end.
+''' the database TORVIREL_PG names (see SchemaDiProva) and drops it at the end.
 ''' </summary>
 Public Class ExportAndLoadTests
-    Implements IDisposable
+    Inherits SchemaDiProva
 
-    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
     Private Shared ReadOnly SS As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
 
-    Private ReadOnly Ms As New MessagingSystem
-    Private ReadOnly Schema As String = "tvexp_" & Guid.NewGuid.ToString("N").Substring(0, 12)
     Private ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "tvexp_" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Connessione As DBConnection
 
     Public Sub New()
-        Procedures_Application.CaricamentoVariabiliGlobali()
+        MyBase.New("tvexp_")
         Directory.CreateDirectory(Cartella)
-        Connessione = NuovaConnessione()
-        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
-        Esegui("CREATE SCHEMA " & Schema)
         Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, customer varchar(40), amount numeric(10,2), ordered_on date)")
         Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 10, "Rossi", 12.5D, New Date(2024, 3, 5))
         Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 11, "O'Brien, Ltd", 7.25D, New Date(2024, 11, 20))
         Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", 12, DBNull.Value, 3D, New Date(2025, 1, 2))
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Esegui("DROP SCHEMA " & Schema & " CASCADE")
-        Connessione.CloseConnectionIfApplicable(Ms)
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         Directory.Delete(Cartella, True)
     End Sub
 
-    Private Shared Function NuovaConnessione() As DBConnection
-        Return New DBConnection With {.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET, .StringaConnessione = StringaConnessione}
-    End Function
-
-    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
-        Connessione.ReOPENConnectionSeNecessario(Ms)
-        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
-            Comando.ExecuteNonQuery()
-        End Using
-    End Sub
-
     Private Function DataSourceOrdini() As DBDataSource
-        Dim DataSource As New DBDataSource(Ms, Connessione)
-        DataSource.DBQuery.QueryText = "SELECT id, customer, amount, ordered_on FROM " & Schema & ".orders ORDER BY id"
-        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
-        Return DataSource
+        Return DataSourceSu("SELECT id, customer, amount, ordered_on FROM " & Schema & ".orders ORDER BY id")
     End Function
 
     <Fact>
@@ -109,10 +87,7 @@ Public Class ExportAndLoadTests
     <Fact>
     Public Sub LoadTask_OfADataSourceWithETLFields_CopiesItsRowsIntoTheTarget_AndAppendsThemOnTheNextRun()
         ' The sample transformation gives two fields: the id and a text made of id and customer.
-        Dim Origine As New DBDataSource(Ms, Connessione)
-        Origine.DBQuery.QueryText = "SELECT id, customer FROM " & Schema & ".orders ORDER BY id"
-        Origine.ETLTransformEnabled = True
-        Assert.True(Origine.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
+        Dim Origine As DBDataSource = DataSourceSu("SELECT id, customer FROM " & Schema & ".orders ORDER BY id", True)
         Dim Tabella As DBObject_QueryResult = Origine.DBObjectResultingFromQueryOrETL
         Tabella.Name_DBObject = Schema & "_loaded"
         Tabella.VirtualDBObjectProperties.DBDataSourceRemota = Origine
@@ -122,7 +97,7 @@ Public Class ExportAndLoadTests
         Next
 
         ' As the wizard does: the data source is an object of the task, its fields in use give the join path.
-        Dim Compito As New DBLoadTask(Ms, NuovaConnessione())
+        Dim Compito As New DBLoadTask(Ms, NuovaConnessione(StringaConnessione))
         Compito.Restore(Ms, New RuntimeLinks_DBDataSource(Nothing, Nothing))
         With Compito.QueryBuildingInfo
             .UniverseOfDBItemsComplete.DBObjects.Add(Tabella.KeyDBObject, Tabella)

@@ -8,21 +8,10 @@ Imports AppBasics.PublicEnumerations
 ''' the database TORVIREL_PG names, and drops at the end.
 ''' </summary>
 Public Class GridDesignerTests
-    Implements IDisposable
-
-    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
-
-    Private ReadOnly Ms As New MessagingSystem
-    Private ReadOnly Schema As String = "tvgrid_" & Guid.NewGuid.ToString("N").Substring(0, 12)
-    Private ReadOnly Connessione As DBConnection
+    Inherits SchemaDiProva
 
     Public Sub New()
-        Procedures_Application.CaricamentoVariabiliGlobali()
-        Connessione = New DBConnection
-        Connessione.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET
-        Connessione.StringaConnessione = StringaConnessione
-        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
-        Esegui("CREATE SCHEMA " & Schema)
+        MyBase.New("tvgrid_")
         Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, city varchar(40))")
         Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), product varchar(40), amount numeric(10,2))")
         For Each Cliente As Object() In {New Object() {1, "Milano"}, New Object() {2, "Roma"}, New Object() {3, "Milano"}}
@@ -31,18 +20,6 @@ Public Class GridDesignerTests
         For Each Ordine As Object() In {New Object() {1, 1, "Pen", 10.5D}, New Object() {2, 1, "Book", 20D}, New Object() {3, 2, "Pen", 5.25D}, New Object() {4, 3, "Book", 12D}, New Object() {5, 1, "Pen", 4D}}
             Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", Ordine)
         Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Esegui("DROP SCHEMA " & Schema & " CASCADE")
-        Connessione.CloseConnectionIfApplicable(Ms)
-    End Sub
-
-    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
-        Connessione.ReOPENConnectionSeNecessario(Ms)
-        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
-            Comando.ExecuteNonQuery()
-        End Using
     End Sub
 
     Private Shared Function Controllo(Of T As Control)(Form As Form, Nome As String) As T
@@ -68,10 +45,7 @@ Public Class GridDesignerTests
     ''' A new grid on the join, with its grid designer open as the report designer opens it.
     ''' </summary>
     Private Function ApriSliceAndDice() As SliceAndDiceForm
-        Dim DataSource As New DBDataSource(Ms, Connessione)
-        DataSource.DBQuery.QueryText = "SELECT c.city, o.product, o.amount FROM " & Schema & ".customers c JOIN " & Schema & ".orders o ON o.customer_id = c.id"
-        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
-        Dim Griglia As New ReportGridVisual(Ms, ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing), DataSource)
+        Dim Griglia As New ReportGridVisual(Ms, ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing), DataSourceSu("SELECT c.city, o.product, o.amount FROM " & Schema & ".customers c JOIN " & Schema & ".orders o ON o.customer_id = c.id"))
         Dim Slice As New SliceAndDiceForm With {.ReportGridVisual = Griglia}
         Griglia.SliceAndDiceForm = Slice
         Slice.Show()

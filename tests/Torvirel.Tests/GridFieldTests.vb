@@ -4,41 +4,20 @@ Imports AppBasics.PublicEnumerations
 ''' <summary>
 ''' Grid fields (issue 10): the aggregates of a measure on the rows of a PostgreSQL table, and the
 ''' field properties form's "All measures". Each test builds its own schema on the database
-''' TORVIREL_PG names, as DatabaseTests does, and a plain table grid on it, as the program's "New
+''' TORVIREL_PG names (see SchemaDiProva), and a plain table grid on it, as the program's "New
 ''' ReportGrid from the same Data Source" does.
 ''' </summary>
 Public Class GridFieldTests
-    Implements IDisposable
-
-    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
-
-    Private ReadOnly Ms As New MessagingSystem
-    Private ReadOnly Schema As String = "tvgrid_" & Guid.NewGuid.ToString("N").Substring(0, 12)
-    Private ReadOnly Connessione As DBConnection
+    Inherits SchemaDiProva
 
     Public Sub New()
-        Procedures_Application.CaricamentoVariabiliGlobali()
-        Connessione = New DBConnection With {.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET, .StringaConnessione = StringaConnessione}
-        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
-        Esegui("CREATE SCHEMA " & Schema)
+        MyBase.New("tvgrid_")
         Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, city varchar(20), amount numeric(10,2), qty integer)")
         Dim Righe As Object()() = {New Object() {1, "Milano", 120.5D, 3}, New Object() {2, "Milano", 80D, 1}, New Object() {3, "Roma", 45.2D, 7},
                                    New Object() {4, "Roma", 300D, 2}, New Object() {5, "Roma", 140D, DBNull.Value}, New Object() {6, "Torino", 12.1D, 5}}
         For Each Riga As Object() In Righe
             Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", Riga)
         Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Esegui("DROP SCHEMA " & Schema & " CASCADE")
-        Connessione.CloseConnectionIfApplicable(Ms)
-    End Sub
-
-    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
-        Connessione.ReOPENConnectionSeNecessario(Ms)
-        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
-            Comando.ExecuteNonQuery()
-        End Using
     End Sub
 
     ''' <summary>
@@ -62,10 +41,7 @@ Public Class GridFieldTests
     ''' column per numeric column, generated.
     ''' </summary>
     Private Function Griglia(Colonne As String) As ReportGridVisual
-        Dim DataSource As New DBDataSource(Ms, Connessione)
-        DataSource.DBQuery.QueryText = "SELECT " & Colonne & " FROM " & Schema & ".orders ORDER BY id"
-        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
-        Dim Risultato As New ReportGridVisual(Ms, ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing), DataSource)
+        Dim Risultato As New ReportGridVisual(Ms, ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing), DataSourceSu("SELECT " & Colonne & " FROM " & Schema & ".orders ORDER BY id"))
         Risultato.DisponiComeTabellaDati()
         Risultato.RegenerationReportGrid(Ms)
         Assert.Equal("", Ms.MultiLineTextForErrors.ToString.Trim)

@@ -11,20 +11,12 @@ Imports System.Windows.Forms
 ''' schema, with customers, a table named "order" and products, on the database TORVIREL_PG names.
 ''' </summary>
 Public Class QueryBuildingTests
-    Implements IDisposable
+    Inherits SchemaDiProva
 
-    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
-
-    Private ReadOnly Ms As New MessagingSystem
-    Private ReadOnly Schema As String = "tvquery_" & Guid.NewGuid.ToString("N").Substring(0, 12)
-    Private ReadOnly Connessione As DBConnection
     Private ReadOnly DataSource As DBDataSource
 
     Public Sub New()
-        Procedures_Application.CaricamentoVariabiliGlobali()
-        Connessione = New DBConnection With {.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET, .StringaConnessione = StringaConnessione}
-        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
-        Esegui("CREATE SCHEMA " & Schema)
+        MyBase.New("tvquery_")
         Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, name varchar(40), city varchar(40))")
         Esegui("CREATE TABLE " & Schema & ".""order"" (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), amount numeric(10,2))")
         Esegui("CREATE TABLE " & Schema & ".products (id integer PRIMARY KEY, name varchar(40))")
@@ -40,18 +32,6 @@ Public Class QueryBuildingTests
         DataSource.ExtractionInfo = New ExtractionInfo(Connessione)
         Call New DBExtractor(DataSource.ExtractionInfo).FillDBStructureUpdatingExistingUniverse(Ms, True, Nothing)
         DataSource.Restore(Ms, New RuntimeLinks_DBDataSource(Nothing, Nothing))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Esegui("DROP SCHEMA " & Schema & " CASCADE")
-        Connessione.CloseConnectionIfApplicable(Ms)
-    End Sub
-
-    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
-        Connessione.ReOPENConnectionSeNecessario(Ms)
-        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
-            Comando.ExecuteNonQuery()
-        End Using
     End Sub
 
     ''' <summary>

@@ -7,41 +7,23 @@ Imports AppBasics.PublicEnumerations
 ''' own schema with two related tables on the database TORVIREL_PG names and drops it at the end.
 ''' </summary>
 Public Class ReportDesignerTests
-    Implements IDisposable
+    Inherits SchemaDiProva
 
-    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
-
-    Private ReadOnly Ms As New MessagingSystem
-    Private ReadOnly Schema As String = "tvrep_" & Guid.NewGuid.ToString("N").Substring(0, 12)
-    Private ReadOnly Connessione As DBConnection
     Private ReadOnly Finestre As New List(Of System.Windows.Forms.Form)
 
     Public Sub New()
-        Procedures_Application.CaricamentoVariabiliGlobali()
-        Connessione = New DBConnection
-        Connessione.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET
-        Connessione.StringaConnessione = StringaConnessione
-        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
-        Esegui("CREATE SCHEMA " & Schema)
+        MyBase.New("tvrep_")
         Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, name varchar(40), city varchar(40))")
         Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), product varchar(40), amount numeric(10,2))")
         Esegui("INSERT INTO " & Schema & ".customers VALUES (1, 'Rossi', 'Milano'), (2, 'Bianchi', 'Roma'), (3, 'Verdi', 'Milano')")
         Esegui("INSERT INTO " & Schema & ".orders VALUES (1, 1, 'Pen', 10), (2, 1, 'Book', 25), (3, 2, 'Pen', 12), (4, 3, 'Lamp', 40), (5, 2, 'Book', 30)")
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each Finestra As System.Windows.Forms.Form In Finestre
             If Not Finestra.IsDisposed Then Finestra.Dispose()
         Next
-        Esegui("DROP SCHEMA " & Schema & " CASCADE")
-        Connessione.CloseConnectionIfApplicable(Ms)
-    End Sub
-
-    Private Sub Esegui(TestoSQL As String)
-        Connessione.ReOPENConnectionSeNecessario(Ms)
-        Using Comando = Connessione.CreaComandoConParametri(TestoSQL)
-            Comando.ExecuteNonQuery()
-        End Using
+        MyBase.Dispose()
     End Sub
 
     ''' <summary>
@@ -60,10 +42,7 @@ Public Class ReportDesignerTests
     ''' the grid designer places dropped fields.
     ''' </summary>
     Private Function AggiungiGriglia(Documento As ReportDocument) As ReportGridVisual
-        Dim DataSource As New DBDataSource(Ms, Connessione)
-        DataSource.DBQuery.QueryText = "SELECT c.city, o.product, o.amount FROM " & Schema & ".customers c JOIN " & Schema & ".orders o ON o.customer_id = c.id"
-        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
-        Dim Griglia As New ReportGridVisual(Ms, Documento, DataSource)
+        Dim Griglia As New ReportGridVisual(Ms, Documento, DataSourceSu("SELECT c.city, o.product, o.amount FROM " & Schema & ".customers c JOIN " & Schema & ".orders o ON o.customer_id = c.id"))
         With Griglia
             .KeyName_ObjectInReportDocument = "RG1"
             .UserName_ObjectInReportDocument = "ReportGrid1"
