@@ -37,6 +37,19 @@ Public Class GridDesignerTests
         Controllo(Of Button)(Form, Pulsante).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' City to the Vertical components, product to the Horizontal ones, amount to the Cross.
+    ''' </summary>
+    Private Shared Sub CittaProdottoImporto(Slice As SliceAndDiceForm)
+        Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
+        Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
+        Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
+    End Sub
+
+    Private Shared Sub Genera(Slice As SliceAndDiceForm)
+        Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+    End Sub
+
     Private Shared Function Valori(Griglia As ReportGridVisual, Tipo As CellValueType) As Decimal()
         Return Griglia.CelleReportGrid.Values.Where(Function(C) C.CellValueType = Tipo).Select(Function(C) Convert.ToDecimal(C.Value)).OrderBy(Function(V) V).ToArray
     End Function
@@ -62,14 +75,12 @@ Public Class GridDesignerTests
         Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
 
         ' Nothing placed: the designer's own message, and no cells.
-        Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+        Genera(Slice)
         Assert.Empty(Griglia.CelleReportGrid)
         Assert.StartsWith(vbCrLf & "Nothing to generate.", Slice.OwnedForms.OfType(Of StoredLogTextForm).Single.StringaEDrawStyle.Stringa)
 
-        Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
-        Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
-        Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
-        Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+        CittaProdottoImporto(Slice)
+        Genera(Slice)
 
         ' SELECT city, product, sum(amount) ... GROUP BY city, product, then the totals by city, by
         ' product and the grand total.
@@ -120,17 +131,15 @@ Public Class GridDesignerTests
     Public Sub GenerateAgain_KeepsADraggedWidth_AndFitsTheOtherColumnsToTheirNewValues()
         Using Slice As SliceAndDiceForm = ApriSliceAndDice()
             Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
-            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
-            Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
-            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
-            Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+            CittaProdottoImporto(Slice)
+            Genera(Slice)
             Dim ColonnaBook As Integer = Griglia.CelleReportGrid.Values.Single(Function(C) C.CellValueType <> CellValueType.ReportFieldHeader AndAlso "Book".Equals(C.Value)).RowColCoordinate.Col
             Dim Appiglio As New AppiglioVerticale With {.ReportGridVisual = Griglia, .ColonnaGridLeft = Griglia.ColonneGrid.OrderedSequence(ColonnaBook)}
             Appiglio.Move(Ms, 25)
             Dim LarghezzaTrascinata As Integer = Griglia.ColonneGrid.OrderedSequence(ColonnaBook).LarghezzaMax
 
             Esegui("INSERT INTO " & Schema & ".orders VALUES (6, 2, 'Pen', 98765.43)")
-            Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+            Genera(Slice)
 
             Assert.Contains(98770.68D, Valori(Griglia, CellValueType.DatoDiMeasure))
             Assert.Equal(LarghezzaTrascinata, Griglia.ColonneGrid.OrderedSequence(ColonnaBook).LarghezzaMax)
@@ -150,9 +159,7 @@ Public Class GridDesignerTests
     Public Sub Spacer_InsertedBeforeCity_TakesAColumnOfItsOwn()
         Using Slice As SliceAndDiceForm = ApriSliceAndDice()
             Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
-            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
-            Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
-            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
+            CittaProdottoImporto(Slice)
             ' The right button on city, then Insert Spacer from the menu it opens.
             Dim Colonne As TreeView = Controllo(Of TreeView)(Slice, "TreeViewVariabiliColonne")
             Colonne.SelectedNode = Colonne.Nodes(0)
@@ -160,7 +167,7 @@ Public Class GridDesignerTests
             Premuto.Invoke(Colonne, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
             Colonne.ContextMenuStrip.Items("ToolStripMenuItemInsertSpacer").PerformClick()
             Assert.Equal({"Spacer", "city"}, Nomi(Slice, "TreeViewVariabiliColonne").Select(Function(N) N.TrimEnd("0123456789".ToCharArray)).ToArray)
-            Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+            Genera(Slice)
 
             Dim Spaziatore As Cell = Griglia.CelleReportGrid.Values.Single(Function(C) C.CellRole = CellRole.CellSpacerObjectColHeader)
             Dim City As Cell = Griglia.CelleReportGrid.Values.Single(Function(C) C.CellRole = CellRole.CellHeaderColumnDimension)
