@@ -1,6 +1,3 @@
-Imports ReportingEngine
-Imports AppBasics.PublicEnumerations
-
 ''' <summary>
 ''' Databases on PostgreSQL (issue 5): connection, catalogue, reading rows, creating a table and
 ''' copying rows into it. Each test builds its own schema, two related tables, on the database the

@@ -1,7 +1,4 @@
 Imports System.Xml.Linq
-Imports ReportingEngine
-Imports AppBasics.PublicEnumerations
-Imports System.Windows.Forms
 
 ''' <summary>
 ''' Exports and load tasks (issue 12): a grid written as an XML Spreadsheet, records written as

@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports ReportingEngine
-Imports AppBasics.PublicEnumerations
-
 ''' <summary>
 ''' The grid designer (Slice and Dice, issue 8), driven through its own buttons as the program
 ''' opens it on a new grid, on two related tables that the test makes in a schema of its own on

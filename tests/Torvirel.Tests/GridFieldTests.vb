@@ -1,6 +1,3 @@
-Imports ReportingEngine
-Imports AppBasics.PublicEnumerations
-
 ''' <summary>
 ''' Grid fields (issue 10): the aggregates of a measure on the rows of a PostgreSQL table, and the
 ''' field properties form's "All measures". Each test builds its own schema on the database

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' The message windows of MessagingSystemForWinforms: one window for each kind, titled, that the
 ''' next message reuses.

@@ -1,7 +1,4 @@
-Imports ReportingEngine
-Imports AppBasics.PublicEnumerations
 Imports System.Text
-Imports System.Windows.Forms
 
 ''' <summary>
 ''' The data source's query built by the wizard (issue 9): the objects and fields of the design,

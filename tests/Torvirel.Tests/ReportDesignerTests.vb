@@ -1,6 +1,3 @@
-Imports ReportingEngine
-Imports AppBasics.PublicEnumerations
-
 ''' <summary>
 ''' The report designer (issue 11): a report with a grid, a chart linked to it and a gauge linked
 ''' to one of its cells, saved and opened again as the Reports tab opens it. Each test builds its

@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports ReportingEngine
-Imports AppBasics.PublicEnumerations
-
 ''' <summary>
 ''' The scheduler of the main window (J4, J10, J19, J53, J63): the program is started on a project
 ''' holding a report and a load task, each fired by a trigger file, as TorviRel.cfg lists it.

@@ -1,6 +1,3 @@
-Imports ReportingEngine
-Imports AppBasics.PublicEnumerations
-
 ''' <summary>
 ''' The base of the test classes that work on PostgreSQL: each test gets a schema of its own, its
 ''' name starting with Prefisso, on the database the connection string in TORVIREL_PG names
