@@ -128,10 +128,10 @@ Partial Public Class ReportGridDesignerControl
             RadioButtonFullReport.Checked = Not .ReadIsBounded
             NumericTextBoxMaxNumberRecordsProcessed.Text = CStr(.ReadBound)
             CheckBoxRandomSample.Checked = .ReadRandom
-            MyNumeric_UpDownSamplingRate.Value = Math.Max(MyNumeric_UpDownSamplingRate.Minimum, Math.Min(MyNumeric_UpDownSamplingRate.Maximum, .SamplingRate))
+            MyNumeric_UpDownSamplingRate.Value = Limitato(MyNumeric_UpDownSamplingRate, .SamplingRate)
             NumericTextBoxMaxNumberOfRecords_Repository.Text = CStr(.MaxNumberOfRecords_Repository)
             CheckBoxRandomSample_Repository.Checked = .ReadRandom_Repository
-            MyNumeric_UpDownSamplingRate_Repository.Value = Math.Max(MyNumeric_UpDownSamplingRate_Repository.Minimum, Math.Min(MyNumeric_UpDownSamplingRate_Repository.Maximum, .SamplingRate_Repository))
+            MyNumeric_UpDownSamplingRate_Repository.Value = Limitato(MyNumeric_UpDownSamplingRate_Repository, .SamplingRate_Repository)
             CheckBoxVerticalSections.Checked = .VerticalSectionVisible OrElse TreeViewOggettiFieldReportVerticalSection.Nodes.Count > 0
             CheckBoxHorizontalSections.Checked = .HorizontalSectionVisible OrElse TreeViewOggettiFieldReportHorizontalSection.Nodes.Count > 0
             If .ListObjectsInAlphabeticalOrder Then
