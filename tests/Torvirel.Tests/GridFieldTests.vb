@@ -67,21 +67,14 @@ Public Class GridFieldTests
         Dim G As ReportGridVisual = Griglia("city, amount, qty")
         Dim Importo As ReportFieldMeasure = DirectCast(Campo(G, "amount"), ReportFieldMeasure)
         Dim SQL As Dictionary(Of String, Double()) = PerCittaDaSQL("sum(amount), count(qty), avg(amount), max(qty) * 1.0")
-        ' Each predefined version gives the statistic it names; "(text)" names only a display form.
-        Dim Versioni As New Dictionary(Of String, Integer) From {{"Sum", 0}, {"Mean (text)", 2}}
-        For Each Versione As KeyValuePair(Of String, Integer) In Versioni
-            Importo.FunctionForAggregationKeyName = Versione.Key
-            G.RegenerationReportGrid(Ms)
-            For Each Valore As KeyValuePair(Of String, Object) In PerCitta(G, Importo)
-                Assert.Equal(SQL(Valore.Key)(Versione.Value), CDbl(Valore.Value), 6)
-            Next
-        Next
         Dim Quantita As ReportFieldMeasure = DirectCast(Campo(G, "qty"), ReportFieldMeasure)
-        For Each Versione As KeyValuePair(Of String, Integer) In New Dictionary(Of String, Integer) From {{"Count (number and slash)", 1}, {"Max", 3}}
-            Quantita.FunctionForAggregationKeyName = Versione.Key
+        ' Each predefined version gives the statistic it names (the column of SQL's row); "(text)"
+        ' and "(number and slash)" name only a display form.
+        For Each Caso As Tuple(Of ReportFieldMeasure, String, Integer) In {Tuple.Create(Importo, "Sum", 0), Tuple.Create(Importo, "Mean (text)", 2), Tuple.Create(Quantita, "Count (number and slash)", 1), Tuple.Create(Quantita, "Max", 3)}
+            Caso.Item1.FunctionForAggregationKeyName = Caso.Item2
             G.RegenerationReportGrid(Ms)
-            For Each Valore As KeyValuePair(Of String, Object) In PerCitta(G, Quantita)
-                Assert.Equal(SQL(Valore.Key)(Versione.Value), CDbl(Valore.Value), 6)
+            For Each Valore As KeyValuePair(Of String, Object) In PerCitta(G, Caso.Item1)
+                Assert.Equal(SQL(Valore.Key)(Caso.Item3), CDbl(Valore.Value), 6)
             Next
         Next
 
