@@ -1,28 +1,13 @@
-Imports System.Windows.Forms
-Imports ReportingEngine
-Imports AppBasics.PublicEnumerations
-
 ''' <summary>
 ''' The grid designer (Slice and Dice, issue 8), driven through its own buttons as the program
 ''' opens it on a new grid, on two related tables that the test makes in a schema of its own on
 ''' the database TORVIREL_PG names, and drops at the end.
 ''' </summary>
 Public Class GridDesignerTests
-    Implements IDisposable
-
-    Private Shared ReadOnly StringaConnessione As String = If(Environment.GetEnvironmentVariable("TORVIREL_PG"), "Host=localhost;Database=torvirel_test;Username=torvirel;Password=torvirel")
-
-    Private ReadOnly Ms As New MessagingSystem
-    Private ReadOnly Schema As String = "tvgrid_" & Guid.NewGuid.ToString("N").Substring(0, 12)
-    Private ReadOnly Connessione As DBConnection
+    Inherits SchemaDiProva
 
     Public Sub New()
-        Procedures_Application.CaricamentoVariabiliGlobali()
-        Connessione = New DBConnection
-        Connessione.TypeOfConnection_UserChoice = TypeOfConnection.PostgreSQLNpgsqlDotNET
-        Connessione.StringaConnessione = StringaConnessione
-        Assert.True(Connessione.ConnettiADatabase(Ms, Nothing, False), Ms.MultiLineTextForErrors.ToString)
-        Esegui("CREATE SCHEMA " & Schema)
+        MyBase.New("tvgrid_")
         Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, city varchar(40))")
         Esegui("CREATE TABLE " & Schema & ".orders (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), product varchar(40), amount numeric(10,2))")
         For Each Cliente As Object() In {New Object() {1, "Milano"}, New Object() {2, "Roma"}, New Object() {3, "Milano"}}
@@ -31,18 +16,6 @@ Public Class GridDesignerTests
         For Each Ordine As Object() In {New Object() {1, 1, "Pen", 10.5D}, New Object() {2, 1, "Book", 20D}, New Object() {3, 2, "Pen", 5.25D}, New Object() {4, 3, "Book", 12D}, New Object() {5, 1, "Pen", 4D}}
             Esegui("INSERT INTO " & Schema & ".orders VALUES (@p0, @p1, @p2, @p3)", Ordine)
         Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Esegui("DROP SCHEMA " & Schema & " CASCADE")
-        Connessione.CloseConnectionIfApplicable(Ms)
-    End Sub
-
-    Private Sub Esegui(TestoSQL As String, ParamArray Valori As Object())
-        Connessione.ReOPENConnectionSeNecessario(Ms)
-        Using Comando = Connessione.CreaComandoConParametri(TestoSQL, Valori)
-            Comando.ExecuteNonQuery()
-        End Using
     End Sub
 
     Private Shared Function Controllo(Of T As Control)(Form As Form, Nome As String) As T
@@ -60,6 +33,19 @@ Public Class GridDesignerTests
         Controllo(Of Button)(Form, Pulsante).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' City to the Vertical components, product to the Horizontal ones, amount to the Cross.
+    ''' </summary>
+    Private Shared Sub CittaProdottoImporto(Slice As SliceAndDiceForm)
+        Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
+        Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
+        Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
+    End Sub
+
+    Private Shared Sub Genera(Slice As SliceAndDiceForm)
+        Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+    End Sub
+
     Private Shared Function Valori(Griglia As ReportGridVisual, Tipo As CellValueType) As Decimal()
         Return Griglia.CelleReportGrid.Values.Where(Function(C) C.CellValueType = Tipo).Select(Function(C) Convert.ToDecimal(C.Value)).OrderBy(Function(V) V).ToArray
     End Function
@@ -68,10 +54,7 @@ Public Class GridDesignerTests
     ''' A new grid on the join, with its grid designer open as the report designer opens it.
     ''' </summary>
     Private Function ApriSliceAndDice() As SliceAndDiceForm
-        Dim DataSource As New DBDataSource(Ms, Connessione)
-        DataSource.DBQuery.QueryText = "SELECT c.city, o.product, o.amount FROM " & Schema & ".customers c JOIN " & Schema & ".orders o ON o.customer_id = c.id"
-        Assert.True(DataSource.CreateDBObjectQueryAndFieldsIfNecessary(Ms), Ms.MultiLineTextForErrors.ToString)
-        Dim Griglia As New ReportGridVisual(Ms, ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing), DataSource)
+        Dim Griglia As New ReportGridVisual(Ms, ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing), DataSourceSu("SELECT c.city, o.product, o.amount FROM " & Schema & ".customers c JOIN " & Schema & ".orders o ON o.customer_id = c.id"))
         Dim Slice As New SliceAndDiceForm With {.ReportGridVisual = Griglia}
         Griglia.SliceAndDiceForm = Slice
         Slice.Show()
@@ -88,14 +71,12 @@ Public Class GridDesignerTests
         Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
 
         ' Nothing placed: the designer's own message, and no cells.
-        Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+        Genera(Slice)
         Assert.Empty(Griglia.CelleReportGrid)
         Assert.StartsWith(vbCrLf & "Nothing to generate.", Slice.OwnedForms.OfType(Of StoredLogTextForm).Single.StringaEDrawStyle.Stringa)
 
-        Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
-        Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
-        Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
-        Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+        CittaProdottoImporto(Slice)
+        Genera(Slice)
 
         ' SELECT city, product, sum(amount) ... GROUP BY city, product, then the totals by city, by
         ' product and the grand total.
@@ -146,17 +127,15 @@ Public Class GridDesignerTests
     Public Sub GenerateAgain_KeepsADraggedWidth_AndFitsTheOtherColumnsToTheirNewValues()
         Using Slice As SliceAndDiceForm = ApriSliceAndDice()
             Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
-            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
-            Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
-            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
-            Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+            CittaProdottoImporto(Slice)
+            Genera(Slice)
             Dim ColonnaBook As Integer = Griglia.CelleReportGrid.Values.Single(Function(C) C.CellValueType <> CellValueType.ReportFieldHeader AndAlso "Book".Equals(C.Value)).RowColCoordinate.Col
             Dim Appiglio As New AppiglioVerticale With {.ReportGridVisual = Griglia, .ColonnaGridLeft = Griglia.ColonneGrid.OrderedSequence(ColonnaBook)}
             Appiglio.Move(Ms, 25)
             Dim LarghezzaTrascinata As Integer = Griglia.ColonneGrid.OrderedSequence(ColonnaBook).LarghezzaMax
 
             Esegui("INSERT INTO " & Schema & ".orders VALUES (6, 2, 'Pen', 98765.43)")
-            Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+            Genera(Slice)
 
             Assert.Contains(98770.68D, Valori(Griglia, CellValueType.DatoDiMeasure))
             Assert.Equal(LarghezzaTrascinata, Griglia.ColonneGrid.OrderedSequence(ColonnaBook).LarghezzaMax)
@@ -176,9 +155,7 @@ Public Class GridDesignerTests
     Public Sub Spacer_InsertedBeforeCity_TakesAColumnOfItsOwn()
         Using Slice As SliceAndDiceForm = ApriSliceAndDice()
             Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
-            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
-            Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliRighe")
-            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
+            CittaProdottoImporto(Slice)
             ' The right button on city, then Insert Spacer from the menu it opens.
             Dim Colonne As TreeView = Controllo(Of TreeView)(Slice, "TreeViewVariabiliColonne")
             Colonne.SelectedNode = Colonne.Nodes(0)
@@ -186,7 +163,7 @@ Public Class GridDesignerTests
             Premuto.Invoke(Colonne, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
             Colonne.ContextMenuStrip.Items("ToolStripMenuItemInsertSpacer").PerformClick()
             Assert.Equal({"Spacer", "city"}, Nomi(Slice, "TreeViewVariabiliColonne").Select(Function(N) N.TrimEnd("0123456789".ToCharArray)).ToArray)
-            Controllo(Of Button)(Slice, "ButtonGenerazioneCelleDiReportGridAggiuntaRedisplay").PerformClick()
+            Genera(Slice)
 
             Dim Spaziatore As Cell = Griglia.CelleReportGrid.Values.Single(Function(C) C.CellRole = CellRole.CellSpacerObjectColHeader)
             Dim City As Cell = Griglia.CelleReportGrid.Values.Single(Function(C) C.CellRole = CellRole.CellHeaderColumnDimension)
