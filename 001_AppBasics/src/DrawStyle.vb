@@ -209,8 +209,11 @@ Imports System.Text
             If ShowBackColor Then
                 .Append("background:" & Procedures_Graphics.HexStringFromColor(BackColor))
             End If
-            ' A width of zero or less emits border-style:none and no border colour.
-            If CellBorderSize > 0 Then
+            ' A width of zero or less emits border-style:none and no border colour; so do an unset
+            ' type and Full, which the cells and text boxes are drawn with no border for (a new
+            ' style has a one-pixel width and no type).
+            If CellBorderSize > 0 AndAlso TypeOfCellBorder <> PublicEnumerations.TypeOfCellBorder.NonImpostato _
+                AndAlso TypeOfCellBorder <> PublicEnumerations.TypeOfCellBorder.Full Then
                 .Append(";border-width:" & CellBorderSize & "px")
                 Select Case TypeOfCellBorder
                     Case PublicEnumerations.TypeOfCellBorder.Solido

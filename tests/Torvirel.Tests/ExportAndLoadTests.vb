@@ -150,4 +150,23 @@ Public Class ExportAndLoadTests
         Assert.Equal({"10|10, Rossi", "10|10, Rossi", "11|11, O'Brien, Ltd", "11|11, O'Brien, Ltd", "12|", "12|"}, Righe)
     End Sub
 
+    <Fact>
+    Public Sub Report_WithATextBoxOfANewStyle_ExportedAsWebPage_GivesTheBoxItsStyleClass()
+        ' A new DrawStyle has a one-pixel border and no border type, and is drawn with no border:
+        ' its CSS says so instead of stopping the styles of the page.
+        Dim Report As ReportDocument = ProgramObjectsManagement.CreateNewReportDocument(Ms, Nothing)
+        Dim Box As ReportTextBox = Report.CreaReportTextBox_BigText(New Size(300, 60))
+        Box.KeyName_ObjectInReportDocument = "TB1"
+        Report.ListOfObjectInReportDocument.AddSeq(Box.KeyName_ObjectInReportDocument, Box)
+        Dim Pagina As New InformationAboutFile With {.NameOfAssociatedFile_InformationAboutFile = Path.Combine(Cartella, "page.htm"), .TypeOfFile = TypeOfFile.Html}
+
+        Report.ExportToHTML(Ms, Pagina, False, False)
+
+        Assert.DoesNotContain("unexpected event", Ms.MultiLineTextForInfo.ToString & Ms.MultiLineTextForErrors.ToString)
+        Dim Testo As String = File.ReadAllText(Pagina.NameOfAssociatedFile_InformationAboutFile)
+        Assert.Contains("<table class=""textStyle0""", Testo)
+        Assert.Contains(".textStyle0{;border-style:none;", Testo)
+        Assert.Contains("border-style:none", New DrawStyle With {.TypeOfCellBorder = TypeOfCellBorder.Full}.CSS_CellProperties())
+    End Sub
+
 End Class
