@@ -238,23 +238,8 @@ Public Class GridFunctionFieldTotalsEditorForm
         If MessagingSystemForWinforms IsNot Nothing Then MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(AddressOf ButtonAddTotal_Click_IC, Initialized)
     End Sub
 
-    ''' <summary>
-    ''' A new total aggregates the cells it totals with the predefined "Sum", the key Restore also
-    ''' falls back to.
-    ''' </summary>
     Public Sub ButtonAddTotal_Click_IC()
-        Dim UserNamesTotali As New Dictionary(Of String, Boolean)(StringComparer.InvariantCultureIgnoreCase)
-        For Each Totale As TotalForGridFunction In ReportField.TotalForGridFunctions.OrderedSequence
-            UserNamesTotali.Add(Totale.UserName_TotalForGridFunction, False)
-        Next
-        Dim NewTotal As New TotalForGridFunction(ReportField)
-        With NewTotal
-            .KeyName_FunctionForAggregationOfGridValues_Predefinied = "Sum"
-            .KeyName_TotalForGridFunction = Procedures_Application.GeneraNuovoNome("Tot_" & ReportField.UserName, ReportField.TotalForGridFunctions.DictionaryOfKeys(), True)
-            .UserName_TotalForGridFunction = Procedures_Application.GeneraNuovoNome("Total", UserNamesTotali, True)
-            .TotalReportLabel_GridFunction = .KeyName_FunctionForAggregationOfGridValues_Predefinied
-        End With
-        ReportField.TotalForGridFunctions.AddSeq(NewTotal.KeyName_TotalForGridFunction, NewTotal)
+        Dim NewTotal As TotalForGridFunction = ReportField.AggiungiTotale()
         ListBoxTotals.Items.Add(NewTotal.UserName_TotalForGridFunction)
         ListBoxTotals.SelectedIndex = ListBoxTotals.Items.Count - 1
         InteractiveInterfaceInfo.NotifyOnly_RefreshWanted()

@@ -291,9 +291,10 @@ Public Class NodoBloccoOggettiFieldsMeasures
 
                 Dim ReportFieldGridFunction As ReportFieldGridFunction = CType(ReportFieldMeasureoFunction, ReportFieldGridFunction)
                 Dim ContatoreTotaliPerquestoMeasure As Integer = 0
-                Riga = RigaPerTotale
-                Colonna = ColonnaPerTotale
                 For Each TotalForGridFunction As TotalForGridFunction In ReportFieldGridFunction.TotalForGridFunctions.OrderedSequence
+                    ' As for a measure, each total starts from the anchor.
+                    Riga = RigaPerTotale
+                    Colonna = ColonnaPerTotale
                     With TotalForGridFunction
                         AvanzaTotale_TOTALS(Riga, Colonna, SequenzialeMisura, ContatoreTotaliPerquestoMeasure, SequenzialeMisura_Totale)
 

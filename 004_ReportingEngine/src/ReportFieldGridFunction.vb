@@ -200,6 +200,28 @@ Public Class ReportFieldGridFunction
         Return 1
     End Function
     '-------------------------------------------------------
+    ''' <summary>
+    ''' A new total (a measure gets its first one from ReportGridEngine.CreaNuovaMisura): it
+    ''' aggregates the cells it totals with the predefined "Sum", the key Restore also falls back
+    ''' to. The list is made with the first one.
+    ''' </summary>
+    Public Function AggiungiTotale() As TotalForGridFunction
+        If TotalForGridFunctions Is Nothing Then TotalForGridFunctions = New DictionaryXSequential(Of String, TotalForGridFunction)(StringComparer.InvariantCultureIgnoreCase)
+        Dim UserNamesTotali As New Dictionary(Of String, Boolean)(StringComparer.InvariantCultureIgnoreCase)
+        For Each Totale As TotalForGridFunction In TotalForGridFunctions.OrderedSequence
+            UserNamesTotali.Add(Totale.UserName_TotalForGridFunction, False)
+        Next
+        Dim NewTotal As New TotalForGridFunction(Me)
+        With NewTotal
+            .KeyName_FunctionForAggregationOfGridValues_Predefinied = "Sum"
+            .KeyName_TotalForGridFunction = Procedures_Application.GeneraNuovoNome("Tot_" & UserName, TotalForGridFunctions.DictionaryOfKeys(), True)
+            .UserName_TotalForGridFunction = Procedures_Application.GeneraNuovoNome("Total", UserNamesTotali, True)
+            .TotalReportLabel_GridFunction = .KeyName_FunctionForAggregationOfGridValues_Predefinied
+        End With
+        TotalForGridFunctions.AddSeq(NewTotal.KeyName_TotalForGridFunction, NewTotal)
+        Return NewTotal
+    End Function
+    '-------------------------------------------------------
     Public Overrides Function NumberOfTotalEntities() As Integer
         ' One entity per total in the collection.
         Return TotalForGridFunctions.ListaKey_Oggetti.Count

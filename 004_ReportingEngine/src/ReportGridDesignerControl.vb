@@ -102,6 +102,8 @@ Partial Public Class ReportGridDesignerControl
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        ' GroupBox4 is added before ButtonStop and overlaps it: Stop is brought in front to be clicked.
+        ButtonStop.BringToFront()
     End Sub
 
     ''' <summary>
@@ -617,6 +619,7 @@ Partial Public Class ReportGridDesignerControl
         Else
             RF = New ReportFieldGridFunction(ReportGridVisual)
             ImpostaNuovoField(RF, "FG", "Grid function")
+            DirectCast(RF, ReportFieldGridFunction).AggiungiTotale()
         End If
         NuovoField(RF, TreeView)
     End Sub
