@@ -476,6 +476,19 @@ Imports AppBasics.PublicEnumerations
         Next
     End Sub
 
+    ''' <summary>
+    ''' The adjacent equal cells of each dimension that asks for it (UnifyAdjacentCellsWithEqualValues)
+    ''' are fused into one; the cells of the other dimensions are left apart. Fusions are not
+    ''' saved: the grid makes them again whenever it is updated (generated, restored, restyled).
+    ''' </summary>
+    Private Sub FusioniCelleUguali(ByVal MessagingSystem As MessagingSystem)
+        If ReportGridEngine Is Nothing OrElse ReportGridEngine.OggettiFieldReport Is Nothing Then Exit Sub
+        For Each RF As ReportField In ReportGridEngine.OggettiFieldReport.Values
+            If RF.TipoReportField <> TipoReportField.Dimension Then Continue For
+            If RF.UnifyAdjacentCellsWithEqualValues Then DirectCast(RF, ReportFieldDimension).CreaFusione(MessagingSystem) Else DirectCast(RF, ReportFieldDimension).ResetFusione()
+        Next
+    End Sub
+
     Private Sub CalcolaGridFunctions(ByVal MessagingSystem As MessagingSystem)
         For Each KeyName As String In ReportGridEngine.OggettiFieldReportUsati.Keys
             Dim RF As ReportField = ReportGridEngine.OggettiFieldReportUsati.ValueFromKey(KeyName)
@@ -545,8 +558,9 @@ Imports AppBasics.PublicEnumerations
     End Function
 
     ''' <summary>
-    ''' Sets the active alarm and the style of every cell, measures rows and columns and stores the
-    ''' sizes in the block identifiers. RefitColonne / RefitRighe measure again the columns / rows
+    ''' Fuses the equal adjacent cells of the dimensions that ask for it, sets the active alarm and
+    ''' the style of every cell, measures rows and columns and stores the sizes in the block
+    ''' identifiers. RefitColonne / RefitRighe measure again the columns / rows
     ''' of ReportFieldCorrente's cells (of every cell when it is Nothing); ColonneComeLaPiuLarga /
     ''' RigheComeLaPiuAlta then give all of them the largest size; ReimpostaSpaziTraBlocchi gives
     ''' the spacer rows and columns the block spacing of the preferences again.
@@ -561,6 +575,7 @@ Imports AppBasics.PublicEnumerations
                                  ByVal RigheComeLaPiuAlta As Boolean, _
                                  ByVal ReportFieldCorrente As ReportField)
         If CelleReportGrid Is Nothing OrElse RigheGrid Is Nothing OrElse ColonneGrid Is Nothing Then Exit Sub
+        FusioniCelleUguali(MessagingSystem)
         Dim WidthProcessingCelle As WidthProcessing = WidthProcessingDiCella(WidthProcessing)
         Dim HeightProcessingCelle As HeightProcessing = HeightProcessingDiCella(HeightProcessing)
 

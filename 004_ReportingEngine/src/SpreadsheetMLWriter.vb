@@ -133,7 +133,7 @@ Public Class SpreadsheetMLWriter
                         Dim Cell As Cell = Nothing
                         If CelleFuse.Contains(Coordinata) OrElse Not .CelleReportGrid.TryGetValue(Coordinata, Cell) Then Continue For
                         If Cell.ReportField IsNot Nothing AndAlso Cell.ReportField.InvisibleOnReportGrid Then Continue For
-                        Dim MergeAcross, MergeDown As Integer
+                        Dim MergeAcross As Integer = 0, MergeDown As Integer = 0
                         If Cell.FusionOfCells IsNot Nothing Then
                             ' The first cell of a fusion met, row by row, stands for all of it.
                             For Each Fusa As RowColCoordinate In Cell.FusionOfCells.RowColCoordinatesInFusione
