@@ -50,8 +50,10 @@ Public Class MeterEditorForm
         AggiungiEtichetta(Me, "Layout", 12, 15)
         ComboBoxMeterLayout.SetBounds(150, 12, 265, 21)
         ComboBoxMeterLayout.DropDownStyle = ComboBoxStyle.DropDownList
-        For Each Valore As PublicEnumerations.MeterLayout In [Enum].GetValues(GetType(PublicEnumerations.MeterLayout))
-            If Valore <> PublicEnumerations.MeterLayout.NonImpostato AndAlso Not ComboBoxMeterLayout.Items.Contains(Valore) Then ComboBoxMeterLayout.Items.Add(Valore)
+        ' The layouts that a cell draws (Cell.NecessaryWidth, NecessaryHeight, ComputeMeterAndTextPositions).
+        For Each Valore As PublicEnumerations.MeterLayout In New PublicEnumerations.MeterLayout() {PublicEnumerations.MeterLayout.MeterLayout_None, PublicEnumerations.MeterLayout.MeterLayout_Metro,
+                PublicEnumerations.MeterLayout.MeterLayout_Up, PublicEnumerations.MeterLayout.MeterLayout_Down, PublicEnumerations.MeterLayout.MeterLayout_VSx, PublicEnumerations.MeterLayout.MeterLayout_VDx}
+            ComboBoxMeterLayout.Items.Add(Valore)
         Next
 
         Dim GroupBoxSymbol As New GroupBox
