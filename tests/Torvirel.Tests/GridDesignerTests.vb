@@ -172,4 +172,66 @@ Public Class GridDesignerTests
         End Using
     End Sub
 
+    Private Shared Sub Ok(Form As Form)
+        Form.Controls.OfType(Of Button).Single(Function(B) B.Text = "OK").PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' A grid function made with New among the available objects, given a function, a second total
+    ''' added in its totals editor, then placed in the Cross beside amount: it gets a cell in each
+    ''' crossing with its function's value, and each of its totals cells of its own.
+    ''' </summary>
+    <Fact>
+    Public Sub GridFunction_MadeWithNew_IsGeneratedWithItsTotals()
+        Using Slice As SliceAndDiceForm = ApriSliceAndDice()
+            Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
+            CittaProdottoImporto(Slice)
+            Controllo(Of TabControl)(Slice, "TabControlOggettiReport").SelectedIndex = 3
+            Controllo(Of Button)(Slice, "ButtonNewObject").PerformClick()
+            Dim Editor As GridFunctionFieldEditorForm = Slice.OwnedForms.OfType(Of GridFunctionFieldEditorForm).Single
+            ' Its function, as the function selector stores one: each value cell holds 7.
+            Dim Sette As New FunctionForGrid With {.ReportGridVisual = Griglia, .KeyName_FunctionForGrid = "FUN1", .UserName_FunctionForGrid = "Seven",
+                .CodiceInternoFunzione = "Public Function GridFunction(ByVal MessagingSystem As MessagingSystem, ByVal Cell As Cell) As Object" & vbLf & "Return 7" & vbLf & "End Function"}
+            Griglia.ReportGridPreferences.FunctionForGridCollection.Add(Sette.KeyName_FunctionForGrid, Sette)
+            Editor.ReportField.FunctionForGridKeyName = Sette.KeyName_FunctionForGrid
+            Editor.ButtonTotals_Click_IC()
+            Dim Totali As GridFunctionFieldTotalsEditorForm = Editor.OwnedForms.OfType(Of GridFunctionFieldTotalsEditorForm).Single
+            Totali.ButtonAddTotal_Click_IC()
+            Ok(Totali)
+            Ok(Editor)
+            Aggiungi(Slice, 3, "TreeViewGridFunctions", "Grid function", "ButtonAddTreeViewVariabiliCross")
+            Genera(Slice)
+
+            Dim Misure As Integer = Griglia.CelleReportGrid.Values.Where(Function(C) C.CellRole = CellRole.CrossMeasureValue).Count
+            Assert.Equal(Enumerable.Repeat(7D, Misure), Griglia.CelleReportGrid.Values.Where(Function(C) C.CellRole = CellRole.CrossFunctionForGridValue).Select(Function(C) Convert.ToDecimal(C.Value)))
+            Dim CelleTotali As Cell() = Griglia.CelleReportGrid.Values.Where(Function(C) C.TotalForGridFunction IsNot Nothing AndAlso C.CellValueType <> CellValueType.TotalNameGridFunction).ToArray
+            Assert.Equal(2, CelleTotali.Select(Function(C) C.TotalForGridFunction).Distinct.Count)
+            Assert.Equal(2 * Griglia.CelleReportGrid.Values.Where(Function(C) C.TotalForMeasure IsNot Nothing AndAlso C.CellValueType = CellValueType.DatoDiMeasureTotal).Count, CelleTotali.Length)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' City and product on the Vertical components: the two Milano cells, one above the other, are
+    ''' fused into one, as city asks by default; unset, city's cells stand apart again.
+    ''' </summary>
+    <Fact>
+    Public Sub UnifyAdjacentCells_FusesTheEqualCityCells_AndUnsetLeavesThemApart()
+        Using Slice As SliceAndDiceForm = ApriSliceAndDice()
+            Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
+            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
+            Aggiungi(Slice, 0, "TreeViewDimensions", "product", "ButtonAddTreeViewVariabiliColonne")
+            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliCross")
+            Genera(Slice)
+            Dim Milano As Cell() = Griglia.CelleReportGrid.Values.Where(Function(C) C.CellValueType = CellValueType.DatoDiDimensione AndAlso "Milano".Equals(C.Value)).ToArray
+            Assert.Equal(2, Milano.Length)
+            Assert.Same(Milano(0).FusionOfCells, Milano(1).FusionOfCells)
+            Assert.Equal(2, Milano(0).FusionOfCells.RowColCoordinatesInFusione.Count)
+            Assert.DoesNotContain(Griglia.CelleReportGrid.Values, Function(C) C.FusionOfCells IsNot Nothing AndAlso Not "Milano".Equals(C.Value))
+
+            Griglia.ReportGridEngine.OggettiFieldReport.Values.Single(Function(F) F.UserName = "city").UnifyAdjacentCellsWithEqualValues = False
+            Genera(Slice)
+            Assert.DoesNotContain(Griglia.CelleReportGrid.Values, Function(C) C.FusionOfCells IsNot Nothing)
+        End Using
+    End Sub
+
 End Class
