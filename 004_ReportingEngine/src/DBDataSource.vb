@@ -50,6 +50,7 @@ Partial Public Class DBDataSource
         End Get
         Set(value As Boolean)
             _StatusChanged = value
+            If value AndAlso FunzionalitaWizard IsNot Nothing Then FunzionalitaWizard.ModificheNonSalvate = True
         End Set
     End Property
     Public Property ItsFirstTimeEdit As Boolean = True Implements IoggettoInteractive.ItsFirstTimeEdit

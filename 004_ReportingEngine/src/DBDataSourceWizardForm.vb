@@ -91,6 +91,7 @@ Public Class DBDataSourceWizardForm
         If Not EmbeddedEditing OrElse SaveAs Then Return False
         RaiseEvent DataSource_Saved(DBDataSource, EventArgs.Empty)
         DBDataSource.StatusChanged = False
+        DBDataSource.FunzionalitaWizard.ModificheNonSalvate = False
         MessagingSystemForWinforms.StatusLineSend("Data source handed back to the report")
         Return True
     End Function

@@ -296,6 +296,7 @@ Public MustInherit Class DBDataSourceWizardFormBase
 
             If NuovoFile AndAlso ProjectSettings IsNot Nothing Then AggiungiAlProject(.InformationAboutFile)
             .StatusChanged = False
+            .FunzionalitaWizard.ModificheNonSalvate = False
             .FunzionalitaWizard.ImpostaFlagControlliProgressBar(.QueryBuildingInfo.MaxWizardStepIniziato, False)
             MessagingSystemForWinforms.StatusLineSend("Saved " & .InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
         End With
@@ -310,10 +311,11 @@ Public MustInherit Class DBDataSourceWizardFormBase
     End Sub
 
     ''' <summary>
-    ''' Unsaved changes are offered for saving; Cancel keeps the wizard open.
+    ''' Changes made since the wizard opened or last saved are offered for saving; Cancel keeps the
+    ''' wizard open.
     ''' </summary>
     Private Sub DBDataSourceWizardFormBase_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If Not Initialized OrElse Not DataSourceInEdit.StatusChanged Then Exit Sub
+        If Not Initialized OrElse Not DataSourceInEdit.FunzionalitaWizard.ModificheNonSalvate Then Exit Sub
         Select Case MsgBox("The " & NomeOggetto & " has changed. Save it?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question)
             Case MsgBoxResult.Yes
                 Dim Salvato As Boolean = False

@@ -7,6 +7,11 @@ Public Class FunzionalitaWizard
 
     Public LivelloVisibile As Integer
     'attenzione: i valori potrebbero essere inaffidabili durante o a causa del dragging
+    ''' <summary>
+    ''' Set whenever the edited object is marked changed (DBDataSource.StatusChanged), cleared when
+    ''' the wizard saves it: the wizard asks to save on closing while it is set.
+    ''' </summary>
+    Public ModificheNonSalvate As Boolean
 
 #End Region
 

@@ -117,6 +117,28 @@ Public Class QueryBuildingTests
         Assert.Null(DataSource.QueryBuildingInfo.JoinPathClusterCorrente)
     End Sub
 
+    ''' <summary>
+    ''' Issue 19: a new data source, a field ticked (the designer panel then marks it changed),
+    ''' taken to the Query step, whose start clears StatusChanged: closing still offers to save it,
+    ''' and no longer once saved.
+    ''' </summary>
+    <Fact>
+    Public Sub NewDataSource_ClosedAtTheQueryStep_IsOfferedForSaving_UntilSaved()
+        Using Wizard As DBDataSourceWizardForm = ProgramObjectsManagement.OpenDBDataSourceWizard_RestoreDBDataSource(Ms, DataSource, Nothing, Nothing, False, 0, False)
+            Progetta(Campo("customers", "name"))
+            DataSource.SegnalaModificatoImpostaStepEProgresso()
+            DataSource.FunzionalitaWizard.WizardSteps(3).Button.PerformClick()
+            Assert.Contains("FROM " & Schema & ".customers", DataSource.DBQuery.QueryText)
+            Assert.True(DataSource.FunzionalitaWizard.ModificheNonSalvate)
+
+            Dim NomeFile As String = Path.Combine(Path.GetTempPath(), Schema & ".ds")
+            DataSource.InformationAboutFile.NameOfAssociatedFile_InformationAboutFile = NomeFile
+            Wizard.ButtonSave_Click_IC()
+            Assert.False(DataSource.FunzionalitaWizard.ModificheNonSalvate)
+            File.Delete(NomeFile)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UnionOfTheTablesConvertedToText_InPostgreSQLsDialect_Runs()
         Dim Ordini As String = Campo("order", "amount").DBObject.NameSchemaObject
