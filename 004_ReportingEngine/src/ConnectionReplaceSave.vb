@@ -156,6 +156,7 @@ Public Class ConnectionReplaceSave
         DBDataSource.DBConnection.StatusChanged = True
         DBDataSource.SegnalaModificatoImpostaStepEProgresso()
         MostraConnessione()
+        If TypeOf Owner Is DBDataSourceWizardFormBase Then DirectCast(Owner, DBDataSourceWizardFormBase).MostraConnessioneSostituita()
         MessagingSystemForWinforms.StoreMultiLineInfoText("Connection replaced. New connection:" & vbCrLf & DBDataSource.DBConnection.SintesiDatiConnessione)
     End Sub
 

@@ -205,6 +205,17 @@ Public MustInherit Class DBDataSourceWizardFormBase
         Me.Text = TitoloFinestra(Nome)
     End Sub
 
+    ''' <summary>
+    ''' The edited object's connection was replaced (ConnectionReplaceSave): the title and the step
+    ''' shown show the new one.
+    ''' </summary>
+    Friend Sub MostraConnessioneSostituita()
+        AggiornaTitolo()
+        With DataSourceInEdit.FunzionalitaWizard
+            .WizardSteps(.LivelloVisibile).ControlloInterfaccia.OttenutaVisibilitaSenzaRiavvio()
+        End With
+    End Sub
+
 #Region "Steps"
     Private Sub VaiAlLivello(ByVal Livello As Integer)
         With DataSourceInEdit

@@ -206,7 +206,8 @@ Public Class QueryManualRefinementsControl
     End Sub
     Public Sub OttenutaVisibilitaSenzaRiavvio() Implements IWizardStepControl.OttenutaVisibilitaSenzaRiavvio
         If Not Me.Initialized Then Exit Sub
-
+        ' The connection may have been replaced meanwhile (ConnectionReplaceSave).
+        LoadClassToInterface()
 
     End Sub
 
