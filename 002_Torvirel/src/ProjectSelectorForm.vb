@@ -53,11 +53,12 @@ Public Class ProjectSelectorForm
     End Sub
 
     ''' <summary>
-    ''' Saves a new project (the save dialog asks where when its entry has no file name yet) and
-    ''' lists it. Nothing is listed when the user cancels or the file could not be written.
+    ''' Saves a new project (the save dialog asks where when its entry has no file name yet, and
+    ''' asks before it replaces an existing file) and lists it. Nothing is listed when the user
+    ''' cancels or the file could not be written.
     ''' </summary>
     Public Sub CreaNuovoProject(ByVal MessagingSystem As MessagingSystem, ByVal ProjectSettings As ReportingEngine.ProjectSettings)
-        ProjectSettings.SalvataggioProjectSettings_Silente(MessagingSystem)
+        CentralizzatoreIO.SaveMyObject(MessagingSystem, PublicEnumerations.SaveType.ToDisk, True, ProjectSettings, ProjectSettings.InformationAboutFile, False)
         If Not IO.File.Exists(ProjectSettings.InformationAboutFile.NameOfAssociatedFile_InformationAboutFile) Then Exit Sub
         AddInformationAboutFile_GUIUpdate(MessagingSystem, ProjectSettings.InformationAboutFile)
     End Sub
