@@ -615,8 +615,8 @@ Partial Public Class Cell
                                     Case PublicEnumerations.CellRole.CellColumnMeasure, _
                                          PublicEnumerations.CellRole.CellColumnFunctionForGrid
                                         Cella = .CelleValue.ValueFromKey(RowColCoordinate)
-                                    Case PublicEnumerations.CellRole.CellRowTotal, _
-                                         PublicEnumerations.CellRole.CellRowTotalForCross
+                                    Case PublicEnumerations.CellRole.CellColumnTotal, _
+                                         PublicEnumerations.CellRole.CellColumnTotalForCross
                                         ' The first total in OrderedSequence that has a cell at
                                         ' this coordinate is used.
                                         For Each TotalForMeasure As TotalForMeasure In .TotalForMeasures.OrderedSequence
@@ -639,8 +639,8 @@ Partial Public Class Cell
                                     Case PublicEnumerations.CellRole.CellRowMeasure, _
                                          PublicEnumerations.CellRole.CellRowFunctionForGrid
                                         Cella = .CelleValue.ValueFromKey(RowColCoordinate)
-                                    Case PublicEnumerations.CellRole.CellColumnTotal, _
-                                         PublicEnumerations.CellRole.CellColumnTotalForCross
+                                    Case PublicEnumerations.CellRole.CellRowTotal, _
+                                         PublicEnumerations.CellRole.CellRowTotalForCross
                                         For Each TotalForMeasure As TotalForMeasure In .TotalForMeasures.OrderedSequence
                                             With TotalForMeasure
                                                 If .CelleTotali.ContainsKey(RowColCoordinate) Then

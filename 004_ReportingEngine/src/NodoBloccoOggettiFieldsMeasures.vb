@@ -164,6 +164,9 @@ Public Class NodoBloccoOggettiFieldsMeasures
         ' Riga and Colonna start from the anchor on every call, so a value cell's position depends
         ' only on its slot.
         Avanza_VALUES(NuovaRiga, NuovaColonna, SequenzialeMisura)
+        ' Cell.Field finds the field in a cell's row at the column it takes here, or in a cell's
+        ' column at its row when the field is on the rows.
+        ReportFieldMeasureoFunction.PosizioneAssolutaInGridPerBloccoCorrente = If(ReportFieldMeasureoFunction.DisposizioneReportField = DisposizioneReportField.Riga, NuovaRiga, NuovaColonna)
         CreaCellCalcolaMeasureAggrPredefinitaOCustomVALUES(MessagingSystem, NewSetOfCells, NewBlockIdentifiersRiga, NewBlockIdentifiersColonna, _
                                                            ReportFieldMeasureoFunction, NuovaRiga, NuovaColonna, ReportFieldStack, CellRole)
     End Sub

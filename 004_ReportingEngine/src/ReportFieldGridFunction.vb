@@ -20,7 +20,23 @@ Public Class ReportFieldGridFunction
     ''' </summary>
     <NonSerialized()> Private GridFunctionFieldTotalsEditorForm As GridFunctionFieldTotalsEditorForm
     '-------------------------------------------------
+    Private _FunctionForGridKeyName As String
+    ''' <summary>
+    ''' The totals that have no function, or had the field's, follow the field to its new one.
+    ''' </summary>
     Public Property FunctionForGridKeyName() As String Implements IObjectWithFunctionForGridKeyName.FunctionForGridKeyName
+        Get
+            Return _FunctionForGridKeyName
+        End Get
+        Set(value As String)
+            If TotalForGridFunctions IsNot Nothing Then
+                For Each Totale As TotalForGridFunction In TotalForGridFunctions.OrderedSequence
+                    If Totale.FunctionForGridKeyName = _FunctionForGridKeyName Then Totale.FunctionForGridKeyName = value
+                Next
+            End If
+            _FunctionForGridKeyName = value
+        End Set
+    End Property
     ''' <summary>
     ''' Returns Nothing when the key name is unset or no longer in the grid's function collection,
     ''' so callers must check before use.
@@ -201,9 +217,9 @@ Public Class ReportFieldGridFunction
     End Function
     '-------------------------------------------------------
     ''' <summary>
-    ''' A new total (a measure gets its first one from ReportGridEngine.CreaNuovaMisura): it
-    ''' aggregates the cells it totals with the predefined "Sum", the key Restore also falls back
-    ''' to. The list is made with the first one.
+    ''' A new total (a measure gets its first one from ReportGridEngine.CreaNuovaMisura): it is
+    ''' computed by the field's grid function on the cells it totals; "Sum", the key Restore also
+    ''' falls back to, is its predefined aggregate. The list is made with the first one.
     ''' </summary>
     Public Function AggiungiTotale() As TotalForGridFunction
         If TotalForGridFunctions Is Nothing Then TotalForGridFunctions = New DictionaryXSequential(Of String, TotalForGridFunction)(StringComparer.InvariantCultureIgnoreCase)
@@ -216,7 +232,9 @@ Public Class ReportFieldGridFunction
             .KeyName_FunctionForAggregationOfGridValues_Predefinied = "Sum"
             .KeyName_TotalForGridFunction = Procedures_Application.GeneraNuovoNome("Tot_" & UserName, TotalForGridFunctions.DictionaryOfKeys(), True)
             .UserName_TotalForGridFunction = Procedures_Application.GeneraNuovoNome("Total", UserNamesTotali, True)
-            .TotalReportLabel_GridFunction = .KeyName_FunctionForAggregationOfGridValues_Predefinied
+            .TotalReportLabel_GridFunction = .UserName_TotalForGridFunction
+            .UseGridFunction = True
+            .FunctionForGridKeyName = FunctionForGridKeyName
         End With
         TotalForGridFunctions.AddSeq(NewTotal.KeyName_TotalForGridFunction, NewTotal)
         Return NewTotal

@@ -177,36 +177,42 @@ Public Class GridDesignerTests
     End Sub
 
     ''' <summary>
-    ''' A grid function made with New among the available objects, given a function, a second total
-    ''' added in its totals editor, then placed in the Cross beside amount: it gets a cell in each
-    ''' crossing with its function's value, and each of its totals cells of its own.
+    ''' A grid function made with New among the available objects, given a function reading amount
+    ''' after its first total was made, a second total added in its totals editor and set to the
+    ''' predefined Mean, then placed with amount on the Vertical components: each city gets twice its
+    ''' amount, the first total twice amount's total, the second the mean of the city cells.
     ''' </summary>
     <Fact>
     Public Sub GridFunction_MadeWithNew_IsGeneratedWithItsTotals()
         Using Slice As SliceAndDiceForm = ApriSliceAndDice()
             Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
-            CittaProdottoImporto(Slice)
+            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
+            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliColonne")
             Controllo(Of TabControl)(Slice, "TabControlOggettiReport").SelectedIndex = 3
             Controllo(Of Button)(Slice, "ButtonNewObject").PerformClick()
             Dim Editor As GridFunctionFieldEditorForm = Slice.OwnedForms.OfType(Of GridFunctionFieldEditorForm).Single
-            ' Its function, as the function selector stores one: each value cell holds 7.
-            Dim Sette As New FunctionForGrid With {.ReportGridVisual = Griglia, .KeyName_FunctionForGrid = "FUN1", .UserName_FunctionForGrid = "Seven",
-                .CodiceInternoFunzione = "Public Function GridFunction(ByVal MessagingSystem As MessagingSystem, ByVal Cell As Cell) As Object" & vbLf & "Return 7" & vbLf & "End Function"}
-            Griglia.ReportGridPreferences.FunctionForGridCollection.Add(Sette.KeyName_FunctionForGrid, Sette)
-            Editor.ReportField.FunctionForGridKeyName = Sette.KeyName_FunctionForGrid
+            ' Its function, as the function selector stores one.
+            Dim Doppio As New FunctionForGrid With {.ReportGridVisual = Griglia, .KeyName_FunctionForGrid = "FUN1", .UserName_FunctionForGrid = "Twice",
+                .CodiceInternoFunzione = "Public Function GridFunction(ByVal MessagingSystem As MessagingSystem, ByVal Cell As Cell) As Object" & vbLf & "Return Cell.Field(""amount"") * 2" & vbLf & "End Function"}
+            Griglia.ReportGridPreferences.FunctionForGridCollection.Add(Doppio.KeyName_FunctionForGrid, Doppio)
+            Editor.ReportField.FunctionForGridKeyName = Doppio.KeyName_FunctionForGrid
             Editor.ButtonTotals_Click_IC()
             Dim Totali As GridFunctionFieldTotalsEditorForm = Editor.OwnedForms.OfType(Of GridFunctionFieldTotalsEditorForm).Single
             Totali.ButtonAddTotal_Click_IC()
             Ok(Totali)
+            ' The second total, as its Predefined aggregate button and selector store Mean.
+            With Editor.ReportField.TotalForGridFunctions.OrderedSequence(1)
+                .UseGridFunction = False
+                .FunctionForAggregationKeyName = "Mean"
+            End With
             Ok(Editor)
-            Aggiungi(Slice, 3, "TreeViewGridFunctions", "Grid function", "ButtonAddTreeViewVariabiliCross")
+            Aggiungi(Slice, 3, "TreeViewGridFunctions", "Grid function", "ButtonAddTreeViewVariabiliColonne")
             Genera(Slice)
 
-            Dim Misure As Integer = Griglia.CelleReportGrid.Values.Where(Function(C) C.CellRole = CellRole.CrossMeasureValue).Count
-            Assert.Equal(Enumerable.Repeat(7D, Misure), Griglia.CelleReportGrid.Values.Where(Function(C) C.CellRole = CellRole.CrossFunctionForGridValue).Select(Function(C) Convert.ToDecimal(C.Value)))
-            Dim CelleTotali As Cell() = Griglia.CelleReportGrid.Values.Where(Function(C) C.TotalForGridFunction IsNot Nothing AndAlso C.CellValueType <> CellValueType.TotalNameGridFunction).ToArray
-            Assert.Equal(2, CelleTotali.Select(Function(C) C.TotalForGridFunction).Distinct.Count)
-            Assert.Equal(2 * Griglia.CelleReportGrid.Values.Where(Function(C) C.TotalForMeasure IsNot Nothing AndAlso C.CellValueType = CellValueType.DatoDiMeasureTotal).Count, CelleTotali.Length)
+            Dim Celle = Function(Indice As Integer) Griglia.CelleReportGrid.Values.Where(Function(C) C.TotalForGridFunction Is Editor.ReportField.TotalForGridFunctions.OrderedSequence(Indice) AndAlso C.CellValueType <> CellValueType.TotalNameGridFunction).Select(Function(C) Convert.ToDecimal(C.Value))
+            Assert.Equal(New Decimal() {10.5D, 93D}, Editor.ReportField.CelleValue.Keys.Select(Function(K) Convert.ToDecimal(Editor.ReportField.CelleValue.ValueFromKey(K).Value)).OrderBy(Function(V) V))
+            Assert.Equal({103.5D}, Celle(0))
+            Assert.Equal({51.75D}, Celle(1))
         End Using
     End Sub
 
