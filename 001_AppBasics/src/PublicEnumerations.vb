@@ -136,7 +136,7 @@ Public Module PublicEnumerations
     MeterLayout_Up
     MeterLayout_VDx
     MeterLayout_VSx
-    None = MeterLayout_None
+    None = NonImpostato
   End Enum
 
   Public Enum AlertImageLayout

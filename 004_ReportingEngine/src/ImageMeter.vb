@@ -28,7 +28,8 @@ Public Class ImageMeter
     Public Sub Restore_ImageMeter(ByVal ReportField As ReportField)
         Me.ReportField = ReportField
         Me.ImagePropertiesSymbolImage.Restore_ImageProperties()
-        ' None becomes FromMinToMaxNumSimboliToRight, which differs from the field default
+        ' An unset layout (None is NonImpostato, not the editor's MeterLayout_None) becomes
+        ' FromMinToMaxNumSimboliToRight, which differs from the field default
         ' FromZeroToMaxNumSimboliToRight.
         If Me.MeterLayout = PublicEnumerations.MeterLayout.None Then
             Me.MeterLayout = PublicEnumerations.MeterLayout.FromMinToMaxNumSimboliToRight

@@ -158,4 +158,21 @@ Public Class ReportDesignerTests
         Assert.True(NeriValori > 0, "no value drawn")
     End Sub
 
+    ''' <summary>
+    ''' A meter that the meter editor leaves at None is None again in the reopened report, which
+    ''' draws amount's values with no error.
+    ''' </summary>
+    <Fact>
+    Public Sub Meter_LeftAtNone_IsNoneInTheReopenedReport()
+        Dim Documento As ReportDocument = NuovoReport()
+        Dim Importo As ReportField = AggiungiGriglia(Documento).ReportGridEngine.OggettiFieldReport.Values.Single(Function(RF) RF.UserName = "amount")
+        Importo.OpenMeterEditor(Nothing, Nothing)
+        Importo.MeterEditorForm.Controls.OfType(Of System.Windows.Forms.Button).Single(Function(B) B.Text = "OK").PerformClick()
+        Dim Riaperto As ReportDocument = SalvaERiapri(Documento)
+        Dim Griglia As ReportGridVisual = Riaperto.ListOfObjectInReportDocument.OrderedSequence.OfType(Of ReportGridVisual).Single
+        Assert.Equal(MeterLayout.MeterLayout_None, Griglia.ReportGridEngine.OggettiFieldReport.Values.Single(Function(RF) RF.UserName = "amount").ImageMeter.MeterLayout)
+        Griglia.Update_ReportGrid(Ms, False, WidthProcessing.Standard, HeightProcessing.Standard, True, True, False, False, Nothing)
+        Assert.Equal(String.Empty, Ms.MultiLineTextForErrors.ToString)
+    End Sub
+
 End Class
