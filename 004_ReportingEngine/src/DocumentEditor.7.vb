@@ -67,7 +67,7 @@ Partial Public Class DocumentEditor
         MessagingSystemForWinforms.ExecuteWrappingWithMessageAndExceptionHandler(Sub()
                                                                                      Dim RF As ReportField = TryCast(ObjectChanged, ReportField)
                                                                                      If RF IsNot Nothing AndAlso RF.ReportGridVisual IsNot Nothing Then
-                                                                                         RF.ReportGridVisual.Update_ReportGrid(MessagingSystemForWinforms, False, WidthProcessing.Standard, HeightProcessing.Standard, True, False, False, False, RF)
+                                                                                         RF.ReportGridVisual.Update_ReportGrid(MessagingSystemForWinforms, False, WidthProcessing.Standard, HeightProcessing.Standard, True, True, False, False, RF)
                                                                                      End If
                                                                                      Ridisegna()
                                                                                  End Sub, Initialized)
