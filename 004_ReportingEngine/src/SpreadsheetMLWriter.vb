@@ -144,10 +144,9 @@ Public Class SpreadsheetMLWriter
                         End If
                         Dim Testo As String = Cell.TextualValueDisplayedInCell_Create(MessagingSystem, False)
                         Dim Valore As Object = Nothing
-                        If Testo IsNot Nothing AndAlso Testo.Trim <> String.Empty Then
-                            Valore = Testo
-                            If Cell.Value IsNot Nothing AndAlso (TypeOf Cell.Value Is Date OrElse (Not TypeOf Cell.Value Is String AndAlso Not TypeOf Cell.Value Is Boolean AndAlso IsNumeric(Cell.Value))) Then Valore = Cell.Value
-                        End If
+                        If Testo IsNot Nothing AndAlso Testo.Trim <> String.Empty Then Valore = Testo
+                        ' A meter, such as Metro, draws a number in place of its text.
+                        If (Valore IsNot Nothing OrElse Cell.CellaVisualizzaMeter()) AndAlso Cell.Value IsNot Nothing AndAlso (TypeOf Cell.Value Is Date OrElse (Not TypeOf Cell.Value Is String AndAlso Not TypeOf Cell.Value Is Boolean AndAlso IsNumeric(Cell.Value))) Then Valore = Cell.Value
                         Foglio.ScriviCella(ColonnaGrid.Col, Valore, Nothing, MergeAcross, MergeDown)
                     Next
                     Foglio.FineRiga()
