@@ -433,6 +433,8 @@ Public Class DBDataSourceRecordProvider
 
                         If DBObject_QueryResult.VirtualDBObjectProperties.ReadRandom = True AndAlso rnd.NextDouble() > SamplingCutOff Then Continue While
                         SequenzialeRecord += 1
+                        ' Window messages are handled every 5000 records, so that a Stop click arrives.
+                        If SequenzialeRecord Mod 5000 = 0 Then MessagingSystem.WaitCursorCheckForcedTerminationDoEventsShow()
                         If MessagingSystem.UserAbortRequested Then
                             MessagingSystem.StoreMultiLineInfoText(vbCrLf &
                                 Me.SequenzialeRecord & " records read from " & DBObject_QueryResult.Name_DBObject)
