@@ -172,10 +172,6 @@ Public Class GridDesignerTests
         End Using
     End Sub
 
-    Private Shared Sub Ok(Form As Form)
-        Form.Controls.OfType(Of Button).Single(Function(B) B.Text = "OK").PerformClick()
-    End Sub
-
     ''' <summary>
     ''' A grid function made with New among the available objects, given a function reading amount
     ''' after its first total was made, a second total added in its totals editor and set to the

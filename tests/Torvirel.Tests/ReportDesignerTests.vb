@@ -167,7 +167,7 @@ Public Class ReportDesignerTests
         Dim Documento As ReportDocument = NuovoReport()
         Dim Importo As ReportField = AggiungiGriglia(Documento).ReportGridEngine.OggettiFieldReport.Values.Single(Function(RF) RF.UserName = "amount")
         Importo.OpenMeterEditor(Nothing, Nothing)
-        Importo.MeterEditorForm.Controls.OfType(Of System.Windows.Forms.Button).Single(Function(B) B.Text = "OK").PerformClick()
+        Ok(Importo.MeterEditorForm)
         Dim Riaperto As ReportDocument = SalvaERiapri(Documento)
         Dim Griglia As ReportGridVisual = Riaperto.ListOfObjectInReportDocument.OrderedSequence.OfType(Of ReportGridVisual).Single
         Assert.Equal(MeterLayout.MeterLayout_None, Griglia.ReportGridEngine.OggettiFieldReport.Values.Single(Function(RF) RF.UserName = "amount").ImageMeter.MeterLayout)

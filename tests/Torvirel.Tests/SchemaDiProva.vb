@@ -38,6 +38,13 @@ Public MustInherit Class SchemaDiProva
     End Sub
 
     ''' <summary>
+    ''' Clicks the OK button of an editor window.
+    ''' </summary>
+    Protected Shared Sub Ok(Form As Form)
+        Form.Controls.OfType(Of Button).Single(Function(B) B.Text = "OK").PerformClick()
+    End Sub
+
+    ''' <summary>
     ''' A data source on the query, with its result and fields made (through the transformation's
     ''' sample code when ETLTransformEnabled).
     ''' </summary>
