@@ -681,8 +681,8 @@ Partial Public Class Cell
                                     Case PublicEnumerations.CellRole.CellColumnMeasure, _
                                          PublicEnumerations.CellRole.CellColumnFunctionForGrid
                                         Cella = .CelleValue.ValueFromKey(RowColCoordinate)
-                                    Case PublicEnumerations.CellRole.CellRowTotal, _
-                                        PublicEnumerations.CellRole.CellRowTotalForCross
+                                    Case PublicEnumerations.CellRole.CellColumnTotal, _
+                                         PublicEnumerations.CellRole.CellColumnTotalForCross
                                         For Each TotalForGridFunction As TotalForGridFunction In .TotalForGridFunctions.OrderedSequence
                                             With TotalForGridFunction
                                                 If .CelleTotali.ContainsKey(RowColCoordinate) Then
@@ -702,8 +702,8 @@ Partial Public Class Cell
                                     Case PublicEnumerations.CellRole.CellColumnMeasure, _
                                          PublicEnumerations.CellRole.CellRowFunctionForGrid
                                         Cella = .CelleValue.ValueFromKey(RowColCoordinate)
-                                    Case PublicEnumerations.CellRole.CellColumnTotal, _
-                                         PublicEnumerations.CellRole.CellColumnTotalForCross
+                                    Case PublicEnumerations.CellRole.CellRowTotal, _
+                                         PublicEnumerations.CellRole.CellRowTotalForCross
 
                                         For Each TotalForGridFunction As TotalForGridFunction In .TotalForGridFunctions.OrderedSequence
                                             With TotalForGridFunction

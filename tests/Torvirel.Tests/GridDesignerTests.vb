@@ -173,6 +173,21 @@ Public Class GridDesignerTests
     End Sub
 
     ''' <summary>
+    ''' A grid function made with New among the available objects, with its editor open, given a
+    ''' function as the function selector stores one.
+    ''' </summary>
+    Private Shared Function NuovaGridFunction(Slice As SliceAndDiceForm, Chiave As String, Codice As String) As GridFunctionFieldEditorForm
+        Controllo(Of TabControl)(Slice, "TabControlOggettiReport").SelectedIndex = 3
+        Controllo(Of Button)(Slice, "ButtonNewObject").PerformClick()
+        Dim Editor As GridFunctionFieldEditorForm = Slice.OwnedForms.OfType(Of GridFunctionFieldEditorForm).Last
+        Dim Funzione As New FunctionForGrid With {.ReportGridVisual = Slice.ReportGridVisual, .KeyName_FunctionForGrid = Chiave, .UserName_FunctionForGrid = Chiave,
+            .CodiceInternoFunzione = "Public Function GridFunction(ByVal MessagingSystem As MessagingSystem, ByVal Cell As Cell) As Object" & vbLf & "Return " & Codice & vbLf & "End Function"}
+        Slice.ReportGridVisual.ReportGridPreferences.FunctionForGridCollection.Add(Chiave, Funzione)
+        Editor.ReportField.FunctionForGridKeyName = Chiave
+        Return Editor
+    End Function
+
+    ''' <summary>
     ''' A grid function made with New among the available objects, given a function reading amount
     ''' after its first total was made, a second total added in its totals editor and set to the
     ''' predefined Mean, then placed with amount on the Vertical components: each city gets twice its
@@ -184,14 +199,7 @@ Public Class GridDesignerTests
             Dim Griglia As ReportGridVisual = Slice.ReportGridVisual
             Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
             Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliColonne")
-            Controllo(Of TabControl)(Slice, "TabControlOggettiReport").SelectedIndex = 3
-            Controllo(Of Button)(Slice, "ButtonNewObject").PerformClick()
-            Dim Editor As GridFunctionFieldEditorForm = Slice.OwnedForms.OfType(Of GridFunctionFieldEditorForm).Single
-            ' Its function, as the function selector stores one.
-            Dim Doppio As New FunctionForGrid With {.ReportGridVisual = Griglia, .KeyName_FunctionForGrid = "FUN1", .UserName_FunctionForGrid = "Twice",
-                .CodiceInternoFunzione = "Public Function GridFunction(ByVal MessagingSystem As MessagingSystem, ByVal Cell As Cell) As Object" & vbLf & "Return Cell.Field(""amount"") * 2" & vbLf & "End Function"}
-            Griglia.ReportGridPreferences.FunctionForGridCollection.Add(Doppio.KeyName_FunctionForGrid, Doppio)
-            Editor.ReportField.FunctionForGridKeyName = Doppio.KeyName_FunctionForGrid
+            Dim Editor As GridFunctionFieldEditorForm = NuovaGridFunction(Slice, "FUN1", "Cell.Field(""amount"") * 2")
             Editor.ButtonTotals_Click_IC()
             Dim Totali As GridFunctionFieldTotalsEditorForm = Editor.OwnedForms.OfType(Of GridFunctionFieldTotalsEditorForm).Single
             Totali.ButtonAddTotal_Click_IC()
@@ -209,6 +217,28 @@ Public Class GridDesignerTests
             Assert.Equal(New Decimal() {10.5D, 93D}, Editor.ReportField.CelleValue.Keys.Select(Function(K) Convert.ToDecimal(Editor.ReportField.CelleValue.ValueFromKey(K).Value)).OrderBy(Function(V) V))
             Assert.Equal({103.5D}, Celle(0))
             Assert.Equal({51.75D}, Celle(1))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A second grid function reading the first with Cell.Field, both placed with city and amount
+    ''' on the Horizontal components: its cells and its total read the first function's.
+    ''' </summary>
+    <Fact>
+    Public Sub GridFunction_ReadingAnotherOnTheHorizontalComponents_ReadsItsCellsAndItsTotal()
+        Using Slice As SliceAndDiceForm = ApriSliceAndDice()
+            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliRighe")
+            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliRighe")
+            Ok(NuovaGridFunction(Slice, "FUN1", "Cell.Field(""amount"") * 2"))
+            Dim Secondo As ReportFieldGridFunction = NuovaGridFunction(Slice, "FUN2", "Cell.Field(""Grid function"") + 1").ReportField
+            Ok(Slice.OwnedForms.OfType(Of GridFunctionFieldEditorForm).Last)
+            Aggiungi(Slice, 3, "TreeViewGridFunctions", "Grid function", "ButtonAddTreeViewVariabiliRighe")
+            Aggiungi(Slice, 3, "TreeViewGridFunctions", Secondo.UserName, "ButtonAddTreeViewVariabiliRighe")
+            Genera(Slice)
+
+            Assert.Equal(New Decimal() {11.5D, 94D}, Secondo.CelleValue.Keys.Select(Function(K) Convert.ToDecimal(Secondo.CelleValue.ValueFromKey(K).Value)).OrderBy(Function(V) V))
+            Dim Totale As TotalForGridFunction = Secondo.TotalForGridFunctions.OrderedSequence(0)
+            Assert.Equal({104.5D}, Totale.CelleTotali.Keys.Select(Function(K) Convert.ToDecimal(Totale.CelleTotali.ValueFromKey(K).Value)))
         End Using
     End Sub
 
