@@ -187,6 +187,10 @@ Public Class GridDesignerTests
         Return Editor
     End Function
 
+    Private Shared Function ValoriDi(Campo As ReportFieldGridFunction) As Decimal()
+        Return Campo.CelleValue.Keys.Select(Function(K) Convert.ToDecimal(Campo.CelleValue.ValueFromKey(K).Value)).OrderBy(Function(V) V).ToArray
+    End Function
+
     ''' <summary>
     ''' A grid function made with New among the available objects, given a function reading amount
     ''' after its first total was made, a second total added in its totals editor and set to the
@@ -214,7 +218,7 @@ Public Class GridDesignerTests
             Genera(Slice)
 
             Dim Celle = Function(Indice As Integer) Griglia.CelleReportGrid.Values.Where(Function(C) C.TotalForGridFunction Is Editor.ReportField.TotalForGridFunctions.OrderedSequence(Indice) AndAlso C.CellValueType <> CellValueType.TotalNameGridFunction).Select(Function(C) Convert.ToDecimal(C.Value))
-            Assert.Equal(New Decimal() {10.5D, 93D}, Editor.ReportField.CelleValue.Keys.Select(Function(K) Convert.ToDecimal(Editor.ReportField.CelleValue.ValueFromKey(K).Value)).OrderBy(Function(V) V))
+            Assert.Equal(New Decimal() {10.5D, 93D}, ValoriDi(Editor.ReportField))
             Assert.Equal({103.5D}, Celle(0))
             Assert.Equal({51.75D}, Celle(1))
         End Using
@@ -230,13 +234,14 @@ Public Class GridDesignerTests
             Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliRighe")
             Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliRighe")
             Ok(NuovaGridFunction(Slice, "FUN1", "Cell.Field(""amount"") * 2"))
-            Dim Secondo As ReportFieldGridFunction = NuovaGridFunction(Slice, "FUN2", "Cell.Field(""Grid function"") + 1").ReportField
-            Ok(Slice.OwnedForms.OfType(Of GridFunctionFieldEditorForm).Last)
+            Dim Editor As GridFunctionFieldEditorForm = NuovaGridFunction(Slice, "FUN2", "Cell.Field(""Grid function"") + 1")
+            Ok(Editor)
+            Dim Secondo As ReportFieldGridFunction = Editor.ReportField
             Aggiungi(Slice, 3, "TreeViewGridFunctions", "Grid function", "ButtonAddTreeViewVariabiliRighe")
             Aggiungi(Slice, 3, "TreeViewGridFunctions", Secondo.UserName, "ButtonAddTreeViewVariabiliRighe")
             Genera(Slice)
 
-            Assert.Equal(New Decimal() {11.5D, 94D}, Secondo.CelleValue.Keys.Select(Function(K) Convert.ToDecimal(Secondo.CelleValue.ValueFromKey(K).Value)).OrderBy(Function(V) V))
+            Assert.Equal(New Decimal() {11.5D, 94D}, ValoriDi(Secondo))
             Dim Totale As TotalForGridFunction = Secondo.TotalForGridFunctions.OrderedSequence(0)
             Assert.Equal({104.5D}, Totale.CelleTotali.Keys.Select(Function(K) Convert.ToDecimal(Totale.CelleTotali.ValueFromKey(K).Value)))
         End Using
