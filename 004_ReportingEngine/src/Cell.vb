@@ -1244,7 +1244,8 @@ Partial Public Class Cell
     ''' Returns the content width without padding or borders. A meter beside the text adds the
     ''' widths, while a meter above or below takes the larger of the two. A 40 px text with a 30 px
     ''' side meter needs 70 px, but only 40 px with the meter below. The alarm image combines with
-    ''' that result by the same rule, and OverMetro uses the image width alone. MeterLayout and
+    ''' that result by the same rule, OverMetro uses the image width alone, and a layout drawn
+    ''' centred over the contents takes the larger of the two. MeterLayout and
     ''' AlertImageLayout are set here as a side effect.
     ''' </summary>
     Public Function NecessaryWidth(ByVal MessagingSystem As AppBasics.MessagingSystem) As Integer
@@ -1303,6 +1304,8 @@ Partial Public Class Cell
             AlarmLayoutWidth = MeterLayoutWidth + AlarmInReportGridAttivo.AlarmEffect.ImageProperties.SizeImmagineRidimensionata.Width
         ElseIf AlertImageLayout = PublicEnumerations.AlertImageLayout.Down OrElse AlertImageLayout = PublicEnumerations.AlertImageLayout.Up Then
             AlarmLayoutWidth = Math.Max(MeterLayoutWidth, AlarmInReportGridAttivo.AlarmEffect.ImageProperties.SizeImmagineRidimensionata.Width)
+        Else ' the layouts drawn centred over the contents
+            AlarmLayoutWidth = Math.Max(MeterLayoutWidth, AlarmInReportGridAttivo.WorkImgPossibyResampled.Width)
         End If
 
         Return AlarmLayoutWidth
@@ -1362,7 +1365,7 @@ Partial Public Class Cell
             AlarmLayoutHeight = MeterLayoutHeight
         ElseIf AlertImageLayout = PublicEnumerations.AlertImageLayout.Down OrElse AlertImageLayout = PublicEnumerations.AlertImageLayout.Up Then
             AlarmLayoutHeight = MeterLayoutHeight + AlarmInReportGridAttivo.WorkImgPossibyResampled.Height
-        ElseIf AlertImageLayout = PublicEnumerations.AlertImageLayout.Hsx OrElse AlertImageLayout = PublicEnumerations.AlertImageLayout.Hdx Then
+        Else ' Hsx, Hdx and the layouts drawn centred over the contents
             AlarmLayoutHeight = Math.Max(MeterLayoutHeight, AlarmInReportGridAttivo.WorkImgPossibyResampled.Height)
         End If
 

@@ -175,4 +175,42 @@ Public Class ReportDesignerTests
         Assert.Equal(String.Empty, Ms.MultiLineTextForErrors.ToString)
     End Sub
 
+    ''' <summary>
+    ''' A new alert on every amount cell, with a condition that always holds and an effect that
+    ''' adds a 16 x 16 image in its default layout, as the alert menu, the condition selector and
+    ''' the effect selector make them; the grid is fitted as an alert's change fits it.
+    ''' </summary>
+    Private Function NuovoAllarme(Griglia As ReportGridVisual) As AlarmInReportGrid
+        Dim Condizione As New FunctionForGrid With {.ReportGridVisual = Griglia, .IsAConditionFunction = True, .KeyName_FunctionForGrid = "FUN1", .UserName_FunctionForGrid = "Function1",
+            .CodiceInternoFunzione = "Public Function GridFunction(ByVal MessagingSystem As MessagingSystem, ByVal Cell As Cell) As Boolean" & vbLf & "Return True" & vbLf & "End Function"}
+        Dim Effetto As New AlarmEffect With {.ReportGridVisual = Griglia, .AlarmEffectKeyName = "EF1", .UserName_AlarmEffect = "Effect1",
+            .ImageProperties = New ImageProperties With {.ImmagineOriginale = New Bitmap(16, 16), .SizeImmagineRidimensionata = New Size(16, 16)}}
+        Dim Allarme As New AlarmInReportGrid With {.ReportGridVisual = Griglia, .KeyName_AlarmInReportGrid = "AL1", .UserName_AlarmInReportGrid = "Alert1", .FunctionForGridKeyName = "FUN1", .AlarmEffectKeyName = "EF1"}
+        With Griglia.ReportGridPreferences
+            .FunctionForGridCollection.Add("FUN1", Condizione)
+            .AlarmEffectCollection.Add("EF1", Effetto)
+            .AlarmCollection.Add("AL1", Allarme)
+        End With
+        Griglia.ReportGridEngine.OggettiFieldReport.Values.Single(Function(RF) RF.UserName = "amount").GerarchiaSegnalatori.AddSeq("AL1")
+        Griglia.StatusChanged = True
+        Griglia.Update_ReportGrid(Ms, False, WidthProcessing.Standard, HeightProcessing.Standard, True, True, False, False, Nothing)
+        Return Allarme
+    End Function
+
+    ''' <summary>
+    ''' The default layout draws the alert's image centred over the cell's text, so a cell with the
+    ''' alert needs at least the room its text needs without it, and the image's.
+    ''' </summary>
+    <Fact>
+    Public Sub Alert_InItsDefaultLayout_NeedsTheRoomOfTheText()
+        Dim Griglia As ReportGridVisual = AggiungiGriglia(NuovoReport())
+        Dim Larghezza As Integer = CellaDiValore(Griglia, 40).NecessaryWidth(Ms)
+        Dim Altezza As Integer = CellaDiValore(Griglia, 40).NecessaryHeight(Ms)
+        NuovoAllarme(Griglia)
+        Dim Cella As Cell = CellaDiValore(Griglia, 40)
+        Assert.NotNull(Cella.AlarmInReportGridAttivo)
+        Assert.InRange(Cella.NecessaryWidth(Ms), Math.Max(Larghezza, 16), Integer.MaxValue)
+        Assert.InRange(Cella.NecessaryHeight(Ms), Math.Max(Altezza, 16), Integer.MaxValue)
+    End Sub
+
 End Class
