@@ -154,7 +154,7 @@ Public Module PublicEnumerations
     OverMetro
     SingleCenteredAndScaled
     Up
-    None = AlertImageLayout_None
+    None = NonImpostato
   End Enum
 
   Public Enum TipoTroncamentoMeter

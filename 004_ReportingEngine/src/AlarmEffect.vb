@@ -137,8 +137,8 @@ Public Class AlarmEffect
             Me.ReportGridVisual = .ReportGridVisual
             Me.TreeNodesAssociated = .TreeNodesAssociated_AlarmEffect
         End With
-        ' A None layout is normalized to SingleCenteredAndScaled, the same value a new instance
-        ' starts with.
+        ' An unset layout (None is NonImpostato, not the editor's AlertImageLayout_None) is
+        ' normalized to SingleCenteredAndScaled, the same value a new instance starts with.
         If AlertImageLayout = PublicEnumerations.AlertImageLayout.None Then
             AlertImageLayout = PublicEnumerations.AlertImageLayout.SingleCenteredAndScaled
         End If

@@ -213,4 +213,16 @@ Public Class ReportDesignerTests
         Assert.InRange(Cella.NecessaryHeight(Ms), Math.Max(Altezza, 16), Integer.MaxValue)
     End Sub
 
+    ''' <summary>
+    ''' An alert's layout set to AlertImageLayout_None, as the effect editor stores it, is
+    ''' AlertImageLayout_None again in the reopened report.
+    ''' </summary>
+    <Fact>
+    Public Sub Alert_SetToAlertImageLayoutNone_IsNoneInTheReopenedReport()
+        Dim Documento As ReportDocument = NuovoReport()
+        NuovoAllarme(AggiungiGriglia(Documento)).AlarmEffect.AlertImageLayout = AlertImageLayout.AlertImageLayout_None
+        Dim Griglia As ReportGridVisual = SalvaERiapri(Documento).ListOfObjectInReportDocument.OrderedSequence.OfType(Of ReportGridVisual).Single
+        Assert.Equal(AlertImageLayout.AlertImageLayout_None, Griglia.ReportGridPreferences.AlarmEffectCollection.Values.Single.AlertImageLayout)
+    End Sub
+
 End Class
