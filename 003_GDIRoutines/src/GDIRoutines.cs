@@ -42,6 +42,7 @@ namespace GDIRoutines
 				for(int shya=Rect.Top;
 					shya<Rect.Bottom;shya++)
 				{
+					p=(int*)((byte*)(void*)Scan0+(shya-Rect.Top)*bd.Stride);
 					for(int wya=Rect.Left;
 						wya<Rect.Right;wya++)
 					{
