@@ -39,12 +39,12 @@ namespace GDIRoutines
 
 				int* p=(int*)(void*)Scan0;
 
-				for(int shya=Rect.Top;
-					shya<Rect.Bottom;shya++)
+				for(int y=Rect.Top;
+					y<Rect.Bottom;y++)
 				{
-					p=(int*)((byte*)(void*)Scan0+(shya-Rect.Top)*bd.Stride);
-					for(int wya=Rect.Left;
-						wya<Rect.Right;wya++)
+					p=(int*)((byte*)(void*)Scan0+(y-Rect.Top)*bd.Stride);
+					for(int x=Rect.Left;
+						x<Rect.Right;x++)
 					{
 						// Any nonzero alpha byte counts as not transparent, even a value of 1.
 						if ((*p&0xFF000000)>0) return false;
