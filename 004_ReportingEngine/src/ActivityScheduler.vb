@@ -49,8 +49,8 @@ Public Class ActivityScheduler
 
             ' Centres the label in the first row. With AltezzaSingolaRiga 26, BordoInternoGiornate
             ' 4 and a label 12 high, the offset is (26-4-4-12)/2 = 3, so Y is YTop+7.
-            Dim QuakyPosition As New Point(.XLeft + RientroLabels, .YTop + BordoInternoGiornate + CInt((AltezzaSingolaRiga - BordoInternoGiornate - BordoInternoGiornate - .SizeLabel.Height) / 2))
-            Dim Rect As New RectangleF(QuakyPosition.X, QuakyPosition.Y, .SizeLabel.Width, .SizeLabel.Height)
+            Dim LabelPosition As New Point(.XLeft + RientroLabels, .YTop + BordoInternoGiornate + CInt((AltezzaSingolaRiga - BordoInternoGiornate - BordoInternoGiornate - .SizeLabel.Height) / 2))
+            Dim Rect As New RectangleF(LabelPosition.X, LabelPosition.Y, .SizeLabel.Width, .SizeLabel.Height)
             If DrawStyleComune.ShowBackColor Then
                 Graphics.FillRectangle(DrawStyleComune.Brush_BackColor, Rect)
             End If
