@@ -863,15 +863,15 @@ Imports AppBasics
     Public Sub RemoveUserDefinedFunctionForAggregationAnywhere(ByVal FunctionForAggregationKeyName As String)
 
         ' Inizio in tutti i campi misure nella scheda report a sostituire le funzioni che non ci sono piu: faccio tutti i replace
-        Dim RiphildMeasures As ReportFieldMeasure
+        Dim ReportFieldMeasure As ReportFieldMeasure
         For Each ReportField As ReportField In ReportGridVisual.ReportGridEngine.OggettiFieldReport.Values
             With ReportField
                 ' Fields of any other type are skipped.
                 If .TipoReportField = TipoReportField.IsMeasure Then
                     ' This assignment converts ReportField to ReportFieldMeasure. A field marked
                     ' IsMeasure that is not a ReportFieldMeasure throws InvalidCastException here.
-                    RiphildMeasures = ReportField
-                    With RiphildMeasures
+                    ReportFieldMeasure = ReportField
+                    With ReportFieldMeasure
                         If .UseUserFunction AndAlso .KeyName_FunctionForAggregation_UserDefined = FunctionForAggregationKeyName Then
                             ' The key and the flag are cleared together, so the measure never
                             ' keeps the flag on with no key behind it.
