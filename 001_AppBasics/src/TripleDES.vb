@@ -24,10 +24,10 @@ Public Class TripleDES
 
         Dim TDEScryptoSP As TripleDESCryptoServiceProvider = New TripleDESCryptoServiceProvider()
 
-        Dim TDESdecryptor As ICryptoTransform = TDEScryptoSP.CreateEncryptor(key, iv)
+        Dim TDESencryptor As ICryptoTransform = TDEScryptoSP.CreateEncryptor(key, iv)
 
         Dim msEncrypt As MemoryStream = New MemoryStream()
-        Dim csEncrypt As CryptoStream = New CryptoStream(msEncrypt, TDESdecryptor, CryptoStreamMode.Write)
+        Dim csEncrypt As CryptoStream = New CryptoStream(msEncrypt, TDESencryptor, CryptoStreamMode.Write)
 
         csEncrypt.Write(inputInBytes, 0, inputInBytes.Length)
 
