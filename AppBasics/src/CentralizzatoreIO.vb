@@ -135,7 +135,8 @@ Public Module CentralizzatoreIO
                 Return Nothing
             End If
             If Not .StringaLetta Is Nothing Then
-                .ByteLetti = LettoreDaFile.StringaLetta.Length
+                Dim infoFile As New System.IO.FileInfo(.InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
+                .ByteLetti = infoFile.Length
                 MessagingSystem.StatusLineSend("Read successful")
                 Return LettoreDaFile
             Else

@@ -88,7 +88,6 @@ Public Class LettoreDaFile
                 Try
                     MessagingSystem.StatusLineSend("Reading text from file...")
                     Me.StringaLetta = SR.ReadToEnd
-                    SR.Close()
                     Return True
                 Catch ex As Exception
                     MessagingSystem.StoreMultilineErrorText("Error reading " & Me.InformationAboutFile.NameOfAssociatedFile_InformationAboutFile & vbCrLf & vbCrLf & Procedures_Application.ExpandException(ex))
