@@ -73,7 +73,7 @@ Public Module ComparatoriOrdinamenti
         ''' </summary>
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
 
-            If Me.OrdiniColonne(IndiceColonna) = SortOrder.Ascending Then
+            If Me.OrdiniColonne(IndiceColonna) = SortOrder.Descending Then
                 Return StringComparer.InvariantCulture.Compare(CType(y, ListViewItem).SubItems(IndiceColonna).Text, CType(x, ListViewItem).SubItems(IndiceColonna).Text)
             Else
                 Return StringComparer.InvariantCulture.Compare(CType(x, ListViewItem).SubItems(IndiceColonna).Text, CType(y, ListViewItem).SubItems(IndiceColonna).Text)
