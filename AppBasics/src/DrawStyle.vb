@@ -156,6 +156,7 @@ Imports System.Text
 #End Region
 
     Public Sub RecomputeFormatFlags_CreateBrushesAndPens()
+        If StringFormat IsNot Nothing Then StringFormat.Dispose()
         StringFormat = New StringFormat(StringFormat.GenericDefault)
         With StringFormat
             ' Clear the flags that came with GenericDefault, so only the seven boolean fields
@@ -188,6 +189,10 @@ Imports System.Text
         End With
         ' The brush alpha comes from the opacity percentage and replaces any alpha already stored
         ' in the colour.
+        If Brush_Forecolor IsNot Nothing Then Brush_Forecolor.Dispose()
+        If Brush_BackColor IsNot Nothing Then Brush_BackColor.Dispose()
+        If Brush_BorderColor IsNot Nothing Then Brush_BorderColor.Dispose()
+        If Pen_BorderColor IsNot Nothing Then Pen_BorderColor.Dispose()
         Brush_Forecolor = New SolidBrush(Color.FromArgb(AlphaLevel_Forecolor(), Forecolor))
         Brush_BackColor = New SolidBrush(Color.FromArgb(AlphaLevel_BackColor(), BackColor))
         Brush_BorderColor = New SolidBrush(Color.FromArgb(AlphaLevel_BorderColor(), BorderColor))
