@@ -104,11 +104,17 @@ Public Class FontChooserControl
             .Document = PrintDocument1
             .ShowDialog()
         End With
+        PrintPreviewDialog1.Dispose()
 
         ' Reset so the next preview starts at page 1 with the first family.
         PageNumber = 0
         FontIndex = 0
 
+    End Sub
+
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        PageNumber = 0
+        FontIndex = 0
     End Sub
 
     Private Sub PrintDocument1_PrintPage1(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
@@ -152,6 +158,7 @@ Public Class FontChooserControl
 
                     If Not font Is Nothing Then
                         y += font.Height
+                        font.Dispose()
                     End If
 
                     ' When the page is full, HasMorePages requests another PrintPage call, which
@@ -159,6 +166,7 @@ Public Class FontChooserControl
                     If y > e.MarginBounds.Bottom Then
                         y = e.MarginBounds.Top
                         e.HasMorePages = True
+                        FontIndex += 1
                         Return
                     End If
                     FontIndex += 1
