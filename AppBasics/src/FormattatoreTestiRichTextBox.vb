@@ -64,7 +64,7 @@ Public Class FormattatoreTestiRichTextBox
             intTestoPartenza = .SelectionStart
 
             'Ciclo su vettore parole passato
-            For intParolaDaCercare = 0 To VettoreParole.GetUpperBound(0)
+            For intParolaDaCercare = 0 To If(VettoreParole Is Nothing, -1, VettoreParole.GetUpperBound(0))
                 ' Reset for each string, so its first search starts at position 0.
                 intTesto = -1 : intPosizioneCorrente = -1
 
