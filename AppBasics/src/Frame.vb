@@ -48,16 +48,19 @@ Partial Public Class Frame
         'Right
         If Not R Is Nothing AndAlso Rr.Width > 0 AndAlso Rr.Height > 0 Then
             g.DrawImage(R, Rr, New Rectangle(Point.Empty, Rr.Size), GraphicsUnit.Pixel)
+            R.Dispose()
             R = Nothing
         End If
         'Top
         If Not T Is Nothing AndAlso Tr.Width > 0 AndAlso Tr.Height > 0 Then
             g.DrawImage(T, Tr, New Rectangle(Point.Empty, Tr.Size), GraphicsUnit.Pixel)
+            T.Dispose()
             T = Nothing
         End If
         'Bottom
         If Not B Is Nothing AndAlso Br.Width > 0 AndAlso Br.Height > 0 Then
             g.DrawImage(B, Br, New Rectangle(Point.Empty, Br.Size), GraphicsUnit.Pixel)
+            B.Dispose()
             B = Nothing
         End If
 
