@@ -158,6 +158,7 @@ Public Class FunzionalitaTreeViewEditing
     End Sub
 
     Public Sub GestioneDragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
+        If Me.InfoDragDrop.TreeViewMouseDown Is Nothing Then Exit Sub
         Dim GestioneDropNodo As New GestioneDropNodo
         With GestioneDropNodo
             .InfoDragDrop = Me.InfoDragDrop
