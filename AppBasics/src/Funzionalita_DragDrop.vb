@@ -94,11 +94,17 @@ Public Class InfoDragDrop
             Dim nuovoInfoddso As New InfoDragDropSingolaOrigine
             With nuovoInfoddso
                 .LivelloNodiShift = CollezioneSiblings(NodoCliccato)
-                ' Only the first range is anchored on SelezioneIniziale, with index 0 when there
-                ' is none. For example, initial 5 and click 2 gives 2..5.
+                ' Only the first range is anchored on SelezioneIniziale when it is on the clicked
+                ' level, with index 0 when there is none. For example, initial 5 and click 2 gives 2..5.
                 If InfoDragDropSingoleOrigini.Count = 0 Then
                     Dim iSelezioneIniziale As Integer = 0
-                    If Not SelezioneIniziale Is Nothing Then iSelezioneIniziale = SelezioneIniziale.Index
+                    If Not SelezioneIniziale Is Nothing Then
+                        If SelezioneIniziale.Parent Is NodoCliccato.Parent AndAlso SelezioneIniziale.TreeView Is NodoCliccato.TreeView Then
+                            iSelezioneIniziale = SelezioneIniziale.Index
+                        Else
+                            iSelezioneIniziale = NodoCliccato.Index
+                        End If
+                    End If
                     .IndicePrimoNodoShift = Math.Min(iSelezioneIniziale, NodoCliccato.Index)
                     .IndiceUltimoNodoShift = Math.Max(iSelezioneIniziale, NodoCliccato.Index)
                 Else
