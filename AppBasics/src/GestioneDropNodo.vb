@@ -23,7 +23,7 @@ Public Class GestioneDropNodo
         ' on itself changes nothing and leaves DragEffettivameteAvvenuto False.
         NodoTarget = TreeProcedures.NodoTarget(TreeViewDestinazione, e)
         'Mollo su elemento che sta già bullato
-        If Not NodoTarget Is Nothing AndAlso NodoDraggato Is NodoTarget Then Exit Sub
+        If Not NodoTarget Is Nothing AndAlso NodoDiscendeDa(NodoTarget, NodoDraggato) Then Exit Sub
 
         'Copio dati nodo draggato, lo tolgo e ne faccio il drop in nuovo posizione
         NodoDraggatoCopia = NodoDraggato
@@ -52,6 +52,14 @@ Public Class GestioneDropNodo
         TreeViewDestinazione.Focus()
 
     End Sub
+
+    Private Function NodoDiscendeDa(ByVal Nodo As TreeNode, ByVal Antenato As TreeNode) As Boolean
+        Do While Not Nodo Is Nothing
+            If Nodo Is Antenato Then Return True
+            Nodo = Nodo.Parent
+        Loop
+        Return False
+    End Function
 
     ''' <summary>
     ''' Returns {root index, child index}; a child index of -1 means insert at root level.
