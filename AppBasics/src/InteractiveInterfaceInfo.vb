@@ -387,7 +387,6 @@ Public Class InteractiveInterfaceInfo
             Case Else
                 Throw New Exception("unexpected event [new type of RemoteRealTimeEffectType]")
         End Select
-        RemoteNotifier.Invoke(IoggettoInteractive, RemoteRealTimeEffectType)
 
     End Sub
 End Class
