@@ -357,7 +357,20 @@ End Class
     End Sub
 
     Public Sub Remove(ByVal Key As Key)
-        Me.OrderedSequence.Remove(Me.DictionaryXSequential_Parent.ListaKey_Oggetti.Item(Key))
+        Dim Tipico_OrdinalePregresso As Int32
+        Dim Tipico_CopiaOrdinali As Dictionary(Of Key, Int32)
+        Dim Tipico_OrdinaleKVP As System.Collections.Generic.KeyValuePair(Of Key, Int32)
+
+        Tipico_OrdinalePregresso = Me.SubsetKey_Ordinali.Item(Key)
+        Me.OrderedSequence.RemoveAt(Tipico_OrdinalePregresso)
+        Me.SubsetKey_Ordinali.Remove(Key)
+
+        Tipico_CopiaOrdinali = New Dictionary(Of Key, Int32)(Me.SubsetKey_Ordinali, Me.SubsetKey_Ordinali.Comparer)
+        For Each Tipico_OrdinaleKVP In Tipico_CopiaOrdinali
+            If Tipico_OrdinaleKVP.Value > Tipico_OrdinalePregresso Then
+                Me.SubsetKey_Ordinali.Item(Tipico_OrdinaleKVP.Key) = Tipico_OrdinaleKVP.Value - 1
+            End If
+        Next
     End Sub
 
     Public Function Item(ByVal Key As Key) As Object
@@ -458,6 +471,7 @@ End Class
         Dim Tipico_ChiaveCorrente As Key
         Dim Tipico_OrdineAlfabeticoCorrente As Int32
         Dim Tipico_InfoRecuperoLista_alfabetico_contatoreKVP As System.Collections.Generic.KeyValuePair(Of Key, Int32)
+        Dim Tipico_OrdiniAlfabetici As Dictionary(Of Key, Int32)
 
         'COSTRUZIONE LISTA IN ORDINE ALFABETICO
 
@@ -468,12 +482,12 @@ End Class
         TipicoElencoChiaviTrovate.Sort()
 
         'Costruzione istogramma dell'ordine alfabetico
-        Me.ListaKey_Ordinali.Clear()
+        Tipico_OrdiniAlfabetici = New Dictionary(Of Key, Int32)(Me.IEqualityComparer)
 
         Tipico_OrdineAlfabeticoCorrente = 0
         For Each Tipico_ChiaveCorrente In TipicoElencoChiaviTrovate
             'Costruzione ordine chiave
-            Me.ListaKey_Ordinali.Item(Tipico_ChiaveCorrente) = Tipico_OrdineAlfabeticoCorrente
+            Tipico_OrdiniAlfabetici.Item(Tipico_ChiaveCorrente) = Tipico_OrdineAlfabeticoCorrente
 
             Tipico_OrdineAlfabeticoCorrente += 1
         Next
@@ -487,7 +501,7 @@ End Class
         ' each slot by its alphabetical rank, so the order of Values does not matter.
         Me._OrderedSequenceAlfabeticamente.AddRange(Me.ListaKey_Oggetti.Values)
 
-        For Each Tipico_InfoRecuperoLista_alfabetico_contatoreKVP In Me.ListaKey_Ordinali
+        For Each Tipico_InfoRecuperoLista_alfabetico_contatoreKVP In Tipico_OrdiniAlfabetici
             Me._OrderedSequenceAlfabeticamente.Item(Tipico_InfoRecuperoLista_alfabetico_contatoreKVP.Value) = Me.ListaKey_Oggetti.Item(Tipico_InfoRecuperoLista_alfabetico_contatoreKVP.Key)
         Next
     End Sub
@@ -554,12 +568,12 @@ End Class
     End Sub
 
     Public Sub Remove(ByVal Key As Key)
-        ' The cached list is trimmed in place by using the ordinal as its index. That matches only
-        ' while ordinals equal positions, from 0 to Count-1.
+        ' The cached lists are dropped, since ordinals may have gaps and need not equal positions.
         If Me._OrderedSequence Is Nothing Then
         Else
-            Me._OrderedSequence.RemoveAt(Me.ListaKey_Ordinali.Item(Key))
+            Me._OrderedSequence = Nothing
         End If
+        Me._OrderedSequenceAlfabeticamente = Nothing
         Me.ListaKey_Oggetti.Remove(Key)
         Me.ListaKey_Ordinali.Remove(Key)
     End Sub
@@ -804,7 +818,7 @@ Public Class CicloSuControlli
         For Each Tipico_ControlloCorrente In Me.ControlloContenitore.Controls
             RipetiCiclo(Tipico_ControlloCorrente)
         Next
-        Me._NumeroControlliTrovati = Me._OrdinaleControllo
+        Me._NumeroControlliTrovati = Me._OrdinaleControllo - 1
     End Sub
 
     Private Sub RipetiCiclo(ByVal Controllo As System.Windows.Forms.Control)
