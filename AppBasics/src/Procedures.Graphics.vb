@@ -38,6 +38,8 @@ Public Module Procedures_Graphics
                     path2.AddClosedCurve(RoundRectangle.PathPoints)
 
                     FillRoundRectangle(Graphics, .Brush_BackColor, RoundRectangle, .ArcSize)
+                    path2.Dispose()
+                    RoundRectangle.Dispose()
                 End If
             End If
 
@@ -60,6 +62,7 @@ Public Module Procedures_Graphics
                             RoundRectangle.CloseFigure()
 
                             DrawRoundRectangle(Graphics, .Pen_BorderColor, RoundRectangle, .ArcSize)
+                            RoundRectangle.Dispose()
                         End If
 
                     Case PublicEnumerations.TypeOfCellBorder.TreDDown
@@ -260,7 +263,13 @@ Public Module Procedures_Graphics
             Dim PiePathRegion2 As New Region(EllipsePath2)
             PiePathRegion1.Xor(PiePathRegion2)
             Graphics.FillRegion(GradientBrush, PiePathRegion1)
+            PiePathRegion2.Dispose()
+            PiePathRegion1.Dispose()
+            EllipsePath2.Dispose()
+            EllipsePath1.Dispose()
         End If
+        GradientBrush.Dispose()
+        gPath3.Dispose()
     End Sub
 
     Sub DrawBall(ByVal Graphics As Graphics, ByVal CenterEllipse As Point, ByVal RadiusBall As Integer, ByVal BaseColor As Color)
@@ -278,6 +287,8 @@ Public Module Procedures_Graphics
         Dim img(CInt(mssTemp.Length)) As Byte
         Dim size As Integer = img.Length
         img = mssTemp.GetBuffer
+        ImageSize = mssTemp.Length
+        mssTemp.Dispose()
     End Function
 
     Private Function MultipageTiffToMemoryStream(ByVal img As System.Drawing.Image) As System.IO.MemoryStream
@@ -338,7 +349,9 @@ Public Module Procedures_Graphics
         Dim myDataSet As DataTable
         Dim myParameter As SqlParameter
         Dim returnStream As New MemoryStream
-        returnStream = MultipageTiffToMemoryStream(Image.FromFile("c:\test.tiff"))
+        Using tiffImage As Image = Image.FromFile("c:\test.tiff")
+            returnStream = MultipageTiffToMemoryStream(tiffImage)
+        End Using
         'Read the memory stream into the byte array
         ReDim imgArray(CInt(returnStream.Length - 1))
         ' The returned stream sits at its end, so it is rewound before reading.
@@ -439,6 +452,7 @@ Public Module Procedures_Graphics
         g.FillRectangle(LGB, R1)
         ' This also discards any transform the caller had set on g.
         g.ResetTransform()
+        LGB.Dispose()
     End Sub
 
     Function CoordinataOrigine(ByVal RightEndPoint As Point, ByVal SizeLabel As SizeF, ByVal Deg As Integer) As Point
@@ -591,7 +605,7 @@ Public Module Procedures_Graphics
 
         Dim x As Double = 0
         For l = 1 To VettorePointF.GetUpperBound(0)
-            x = x + (VettorePointF(l).X - VettorePointF(l - 1).X) * (VettorePointF(l).X - VettorePointF(l - 1).X) + (VettorePointF(l).Y - VettorePointF(l - 1).Y) * (VettorePointF(l).Y - VettorePointF(l - 1).Y)
+            x = x + Math.Sqrt((VettorePointF(l).X - VettorePointF(l - 1).X) * (VettorePointF(l).X - VettorePointF(l - 1).X) + (VettorePointF(l).Y - VettorePointF(l - 1).Y) * (VettorePointF(l).Y - VettorePointF(l - 1).Y))
         Next l
 
         Return x
@@ -704,6 +718,7 @@ Public Module Procedures_Graphics
 
 
         g.FillRectangle(NewLGB, Rect)
+        NewLGB.Dispose()
     End Sub
 
     Private Function GetPalette(ByVal ColorCount As Integer) As ColorPalette
