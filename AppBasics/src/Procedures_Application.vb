@@ -83,7 +83,7 @@ Public Module Procedures_Application
             .TypeOfFile = PublicEnumerations.TypeOfFile.Immagine
         End With
 
-        ApriDialogLoadFileOggetto(MessagingSystem, ifa, True)
+        ApriDialogLoadFileOggetto(MessagingSystem, ifa, False, UseDocumentFolder)
 
         If ifa.ListaFileLoad.Count = 0 Then Return Nothing
 
