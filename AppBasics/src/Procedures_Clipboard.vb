@@ -32,6 +32,9 @@ Public Module Procedures_Clipboard
 
         g.DrawString(s601, f, b, CSng(x), CSng(y - sz.Height))
         g.DrawString(s602, f, b, CSng(x), CSng(y + sz.Height))
+        f.Dispose()
+        b.Dispose()
+        g.Dispose()
 
         Return bm
 
