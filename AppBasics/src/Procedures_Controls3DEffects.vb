@@ -42,6 +42,8 @@ Public Module Procedures_Controls3DEffects
 
             ControlPaint.DrawBorder(g, Rectangle, BorderColor, Lato, ButtonBorderStyle.Inset, BorderColor, Lato, ButtonBorderStyle.Inset, _
                             BorderColor, Lato, ButtonBorderStyle.Inset, BorderColor, Lato, ButtonBorderStyle.Inset)
+
+            Rectangle.Inflate(-Lato, -Lato)
         End If
 
     End Sub
@@ -51,20 +53,22 @@ Public Module Procedures_Controls3DEffects
                               ByRef Rectangle As Rectangle, _
                               ByVal Spessore As Integer)
 
+        Using DarkPen As New Pen(SystemColors.ControlDark, Spessore), LightPen As New Pen(SystemColors.ControlLight, Spessore)
         With g
-            .DrawLine(New Pen(SystemColors.ControlDark, Spessore), _
+            .DrawLine(DarkPen, _
                                      Rectangle.Left, Rectangle.Top, _
                                      Rectangle.Right - 1, Rectangle.Top)
-            .DrawLine(New Pen(SystemColors.ControlDark, Spessore), _
+            .DrawLine(DarkPen, _
                                      Rectangle.Left, Rectangle.Top, _
                                      Rectangle.Left, Rectangle.Bottom - 1)
-            .DrawLine(New Pen(SystemColors.ControlLight, Spessore), _
+            .DrawLine(LightPen, _
                                      Rectangle.Left, Rectangle.Bottom - 1, _
                                      Rectangle.Right - 1, Rectangle.Bottom - 1)
-            .DrawLine(New Pen(SystemColors.ControlLight, Spessore), _
+            .DrawLine(LightPen, _
                                      Rectangle.Right - 1, Rectangle.Top, _
                                      Rectangle.Right - 1, Rectangle.Bottom - 1)
         End With
+        End Using
 
     End Sub
 
@@ -73,20 +77,22 @@ Public Module Procedures_Controls3DEffects
                             ByRef Rectangle As Rectangle, _
                             ByVal Spessore As Integer)
 
+        Using LightPen As New Pen(SystemColors.ControlLight, Spessore), DarkPen As New Pen(SystemColors.ControlDark, Spessore)
         With g
-            .DrawLine(New Pen(SystemColors.ControlLight, Spessore), _
+            .DrawLine(LightPen, _
                              Rectangle.Left, Rectangle.Top, _
                              Rectangle.Right, Rectangle.Top)
-            .DrawLine(New Pen(SystemColors.ControlLight, Spessore), _
+            .DrawLine(LightPen, _
                              Rectangle.Left, Rectangle.Top, _
                              Rectangle.Left, Rectangle.Bottom)
-            .DrawLine(New Pen(SystemColors.ControlDark, Spessore), _
+            .DrawLine(DarkPen, _
                              Rectangle.Left, Rectangle.Bottom, _
                              Rectangle.Right, Rectangle.Bottom)
-            .DrawLine(New Pen(SystemColors.ControlDark, Spessore), _
+            .DrawLine(DarkPen, _
                              Rectangle.Right, Rectangle.Top, _
                              Rectangle.Right, Rectangle.Bottom)
         End With
+        End Using
 
     End Sub
 
