@@ -81,7 +81,7 @@ Public Module Procedures_DataBase
 
         Dim Parole() As String
 
-        Parole = Value.Split(" "c, ","c, "("c, ")"c)
+        Parole = Value.Replace(";", " ; ").Split(" "c, ","c, "("c, ")"c, VB.ControlChars.Tab, VB.ControlChars.Cr, VB.ControlChars.Lf)
 
         For Each Parola As String In Parole
             If VettoreContieneStringaInsensitive(G_ForbiddenWords, Parola) Then Return False
