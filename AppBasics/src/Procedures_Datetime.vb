@@ -1,6 +1,7 @@
 Public Module Procedures_Datetime
     Public Function GiornoOraNow() As String
         ' Long date and time layouts follow the current culture.
-        Return Now.ToLongDateString & " " & Now.ToLongTimeString
+        Dim adesso As Date = Now
+        Return adesso.ToLongDateString & " " & adesso.ToLongTimeString
     End Function
 End Module
