@@ -4,7 +4,7 @@ Public Module Procedures_Files
         ' Modificato: l'estensione proprietaria però sovrascrive quella in esame (e perchè non accada basta non passarla)
 
         NomeFile = System.IO.Path.GetFullPath(NomeFile)
-        If NomeFile.Trim.ToUpper.EndsWith(EstensioneProprietaria.Trim.ToUpper) Then
+        If NomeFile.Trim.ToUpper.EndsWith("." & EstensioneProprietaria.Trim.ToUpper) Then
             ' The extension is dropped along with the character before it: "C:\a\doc.txt" with
             ' "txt" gives "C:\a\doc".
             NomeFile = Left(NomeFile, NomeFile.Length - EstensioneProprietaria.Length - 1)
