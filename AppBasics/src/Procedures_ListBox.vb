@@ -1,7 +1,7 @@
 Public Module Procedures_ListBox
     ''' <summary>
     ''' Only the vertical span is tested against e.Y, in client coordinates. When no item matches,
-    ''' the function falls through and returns 0.
+    ''' the function returns -1.
     ''' </summary>
     Function IndiceClick(ByVal ListBox As ListBox, ByVal e As System.Windows.Forms.MouseEventArgs) As Integer
         Dim i As Integer = 0
@@ -17,6 +17,7 @@ Public Module Procedures_ListBox
                 End If
             Next i
         End With
+        Return -1
     End Function
     Public Function IndiceClickUp(ByVal ListBox As ListBox, ByVal e As System.Windows.Forms.DragEventArgs) As Integer
         Dim i As Integer = 0
@@ -37,6 +38,7 @@ Public Module Procedures_ListBox
                 End If
             Next i
         End With
+        Return -1
     End Function
 
 End Module
