@@ -59,7 +59,7 @@ Public Module Procedures_Reflection
             With MyProperties
                 ' Runs after the field copy, so property setters and their side effects act on the
                 ' already copied fields.
-                If .CanRead AndAlso .CanWrite Then
+                If .CanRead AndAlso .CanWrite AndAlso .GetIndexParameters().Length = 0 Then
                     PropertyValue = .GetValue(SrcObj, Nothing)
                     .SetValue(DestObj, PropertyValue, Nothing)
                 End If
