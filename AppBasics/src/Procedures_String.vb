@@ -135,6 +135,7 @@ Public Module Procedures_String
         Dim Virgolette As Boolean = False
         Dim Contatore As Integer = 0
         Dim EscapeUltimoUnpair As Boolean = False
+        Dim ApiceRaddoppiato As Boolean = False
         Dim CarattereCorrente, CarattereSuccessivo, CarattereCorrecorrente As Char
 
         ' First and last characters are copied as they are. The loop covers only inner characters
@@ -155,14 +156,22 @@ Public Module Procedures_String
             ElseIf CarattereCorrente = "'" And Not EscapeUltimoUnpair Then
                 Apici = True
             ElseIf CarattereCorrente = "'" AndAlso Apici Then
-                If CarattereSuccessivo <> "'" Then
+                If ApiceRaddoppiato Then
+                    ApiceRaddoppiato = False
+                ElseIf CarattereSuccessivo <> "'" Then
                     Apici = False
+                Else
+                    ApiceRaddoppiato = True
                 End If
             ElseIf CarattereCorrente = ControlChars.Quote And Not EscapeUltimoUnpair Then
                 Virgolette = True
             ElseIf CarattereCorrente = ControlChars.Quote AndAlso Virgolette Then
-                If CarattereSuccessivo <> ControlChars.Quote Then
+                If ApiceRaddoppiato Then
+                    ApiceRaddoppiato = False
+                ElseIf CarattereSuccessivo <> ControlChars.Quote Then
                     Virgolette = False
+                Else
+                    ApiceRaddoppiato = True
                 End If
             End If
 
