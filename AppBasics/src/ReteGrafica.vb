@@ -116,6 +116,9 @@ Public Class ReteGrafica
                             ' Strength must lie in -1..1 to keep the index inside the palette. The
                             ' conversion rounds: strength 0.75 with 10 shades gives 6.75, so index
                             ' 7.
+                            If Double.IsNaN(.ForzaRelativaSegnataRelazione) Then
+                                .ForzaRelativaSegnataRelazione = 0
+                            End If
                             IndexColoreGR = Abs(.ForzaRelativaSegnataRelazione) * (NumeroSfumaturePerColoreGradualeNonNegativi - 1)
                             .ColoreRelazione = _VettoreColoriGradualiNonNegativi(IndexColoreGR)
                             ' Width scales the same way: strength 0.3 with a maximum of 10 gives
@@ -181,10 +184,11 @@ Public Class ReteGrafica
         For Each RelazioneGrafica As RelazioneGrafica In RelazioniGrafiche
             With RelazioneGrafica
                 ' Width is at least 1, so a zero strength still draws a thin line.
-                Dim PenTmp As New Pen(.ColoreRelazione, Max(.SpessorePen, 1))
-                PenTmp.DashStyle = .DashStylePenna
-                ' PathTracciata must already be built.
-                Graphics.DrawPath(PenTmp, .PathTracciata)
+                Using PenTmp As New Pen(.ColoreRelazione, Max(.SpessorePen, 1))
+                    PenTmp.DashStyle = .DashStylePenna
+                    ' PathTracciata must already be built.
+                    Graphics.DrawPath(PenTmp, .PathTracciata)
+                End Using
             End With
         Next
     End Sub
