@@ -106,7 +106,7 @@ Public Class RollingSystem
 
         If Not Me.IsRolledUp Then Exit Sub
 
-        Me.UltimaRollDownHeight = Math.Max(Me.UltimaRollDownHeight, Me.RolledUpSize + 50)
+        Me.UltimaRollDownHeight = Math.Max(Me.UltimaRollDownHeight, Math.Max(Me.MinimaSizeRollDown, Me.RolledUpSize + 50))
         Me.Control.Size = New Size(Me.Control.Size.Width, Me.UltimaRollDownHeight)
         Me.PictureBoxRollUp.Visible = True
         Me.PictureBoxRollDown.Visible = False
