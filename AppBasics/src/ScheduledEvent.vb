@@ -78,6 +78,7 @@ Public Class ScheduledEvent
                 If x.Trim() = String.Empty Then Continue For
                 ' Reset so the error handler reports the address only when it parsed.
                 MailRecipient = Nothing
+                Msg = Nothing
                 Try
                     MailSender = New System.Net.Mail.MailAddress(.SenderAddress)
                     MailRecipient = New System.Net.Mail.MailAddress(x)
@@ -137,7 +138,7 @@ Public Class ScheduledEvent
                     smtp.Send(Msg)
 
                     MessagingSystem.StoreMultiLineInfoText(vbNewLine & "Email Notification sent to " & MailRecipient.Address & " via " & smtp.Host)
-                    If .AttachReport Then MessagingSystem.StoreMultiLineInfoText("Attached: " & InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
+                    If .AttachReport AndAlso Msg.Attachments.Count > 0 Then MessagingSystem.StoreMultiLineInfoText("Attached: " & InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
                     If Me.ScheduledTaskProperties.AppendLog Then
                         MessagingSystem.StoreMultiLineInfoText("Log attached to email")
                     Else
@@ -152,6 +153,8 @@ Public Class ScheduledEvent
                     Else
                         MessagingSystem.StoreMultilineErrorText(vbNewLine & "Error sending an email Notification via " & smtp.Host)
                     End If
+                Finally
+                    If Msg IsNot Nothing Then Msg.Dispose()
                 End Try
             Next
         End With
