@@ -121,7 +121,7 @@ ByVal CercaInDiscesa As Boolean) As TreeNode
 
         ' ---------- SOLO IL NODO INDICATO
         If SoloSeEsatto Then
-            If TreeNode.Tag.GetType Is TipoOggetto OrElse TreeNode.Tag.GetType.IsSubclassOf(TipoOggetto) Then
+            If TreeNode.Tag IsNot Nothing AndAlso (TreeNode.Tag.GetType Is TipoOggetto OrElse TreeNode.Tag.GetType.IsSubclassOf(TipoOggetto)) Then
                 Return TreeNode
             Else
                 Return Nothing
@@ -838,22 +838,22 @@ ByVal CercaInDiscesa As Boolean) As TreeNode
             End If
 
             ' -----------  Modifica nodi di secondo, terzo livello
-            If ModalitaCheck = ModalitaDiCheck.SoloSecondoLivello OrElse ModalitaCheck = ModalitaDiCheck.OperaSuTutto Then
+            If ModalitaCheck = ModalitaDiCheck.SoloSecondoLivello OrElse ModalitaCheck = ModalitaDiCheck.SoloTerzoLivello OrElse ModalitaCheck = ModalitaDiCheck.OperaSuTutto Then
                 For Each foundTreeNode1 As TreeNode In foundTreeNode.Nodes
-                    If foundTreeNode1.Checked <> StatoChecked Then
+                    If ModalitaCheck <> ModalitaDiCheck.SoloTerzoLivello AndAlso foundTreeNode1.Checked <> StatoChecked Then
                         foundTreeNode1.Checked = StatoChecked
                         ' Only changes below the root level count toward the return value.
                         ' Root-level changes never make it True.
                         SottolivelliModificati = True
-                        ' ------------  Modifica nodi di terzo livello
-                        If ModalitaCheck = ModalitaDiCheck.SoloTerzoLivello OrElse ModalitaCheck = ModalitaDiCheck.OperaSuTutto Then
-                            For Each foundTreeNode2 As TreeNode In foundTreeNode1.Nodes
-                                If foundTreeNode2.Checked <> StatoChecked Then
-                                    foundTreeNode2.Checked = StatoChecked
-                                    SottolivelliModificati = True
-                                End If
-                            Next
-                        End If
+                    End If
+                    ' ------------  Modifica nodi di terzo livello
+                    If ModalitaCheck = ModalitaDiCheck.SoloTerzoLivello OrElse ModalitaCheck = ModalitaDiCheck.OperaSuTutto Then
+                        For Each foundTreeNode2 As TreeNode In foundTreeNode1.Nodes
+                            If foundTreeNode2.Checked <> StatoChecked Then
+                                foundTreeNode2.Checked = StatoChecked
+                                SottolivelliModificati = True
+                            End If
+                        Next
                     End If
                 Next
             End If
