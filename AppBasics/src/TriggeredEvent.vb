@@ -53,19 +53,37 @@ Public Class TriggeredEvent
             ' Renaming frees the trigger name, so the next file with that name fires again. The
             ' move raises a Renamed event, but the new name no longer matches, so it does not fire
             ' twice.
-            File.Move(PathCompleta, NuovoNome(PathCompleta))
+            ' A file still held open by its writer cannot be moved yet, so the move is retried briefly.
+            For Tentativo As Integer = 1 To 50
+                Try
+                    File.Move(PathCompleta, NuovoNome(PathCompleta))
+                    Exit For
+                Catch ex As IOException
+                    If Not File.Exists(PathCompleta) Then Exit For
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
         End If
     End Sub
     ''' <summary>
     ''' Inserts "_executed_" and a timestamp before the extension, with unpadded parts. For example,
     ''' fire.txt at 9:05:07 becomes fire_executed_&lt;year&gt;_&lt;month&gt;_&lt;day&gt;-9_5_7.txt.
+    ''' When that name is already taken, a counter is appended before the extension.
     ''' </summary>
     Overloads Function NuovoNome(ByVal PathCompleta As String) As String
         Dim Directory As String = Path.GetDirectoryName(PathCompleta)
         Dim Filename As String = Path.GetFileNameWithoutExtension(PathCompleta)
         Dim Extension As String = Path.GetExtension(PathCompleta)
-        Return Path.Combine(Directory, Filename & "_executed_" & Now.Year & "_" & Now.Month & "_" &
-                    Now.Day & "-" & Now.Hour & "_" & Now.Minute & "_" & Now.Second & Extension)
+        Dim Stamp As DateTime = Now
+        Dim Base As String = Filename & "_executed_" & Stamp.Year & "_" & Stamp.Month & "_" &
+                    Stamp.Day & "-" & Stamp.Hour & "_" & Stamp.Minute & "_" & Stamp.Second
+        Dim Candidate As String = Path.Combine(Directory, Base & Extension)
+        Dim Counter As Integer = 1
+        Do While File.Exists(Candidate)
+            Candidate = Path.Combine(Directory, Base & "_" & Counter & Extension)
+            Counter += 1
+        Loop
+        Return Candidate
     End Function
     ''' <summary>
     ''' Covers a file renamed to the trigger name, which raises no Created event.
