@@ -44,12 +44,12 @@ Partial Class ValueControl
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.TrackBar.LargeChange = 1
         Me.TrackBar.Location = New System.Drawing.Point(-1, 21)
-        Me.TrackBar.Maximum = 1000
+        Me.TrackBar.Maximum = 100
         Me.TrackBar.Name = "TrackBar"
         Me.TrackBar.Size = New System.Drawing.Size(131, 45)
         Me.TrackBar.TabIndex = 21
         Me.TrackBar.TickFrequency = 100
-        Me.TrackBar.Value = 255
+        Me.TrackBar.Value = 100
         '
         'LabelNomeOggetto
         '
