@@ -206,6 +206,7 @@ Public Module WorkFolderManager
                 If OverwriteExistingFiles = True Then
                     fi.CopyTo(TargetDocument, True)
                     FilesCopied += 1
+                    If DeleteSourceFileIfCopied Then fi.Delete()
                     MessagingSystem.StoreMultiLineInfoText("Created: " & TargetDocument)
                 Else
                     ' With overwrite off, existing files are reported and not counted. If a file
@@ -215,6 +216,7 @@ Public Module WorkFolderManager
                     Else
                         fi.CopyTo(TargetDocument, False)
                         FilesCopied += 1
+                        If DeleteSourceFileIfCopied Then fi.Delete()
                         MessagingSystem.StoreMultiLineInfoText("Created: " & TargetDocument)
                     End If
                 End If
