@@ -197,7 +197,7 @@ Public Class AlarmInReportGrid
             Dim GraphicImage As Graphics = Graphics.FromImage(WorkImgPossibyResampled)
             With GraphicImage
                 .DrawImage(ImageProperties.ImmagineOriginale _
-                          , New Rectangle(New Point(0, 0), ImageProperties.SizeImmagineRidimensionata) _
+                          , New Rectangle(New Point(0, 0), WorkImgDimensions) _
                           , New Rectangle(0, 0, ImageProperties.ImmagineOriginale.Size.Width, ImageProperties.ImmagineOriginale.Size.Height) _
                           , System.Drawing.GraphicsUnit.Pixel)
                 ' The Graphics is released before the bitmap is inspected.
