@@ -171,6 +171,7 @@ End Class
 
             Case PublicEnumerations.CellRole.TotaleColonna
                 With x.BlockIdentifierColonna
+                    If x.BlockIdentifierPerTotaleColonna.DimensionCombination.DimensionHierarchy.OrderedSequence.Count <> y.BlockIdentifierPerTotaleColonna.DimensionCombination.DimensionHierarchy.OrderedSequence.Count Then Return -1
                     For l = 0 To x.BlockIdentifierPerTotaleColonna.DimensionCombination.DimensionHierarchy.OrderedSequence.Count - 1
                         Dim ReportFieldDimension As ReportFieldDimension = x.BlockIdentifierPerTotaleColonna.DimensionCombination.DimensionHierarchy.OrderedSequence(l)
                         Dim ReportFieldDimension2 As ReportFieldDimension = y.BlockIdentifierPerTotaleColonna.DimensionCombination.DimensionHierarchy.OrderedSequence(l)
