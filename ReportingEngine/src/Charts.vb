@@ -157,7 +157,9 @@ Partial Public Class Chart
             If Posizione.Y < 0 Then
                 Posizione.Y = 0
             End If
-            g.DrawString("Chart data set is empty", New Font(FontFamily.GenericSansSerif, 18, FontStyle.Bold, GraphicsUnit.Pixel), Brushes.Green, BoundingBox.X, BoundingBox.Y)
+            Using F As New Font(FontFamily.GenericSansSerif, 18, FontStyle.Bold, GraphicsUnit.Pixel)
+                g.DrawString("Chart data set is empty", F, Brushes.Green, BoundingBox.X, BoundingBox.Y)
+            End Using
             Exit Sub
         End If
 
@@ -399,6 +401,7 @@ Public Class Quadrant
                     ' thickness ArcSize.
                     Pen = New Pen(Color.FromArgb(Me.DrawStyleQuadrant.AlphaLevel_Forecolor, Me.DrawStyleQuadrant.Forecolor), ArcSize)
                     Graphics.DrawArc(Pen, Rect, Me.Start, Me.Span)
+                    Pen.Dispose()
 
                 Case Else
 
@@ -436,6 +439,7 @@ Public Class Quadrant
                         Rect = New Rectangle(PosizioneCentro.X + XShift - W \ 2 + ArcSize \ 2, PosizioneCentro.Y + YShift - H \ 2 + ArcSize \ 2, Math.Max(1, W - ArcSize), Math.Max(1, H - ArcSize))
                         Pen = New Pen(Color.FromArgb(Me.DrawStyleQuadrant.AlphaLevel_Forecolor, Me.DrawStyleQuadrant.Forecolor), ArcSize)
                         Graphics.DrawArc(Pen, Rect, Me.Start, Me.Span)
+                        Pen.Dispose()
 
                     Case Else
 
