@@ -368,10 +368,10 @@ Partial Public Class DBDataSource
                         Case PublicEnumerations.TipoSintetico.OLE
                     End Select
                 End With
-                RecordIndex += 1
             Catch ex As Exception
                 MessagingSystem.StoreMultiLineInfoText(ExpandException(ex))
             End Try
+            RecordIndex += 1
         Next
         PartiDichiarazioneVariabile.Append(vbCrLf)
         PartiDichiarazioneVariabile.Append(vbCrLf & G_MyTab & G_MyTab & "' -------------- Definition of new variables (Example: add and transform as you wish) --------------")
@@ -395,7 +395,7 @@ Partial Public Class DBDataSource
         If TrasferimentoCampoList.Count > 0 Then
             Dim DBField1 As DBField = TrasferimentoCampoList(0)
             PartiDichiarazioneVariabile.Append(vbCrLf & G_MyTab & G_MyTab & "Dim NewVariable1 as Object")
-            PartiAssegnazioneVariabili.Append(vbCrLf & G_MyTab & G_MyTab & "NewVariable1 = " & DBField1.NameInObjectFieldList_DBField)
+            PartiAssegnazioneVariabili.Append(vbCrLf & G_MyTab & G_MyTab & "NewVariable1 = " & DBField1.NameInObjectFieldList_DBField.Replace(" ", "_").Replace("#", "_"))
             PartiListaRitornoNomiNuoviCampi.Append(vbCrLf & G_MyTab & "NewFieldNames.Add(""NewField1"")")
             PartiListaCampiModificati.Append(vbCrLf & G_MyTab & G_MyTab & "TransformedRecord.Add(NewVariable1)")
             If TrasferimentoCampoList.Count > 1 Then
@@ -403,15 +403,15 @@ Partial Public Class DBDataSource
                 PartiDichiarazioneVariabile.Append(vbCrLf & G_MyTab & G_MyTab & "Dim NewVariable2 as Object")
                 ' NewVariable2 stays Nothing unless both values differ from Nothing, which for
                 ' value types means their default. Otherwise it joins them as "a, b".
-                PartiAssegnazioneVariabili.Append(vbCrLf & G_MyTab & G_MyTab & "if " & DBField1.NameInObjectFieldList_DBField & " <> Nothing AndAlso " & DBField2.NameInObjectFieldList_DBField & " <> Nothing then")
-                PartiAssegnazioneVariabili.Append(vbCrLf & G_MyTab & G_MyTab & G_MyTab & "NewVariable2 = " & DBField1.NameInObjectFieldList_DBField & ".tostring & "", "" & " & DBField2.NameInObjectFieldList_DBField & ".tostring")
+                PartiAssegnazioneVariabili.Append(vbCrLf & G_MyTab & G_MyTab & "if " & DBField1.NameInObjectFieldList_DBField.Replace(" ", "_").Replace("#", "_") & " <> Nothing AndAlso " & DBField2.NameInObjectFieldList_DBField.Replace(" ", "_").Replace("#", "_") & " <> Nothing then")
+                PartiAssegnazioneVariabili.Append(vbCrLf & G_MyTab & G_MyTab & G_MyTab & "NewVariable2 = " & DBField1.NameInObjectFieldList_DBField.Replace(" ", "_").Replace("#", "_") & ".tostring & "", "" & " & DBField2.NameInObjectFieldList_DBField.Replace(" ", "_").Replace("#", "_") & ".tostring")
                 PartiAssegnazioneVariabili.Append(vbCrLf & G_MyTab & G_MyTab & "End If")
                 PartiListaRitornoNomiNuoviCampi.Append(vbCrLf & G_MyTab & "NewFieldNames.Add(""NewField2"")")
                 PartiListaCampiModificati.Append(vbCrLf & G_MyTab & G_MyTab & "TransformedRecord.Add(NewVariable2)")
                 If TrasferimentoCampoList.Count > 2 Then
                     PartiDichiarazioneVariabile.Append(vbCrLf & G_MyTab & G_MyTab & "Dim NewVariable3 as Object")
                     Dim DBField3 As DBField = TrasferimentoCampoList(2)
-                    PartiAssegnazioneVariabili.Append(vbCrLf & G_MyTab & G_MyTab & "NewVariable3 = " & DBField3.NameInObjectFieldList_DBField)
+                    PartiAssegnazioneVariabili.Append(vbCrLf & G_MyTab & G_MyTab & "NewVariable3 = " & DBField3.NameInObjectFieldList_DBField.Replace(" ", "_").Replace("#", "_"))
                     PartiListaRitornoNomiNuoviCampi.Append(vbCrLf & G_MyTab & "NewFieldNames.Add(""NewField3"")")
                     PartiListaCampiModificati.Append(vbCrLf & G_MyTab & G_MyTab & "TransformedRecord.Add(NewVariable3)")
                 End If
