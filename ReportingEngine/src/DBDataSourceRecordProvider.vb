@@ -298,8 +298,6 @@ Public Class DBDataSourceRecordProvider
                                     Exit While
                                 End If
 
-                                MessagingSystem.ProgressIndicatorAdvance()
-
                             End While
 
                             MessagingSystem.StatusLineSend("Completed: " & Me.SequenzialeRecord & " records read from " & DBObject_QueryResult.Name_DBObject)
