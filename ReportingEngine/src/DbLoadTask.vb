@@ -329,14 +329,14 @@ Imports AppBasics.PublicEnumerations
     Public Function DataInsertToBeDone(ByVal DBObject_QueryResult As DBObject_QueryResult, ByVal ListaTabellePreesistentiSuServer As Dictionary(Of String, Boolean), ByVal DumpFileMode As Boolean) As Boolean
         ' Caso che io non sto eseguendo le check preliminari poichè produco un dump
         With DBObject_QueryResult
+            If .VirtualDBObjectProperties.InsertDataIntoTable = False Then
+                Return False
+            End If
             If ListaTabellePreesistentiSuServer Is Nothing Then
                 If DumpFileMode = True Then
                     Return True ' drop fittizio , create eseguibili
                 End If
             Else
-                If .VirtualDBObjectProperties.InsertDataIntoTable = False Then
-                    Return False
-                End If
                 If ListaTabellePreesistentiSuServer.ContainsKey(.Name_DBObject) = True Then
                     Select Case .VirtualDBObjectProperties.ActionIfTableExists
                         Case PublicEnumerations.ActionIfTableExists.DoNotChangeExistingTableStructure_Value
@@ -522,7 +522,7 @@ Imports AppBasics.PublicEnumerations
             Case PublicEnumerations.CreateTableFromQueryCommandScheme.AsSubQueryInCreateTable
                 OriginalQueryText = "CREATE TABLE " & NomeTableDelimited & " AS (" & vbNewLine & OriginalQueryText & vbNewLine & " )"
             Case PublicEnumerations.CreateTableFromQueryCommandScheme.AsQueryInBlockInCreateTable
-                OriginalQueryText = "CREATE TABLE " & NomeNewTable & " " & vbNewLine & OriginalQueryText
+                OriginalQueryText = "CREATE TABLE " & NomeTableDelimited & " " & vbNewLine & OriginalQueryText
             Case PublicEnumerations.CreateTableFromQueryCommandScheme.AsQueryInInsertInto
                 OriginalQueryText = "INSERT INTO " & NomeTableDelimited & vbNewLine & OriginalQueryText
             Case Else
