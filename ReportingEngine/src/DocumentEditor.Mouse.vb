@@ -350,11 +350,12 @@ Partial Public Class DocumentEditor
             For Each NomeFilePictures As String In oListaFilePicture
 
                 With ReportDesignerForm.ReportDocument
+                    Dim ImageLoaded As Image = Nothing
                     Try
                         ' Image.FromFile throws on unreadable or unsupported content. That
                         ' exception is caught per file, so one bad file is logged and the
                         ' remaining files are still placed.
-                        Dim ImageLoaded As Image = Image.FromFile(NomeFilePictures)
+                        ImageLoaded = Image.FromFile(NomeFilePictures)
                         Dim ImageNew As Bitmap = TryCast(ImageLoaded, Bitmap)
                         ' A .wmf file loads as a Metafile, not a Bitmap, so it is rasterized into
                         ' a new Bitmap before it is added.
@@ -364,7 +365,9 @@ Partial Public Class DocumentEditor
                             ' page.
                             ReportDesignerForm.ReportDocument.AddImageBoxesForFramesImage(MessagingSystemForWinforms, ImageNew, CurrentStateOfDocumentEditor.MousePositionInPageCoordinates, CurrentStateOfDocumentEditor.ReportPageCorrente.RowColCoordinate)
                         End If
+                        If Not ImageLoaded Is Nothing AndAlso Not ImageNew Is ImageLoaded Then ImageLoaded.Dispose()
                     Catch ex As Exception
+                        If Not ImageLoaded Is Nothing AndAlso Not TypeOf ImageLoaded Is Bitmap Then ImageLoaded.Dispose()
                         MessagingSystemForWinforms.StoreMultilineErrorText(ExpandException(ex))
 
                     End Try
@@ -384,6 +387,7 @@ Partial Public Class DocumentEditor
                             'Controlliamo che almeno una scala non sia linkata ad una cella
                             If ObjectInReportDocument_DraggedGauge.ScaleGraduateSenzaLinkedCellInfo().Count = 0 Then
                                 MsgBox("All Scales are attached to a cell. Detach one scale from the cell it represents")
+                                ObjectInReportDocument_DraggedGauge = Nothing
                                 Exit Sub
                             ElseIf Not CurrentStateOfDocumentEditor.CellaCorrente Is Nothing AndAlso _
                                    IsNumeric(CurrentStateOfDocumentEditor.CellaCorrente.Value) AndAlso _
