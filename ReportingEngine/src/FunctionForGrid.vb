@@ -492,7 +492,7 @@ Public Class FunctionForGrid
                         ' list without contributing to Somma.
                         Strato.ListaCelle.Add(CType(Cella, Cell))
                         ' A Nothing value converts to 0 and adds nothing to the sum.
-                        Strato.Somma += CDbl(Cella.Value)
+                        If Cella.CellValueType <> CellValueType.InfinitoNonDefinito Then Strato.Somma += CDbl(Cella.Value)
 
                         MessagingSystem.ProgressIndicatorAdvance()
 
@@ -618,7 +618,7 @@ Public Class FunctionForGrid
                             Strato = ListaStrati.Item(Cella)
                         End If
                         Strato.ListaCelle.Add(CType(Cella, Cell))
-                        Strato.Somma += CDbl(Cella.Value)
+                        If Cella.CellValueType = CellValueType.Total Then Strato.Somma += CDbl(Cella.Value)
 
                         MessagingSystem.ProgressIndicatorAdvance()
 
