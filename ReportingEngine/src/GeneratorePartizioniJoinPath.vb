@@ -13,6 +13,7 @@ Public Class GeneratorePartizioniJoinPath
     Public DBDataSource As DBDataSource
     Private DBObjectsAllowDuplicationInSelectedPath As SequentialSubsetOfDictionaryX(Of String, DBObject)
     Private DBObjectsForbidDuplicationInSelectedPath As SequentialSubsetOfDictionaryX(Of String, DBObject)
+    Private DBObjectsVisitatiInNavigazione As New HashSet(Of DBObject)
     Public DBRelationshipsSplit As SequentialSubsetOfDictionaryX(Of String, DBRelationship)
     Public DBRelationshipsNoSplit As SequentialSubsetOfDictionaryX(Of String, DBRelationship)
     ''' <summary>
@@ -69,6 +70,8 @@ Public Class GeneratorePartizioniJoinPath
                         Else
                             'sola informazione (riserva di gemmazione della tabella)
                             DBObjectsForbidDuplicationInSelectedPath.AddSeq(.KeyDBObject)
+                            DBObjectsVisitatiInNavigazione.Clear()
+                            DBObjectsVisitatiInNavigazione.Add(DBObject)
                             'vai avanti fino alla prossima tabella di aggregazione base
                             Call NavigaFinoASplit(JoinPathtmp,
                                                   Nothing,
@@ -121,7 +124,7 @@ Public Class GeneratorePartizioniJoinPath
                                     DBRelationshipsSplit.AddSeq(.KeyDBRelationship)
                                     UnoAEnnePotenziale = False
                                 End If
-                            Else
+                            ElseIf DBObjectsVisitatiInNavigazione.Add(DBObject) Then
                                 ' The walk stops at AllowDuplication tables and only goes on
                                 ' through ForbidDuplication tables.
                                 Call NavigaFinoASplit(JoinPath,
@@ -501,11 +504,11 @@ Public Class GeneratorePartizioniJoinPath
                         End With
 
                         If IndGemmazioni = 1 Then
-                            QueryTextPartizioneSB.Append(Gemmazione.DBQuery.QueryText)
+                            QueryTextPartizioneSB.Append(Gemmazione.DBQuery.QueryText.TrimEnd(";"c))
                         Else
                             ' UNION rather than UNION ALL, so a row produced by more than one stem
                             ' appears once in the partition's result.
-                            QueryTextPartizioneSB.Append(vbCrLf & "UNION " & vbCrLf & vbCrLf & Gemmazione.DBQuery.QueryText)
+                            QueryTextPartizioneSB.Append(vbCrLf & "UNION " & vbCrLf & vbCrLf & Gemmazione.DBQuery.QueryText.TrimEnd(";"c))
                         End If
                     Next
                     ' The partition's QueryProcessor gets the partition's own tables and
