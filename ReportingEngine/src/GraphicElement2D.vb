@@ -71,6 +71,7 @@ Public Class GraphicElement2D
                     Dim ThisBrush As New SolidBrush(Me.CellaRappresentata.ColoreRisultanteComposizioneColoriLabels)
 
                     Graphics.FillRectangle(ThisBrush, ThisRectangle)
+                    ThisBrush.Dispose()
 
                 ' Both colours keep the cell's alpha. DarkBrushColor adds LightGain and
                 ' LightBrushColor subtracts DarkGain, each clamped to 0..255 because
@@ -111,6 +112,7 @@ Public Class GraphicElement2D
 
 
                     Graphics.FillRectangle(ThisLinearBrush, ThisRectangle)
+                    ThisLinearBrush.Dispose()
 
                 ' NESSUNA still reaches the border below; any other value returns before it,
                 ' so neither fill nor border is drawn.
