@@ -122,7 +122,10 @@ Public Class Doughnut3D
 							.AngoloRadiantiSweepRivoluzione = Sweep
 							.OmettiFacceTopBottom = False
 							.FacesProperties = DirectCast(Procedure.CloneObjectInMemory(FacesProperties), FacesProperties)
-							If .FacesProperties Is Nothing Then Continue For
+							If .FacesProperties Is Nothing Then
+								AngoloStart += Sweep + SpazioTraSettori
+								Continue For
+							End If
 							.FacesProperties.ColoreBaseFacce = Cella.ColoreRisultanteComposizioneColoriLabels
 							.CalcolaListeVerticiFacceToro()
 							.MatriceVerticiInCoordinateOmogeneeOriginale = MatriceRotazioneY.Premoltiplica(.MatriceVerticiInCoordinateOmogeneeOriginale)

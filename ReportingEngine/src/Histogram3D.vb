@@ -183,7 +183,10 @@ Public Class Histogram3D
 							' Each bar gets its own copy, so the per-cell colour does not change
 							' the shared FacesProperties. A failed copy drops the cell.
 							.FacesProperties = DirectCast(Procedure.CloneObjectInMemory(FacesProperties), FacesProperties)
-							If .FacesProperties Is Nothing Then Continue For
+							If .FacesProperties Is Nothing Then
+								SequenzialeRiga += 1
+								Continue For
+							End If
 							With .FacesProperties
 								.ColoreBaseFacce = CellaDaButtarDentro.ColoreRisultanteComposizioneColoriLabels
 							End With
@@ -201,7 +204,10 @@ Public Class Histogram3D
 								.MatriceVerticiInCoordinateOmogeneeOriginale = MatriceTrasl.Premoltiplica(.MatriceVerticiInCoordinateOmogeneeOriginale)
 							End If
 
-							If .MatriceVerticiInCoordinateOmogeneeOriginale Is Nothing Then Continue For
+							If .MatriceVerticiInCoordinateOmogeneeOriginale Is Nothing Then
+								SequenzialeRiga += 1
+								Continue For
+							End If
 						End With
 
 						ListaSolidiInScena3D.Add(NewPoliedro)

@@ -150,7 +150,10 @@ Imports System.Runtime.Serialization.Formatters.Binary
                             .NumeroSuddivisioniVerticali = 1
                             .IncludiCentroInGenerazioneFacce = True
                             .FacesProperties = DirectCast(Procedure.CloneObjectInMemory(FacesProperties), FacesProperties)
-                            If .FacesProperties Is Nothing Then Continue For
+                            If .FacesProperties Is Nothing Then
+                                AngoloStart += Sweep + SpazioTraSettori
+                                Continue For
+                            End If
                             .FacesProperties.ColoreBaseFacce = Cella.ColoreRisultanteComposizioneColoriLabels
                             .CalcolaListeVerticiFaccePoliedro(True)
                         End With
