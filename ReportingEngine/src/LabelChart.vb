@@ -52,7 +52,7 @@ End Class
         ' The tree text shows the custom string with the default name in brackets only when
         ' they differ. For example, custom "Sales" with default "Total" gives "Sales [Total]".
         ' With no BlockIdentifier, only the default name is shown.
-        If Not (BlockIdentifier Is Nothing OrElse BlockIdentifier.SettingsForLabelChart.CustomStringInChart = DefaultName()) Then
+        If Not (BlockIdentifier Is Nothing OrElse BlockIdentifier.SettingsForLabelChart.CustomStringInChart Is Nothing OrElse BlockIdentifier.SettingsForLabelChart.CustomStringInChart = DefaultName()) Then
             TestoDaVisualizzare = BlockIdentifier.SettingsForLabelChart.CustomStringInChart & " [" & DefaultName() & "]"
         Else
             TestoDaVisualizzare = DefaultName()
