@@ -130,13 +130,15 @@ Imports AppBasics
     ''' </summary>
     Private Sub DisegnaSingolaCella(ByVal LegendItem As LegendItem, ByVal Graphics As Graphics)
         With LegendItem
-            If UseRoundIcons = False Then
-                Graphics.FillRectangle(New SolidBrush(.ColoreIcona), .RettangoloIcona)
-                Graphics.DrawRectangle(New Pen(DrawStyleComune.Forecolor), .RettangoloIcona)
-            Else
-                Graphics.FillEllipse(New SolidBrush(.ColoreIcona), .RettangoloIcona)
-                Graphics.DrawEllipse(New Pen(DrawStyleComune.Forecolor), .RettangoloIcona)
-            End If
+            Using BrushIcona As New SolidBrush(.ColoreIcona), PenIcona As New Pen(DrawStyleComune.Forecolor)
+                If UseRoundIcons = False Then
+                    Graphics.FillRectangle(BrushIcona, .RettangoloIcona)
+                    Graphics.DrawRectangle(PenIcona, .RettangoloIcona)
+                Else
+                    Graphics.FillEllipse(BrushIcona, .RettangoloIcona)
+                    Graphics.DrawEllipse(PenIcona, .RettangoloIcona)
+                End If
+            End Using
 
             Dim PosizioneStringa As New Point(.RettangoloIcona.Right + SpaziaturaIconaLabel, .RettangoloIcona.Top)
             Dim RettangoloLabel As New RectangleF(PosizioneStringa.X, PosizioneStringa.Y, .sizeLabel.Width, .sizeLabel.Height)
