@@ -301,7 +301,9 @@ Imports System.Windows.Forms
                                 Else
                                     CellaTrovata = .InsiemeDiCelleInChartSezionato.ValueFromKey(New RowColCoordinate(LabelChartInterna.PosizioneAssolutaInGridPerBloccoCorrente, LabelChartEsterna.PosizioneAssolutaInGridPerBloccoCorrente))
                                 End If
-                                LabelChartInterna.MaxDiGruppo = Math.Max(LabelChartInterna.MaxDiGruppo, CDbl(CellaTrovata.Value))
+                                If Not CellaTrovata Is Nothing AndAlso Not CellaTrovata.Value Is Nothing AndAlso IsNumeric(CellaTrovata.Value) Then
+                                    LabelChartInterna.MaxDiGruppo = Math.Max(LabelChartInterna.MaxDiGruppo, CDbl(CellaTrovata.Value))
+                                End If
                             Next
                         Else
                             LabelChartInterna.MaxDiGruppo = 0
@@ -368,10 +370,10 @@ Imports System.Windows.Forms
                                 ' In wrapped histograms each sequence puts one bar in every
                                 ' group. After a bar, the position jumps past the bars of the
                                 ' other sequences plus a group gap. With bars 50, MinGap 10, 3
-                                ' inner labels and GroupGap 100, the step is 60*2+100 = 220,
-                                ' so the next bar of the same sequence starts 50+10+220 = 280
+                                ' inner labels and GroupGap 100, the step is 60*2-10+100 = 210,
+                                ' so the next bar of the same sequence starts 50+10+210 = 270
                                 ' further on.
-                                AmpiezzaAssialeBloccoCorrente = ((RapportoValoreRettangoloZona + MinGap) * (InsiemeLabelChartInterno.Count - 1)) + GroupGap
+                                AmpiezzaAssialeBloccoCorrente = ((RapportoValoreRettangoloZona + MinGap) * (InsiemeLabelChartInterno.Count - 1)) - MinGap + GroupGap
                         End Select
                     End If
                     For Each LabelChartInterna In InsiemeLabelChartEsterno.Values
@@ -463,7 +465,7 @@ Imports System.Windows.Forms
                                     .AmpiezzaAssialeRettangolo = RapportoValoreRettangoloZona
                                     .PosizioneFarAssiale = AmpiezzaAssialeRiferimento + RapportoValoreRettangoloZona
                                     .FattoreRelativizzazione = RelativizerMultiplicator
-                                    AmpiezzaAssialeRiferimento = .PosizioneFarAssiale + MinGap
+                                    AmpiezzaAssialeRiferimento = .PosizioneFarAssiale + MinGap + AmpiezzaAssialeBloccoCorrente
                                 End With
                                 SequenzaElementiGrafici.ElementiGrafici.Add(ValoreMancante)
                             End If
@@ -472,6 +474,7 @@ Imports System.Windows.Forms
                     ' Adds the gap between groups after each sequence. In wrapped modes the
                     ' position is reset at the start of the next sequence, so this step has no
                     ' effect there.
+                    If SequenzaElementiGrafici.ElementiGrafici.Count > 0 Then AmpiezzaAssialeRiferimento -= MinGap
                     AmpiezzaAssialeRiferimento += GroupGap
                     Me.SequenzeElementiGrafici.Add(SequenzaElementiGrafici)
                     ' One slot (bar plus MinGap) per sequence; only wrapped histograms read
@@ -543,6 +546,8 @@ EXITSUB:
         Dim ValoreDivisionePerLabel As Integer
         Dim SpaceLabel As Double
         Dim RapportoMassimoRiferimentoLabelChartDivisoValoriRappresentati As Double
+        Dim PennaGriglia As New Pen(Me.DrawStyleGrid.Forecolor)
+        Dim PennaAsse As New Pen(Me.DrawStyleAxis.Forecolor)
         If Me.Ruotato = False Then
             SpaceLabel = (Space_Labels_Histogram * RettangoloRiferimento.Height) / 100
             Me.QuotaSuperiore = RettangoloRiferimento.Top + Me.BoundingBoxTopMargin
@@ -583,24 +588,24 @@ EXITSUB:
                         'Disegna la linea della griglia stessa
                         'Disegna il pezzetto a sinistra, come perno della linea della griglia
                         ValoreRiferimentoInRefOsservatoInt = ValoreRiferimentoInRefOsservato
-                        Graphics.DrawLine(New Pen(Me.DrawStyleGrid.Forecolor), New Point(LineaSinistra, ValoreRiferimentoInRefOsservatoInt), New Point(LineaDestra, ValoreRiferimentoInRefOsservatoInt)) 'riga
+                        Graphics.DrawLine(PennaGriglia, New Point(LineaSinistra, ValoreRiferimentoInRefOsservatoInt), New Point(LineaDestra, ValoreRiferimentoInRefOsservatoInt)) 'riga
                         ' A 3-pixel tick left of the axis at each grid line.
-                        If Me.ShowAxis = True Then Graphics.DrawLine(New Pen(Me.DrawStyleAxis.Forecolor), New Point(LineaSinistra - 3, ValoreRiferimentoInRefOsservatoInt), New Point(LineaSinistra, ValoreRiferimentoInRefOsservatoInt)) 'asse
+                        If Me.ShowAxis = True Then Graphics.DrawLine(PennaAsse, New Point(LineaSinistra - 3, ValoreRiferimentoInRefOsservatoInt), New Point(LineaSinistra, ValoreRiferimentoInRefOsservatoInt)) 'asse
                         'Setta il valore di riferimento per la prossima riga della griglia
                         ValoreRiferimentoInRefOsservato += RapportoMassimoRiferimentoLabelChartDivisoValoriRappresentati
                     Next Progressivo
                     'Traccia l'ultima riga della griglia se serve
-                    Graphics.DrawLine(New Pen(Me.DrawStyleGrid.Forecolor), _
+                    Graphics.DrawLine(PennaGriglia, _
                               New Point(LineaDestra, Me.QuotaSuperiore), _
                               New Point(LineaDestra, Me.CoordinataBaseChart))
                 End If
             End If
             'disegna la linea degli assi
             If Me.ShowAxis = True Then
-                Graphics.DrawLine(New Pen(Me.DrawStyleAxis.Forecolor), New Point(LineaSinistra, Me.CoordinataBaseChart), New Point(LineaSinistra, Me.QuotaSuperiore)) 'asse
+                Graphics.DrawLine(PennaAsse, New Point(LineaSinistra, Me.CoordinataBaseChart), New Point(LineaSinistra, Me.QuotaSuperiore)) 'asse
             ElseIf Me.ShowGrid = True Then
                 ' When only the grid is shown, the axis line is still drawn, in grid colour.
-                Graphics.DrawLine(New Pen(Me.DrawStyleGrid.Forecolor), New Point(LineaSinistra, Me.CoordinataBaseChart), New Point(LineaSinistra, Me.QuotaSuperiore)) 'asse
+                Graphics.DrawLine(PennaGriglia, New Point(LineaSinistra, Me.CoordinataBaseChart), New Point(LineaSinistra, Me.QuotaSuperiore)) 'asse
             End If
         Else
             ' Rotated, values grow to the right. The top of the scale is on the right edge,
@@ -638,21 +643,23 @@ EXITSUB:
                         'Disegna la linea della griglia stessa
                         'Disegna il pezzetto in alto, come perno della linea della griglia
                         PosizionePrecedenteInt = PosizionePrecedente
-                        Graphics.DrawLine(New Pen(Me.DrawStyleGrid.Forecolor), New Point(PosizionePrecedenteInt, LineaSu), New Point(PosizionePrecedenteInt, LineaGiù))
-                        If Me.ShowAxis = True Then Graphics.DrawLine(New Pen(Me.DrawStyleAxis.Forecolor), New Point(PosizionePrecedenteInt, LineaSu + 3), New Point(PosizionePrecedenteInt, LineaSu))
+                        Graphics.DrawLine(PennaGriglia, New Point(PosizionePrecedenteInt, LineaSu), New Point(PosizionePrecedenteInt, LineaGiù))
+                        If Me.ShowAxis = True Then Graphics.DrawLine(PennaAsse, New Point(PosizionePrecedenteInt, LineaSu + 3), New Point(PosizionePrecedenteInt, LineaSu))
                         PosizionePrecedente += RapportoMassimoRiferimentoLabelChartDivisoValoriRappresentati
                     Next Progressivo
                     ' Closes the grid along the bottom edge.
-                    Graphics.DrawLine(New Pen(Me.DrawStyleGrid.Forecolor), New Point(Me.CoordinataBaseChart, LineaGiù), New Point(Me.QuotaSuperiore, LineaGiù))
+                    Graphics.DrawLine(PennaGriglia, New Point(Me.CoordinataBaseChart, LineaGiù), New Point(Me.QuotaSuperiore, LineaGiù))
                 End If
-                If Me.ShowAxis = True Then
-                    Graphics.DrawLine(New Pen(Me.DrawStyleAxis.Forecolor), New Point(Me.CoordinataBaseChart, LineaSu), New Point(Me.QuotaSuperiore, LineaSu))
-                ElseIf Me.ShowGrid = True Then
-                    Graphics.DrawLine(New Pen(Me.DrawStyleGrid.Forecolor), New Point(Me.CoordinataBaseChart, LineaSu), New Point(Me.QuotaSuperiore, LineaSu))
-                End If
+            End If
+            If Me.ShowAxis = True Then
+                Graphics.DrawLine(PennaAsse, New Point(Me.CoordinataBaseChart, LineaSu), New Point(Me.QuotaSuperiore, LineaSu))
+            ElseIf Me.ShowGrid = True Then
+                Graphics.DrawLine(PennaGriglia, New Point(Me.CoordinataBaseChart, LineaSu), New Point(Me.QuotaSuperiore, LineaSu))
             End If
         End If
 ExitFunction:
+        PennaGriglia.Dispose()
+        PennaAsse.Dispose()
         Return ValoreDivisionePerLabel
     End Function
 
