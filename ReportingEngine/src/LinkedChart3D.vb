@@ -279,6 +279,7 @@ Imports System.Windows.Forms
 
     Public Sub Proiezione(ByVal XOffsetProjection As Integer, ByVal YOffsetProjection As Integer, ByVal IngrandimentoProiezione As Double)
 
+        If Not ListaSolidiInScena3D Is Nothing Then
         For Each Solido3D1 As Solido3D In ListaSolidiInScena3D
             With Solido3D1
                 'EFFETTUO PROIEZIONE
@@ -292,6 +293,7 @@ Imports System.Windows.Forms
 
 
         Next
+        End If
 
         ' This is the distance from the offset to the left and top bounds gathered in this pass,
         ' e.g. offset 300 and MinX 120 give 180.
@@ -453,7 +455,7 @@ Imports System.Windows.Forms
     Public Sub CreazioneFacceDelSolidoOrdinata()
 
         ' Only one ordering applies: whole solids by their centres, or single faces below.
-        If TipoOrdinamentoSolidi = AppBasics.PublicEnumerations.TipoOrdinamentoSolidi.OrdinamentoSolidiSecondoDistanzaDelCentroDallaVisuale Then
+        If TipoOrdinamentoSolidi = AppBasics.PublicEnumerations.TipoOrdinamentoSolidi.OrdinamentoSolidiSecondoDistanzaDelCentroDallaVisuale AndAlso Not ListaSolidiInScena3D Is Nothing Then
             ListaSolidiInScena3D.Sort(New OrdinamentoSolidiSecondoDistanzaDelCentroDallaVisuale)
         End If
 
@@ -462,9 +464,11 @@ Imports System.Windows.Forms
         'DALLA VISUALE ORDINO LE FACCE
         FacceDelSolidoOggetti = New List(Of Faccia)
 
+        If Not ListaSolidiInScena3D Is Nothing Then
         For Each Solido3D As Solido3D In ListaSolidiInScena3D
             FacceDelSolidoOggetti.AddRange(Solido3D.FacceDelSolido)
         Next
+        End If
 
         If TipoOrdinamentoSolidi = AppBasics.PublicEnumerations.TipoOrdinamentoSolidi.OrdinamentoFacceSecondoDistanzaDelCentroDallaVisuale Then
             FacceDelSolidoOggetti.Sort(New OrdinamentoFacceSecondoDistanzaDelCentroDallaVisuale)
