@@ -185,6 +185,7 @@ Public Class Matrice
         Dim j As Integer
         Dim k As Integer
         Dim ajj As Double
+        Dim ajk As Double
         Dim Soglia As Double
         Dim A(,) As Double
         Dim Ainverse As Matrice
@@ -223,9 +224,10 @@ Public Class Matrice
             Next
             For k = 0 To RowBound
                 If k <> j Then
+                    ajk = A(j, k)
                     For i = 0 To RowBound
-                        A(i, k) = A(i, k) - A(j, k) * A(i, j)
-                        Ainverse.item(i, k) = Ainverse.item(i, k) - A(j, k) * Ainverse.item(i, j)
+                        A(i, k) = A(i, k) - ajk * A(i, j)
+                        Ainverse.item(i, k) = Ainverse.item(i, k) - ajk * Ainverse.item(i, j)
                     Next
                 End If
             Next
