@@ -299,7 +299,7 @@ Partial Public Class MultiGauge
                             If ObjectInReportDocumentGrid_Filtro Is Nothing OrElse .LinkedCellInfo.ReportGridVisual Is ObjectInReportDocumentGrid_Filtro Then
                                 Dim RepresentativePoint As System.Drawing.Point = ScaleGraduata.RepresentativePoint
                                 Dim PortionOfReportImageBox As PortionOfReportImageBox = TrovaPorzioneDaPunto(RepresentativePoint)
-                                If PortionOfReportImageBox Is Nothing Then Exit Sub
+                                If PortionOfReportImageBox Is Nothing Then Continue For
                                 Dim ReportPageOfReportImageBox As ReportPage = PortionOfReportImageBox.ReportPageOfThePortion
                                 ' These ratios convert bitmap pixels to report-box units. For
                                 ' example, a box 200 wide showing a 100-pixel image gives 2.0, so
@@ -315,15 +315,16 @@ Partial Public Class MultiGauge
                                 ' * 1.5) = page X + 165.
                                 Dim X_nel_Report As Integer = ReportPageOfReportImageBox.X + CInt((PortionOfReportImageBox.ContainerRectangle.X + x_nello_schermo * Delta_X_Scala) * ReportDocument.ScaleFactor_OnScreen)
                                 Dim Y_nel_Report As Integer = ReportPageOfReportImageBox.Y + CInt((PortionOfReportImageBox.ContainerRectangle.Y + y_nello_schermo * Delta_Y_Scala) * ReportDocument.ScaleFactor_OnScreen)
-                                If .LinkedCellInfo.AssociatedCell.Porzione Is Nothing Then Exit Sub
+                                If .LinkedCellInfo.AssociatedCell.Porzione Is Nothing Then Continue For
                                 Dim ReportPageOfCell As ReportPage = .LinkedCellInfo.AssociatedCell.Porzione.ReportPageOfThePortion()
                                 ' The line ends at the centre of the cell, measured on the cell's
                                 ' own page, so it can join a gauge and a cell on different pages.
                                 Dim X_dest_nel_Report As Integer = ReportPageOfCell.X + CInt((.LinkedCellInfo.AssociatedCell.RettangoloCella.X + .LinkedCellInfo.AssociatedCell.RettangoloCella.Width / 2) * ReportDocument.ScaleFactor_OnScreen)
                                 Dim Y_dest_nel_Report As Integer = ReportPageOfCell.Y + CInt((.LinkedCellInfo.AssociatedCell.RettangoloCella.Y + .LinkedCellInfo.AssociatedCell.RettangoloCella.Height / 2) * ReportDocument.ScaleFactor_OnScreen)
-                                Dim Pen As New Pen(Color.DodgerBlue, 0.1)
-                                Pen.DashStyle = Drawing2D.DashStyle.Dot
-                                Graphics.DrawLine(Pen, X_dest_nel_Report, Y_dest_nel_Report, X_nel_Report, Y_nel_Report)
+                                Using Pen As New Pen(Color.DodgerBlue, 0.1)
+                                    Pen.DashStyle = Drawing2D.DashStyle.Dot
+                                    Graphics.DrawLine(Pen, X_dest_nel_Report, Y_dest_nel_Report, X_nel_Report, Y_nel_Report)
+                                End Using
                             End If
                         End If
                     End With
