@@ -151,7 +151,7 @@ Imports System.Drawing
         With Chart1
             ' TracciaChart runs first against a 1x1 scratch surface, so that BoundingBox is
             ' known before the real bitmap is sized.
-            Using Graph As Graphics = Graphics.FromImage(New Bitmap(1, 1, Imaging.PixelFormat.Format32bppPArgb))
+            Using ScratchBitmap As New Bitmap(1, 1, Imaging.PixelFormat.Format32bppPArgb), Graph As Graphics = Graphics.FromImage(ScratchBitmap)
                 With Graph
                     .SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                     .InterpolationMode = Drawing2D.InterpolationMode.HighQualityBilinear
@@ -726,32 +726,32 @@ Imports System.Drawing
     ''' </summary>
     Private Sub ImpostaVisibiliAlPiuAlcune(ByVal MessagingSystem As MessagingSystem, ByVal LabelChartDistinteMisuraoFunzione As SortedListX(Of LabelChart, Boolean), ByVal LabelChartDistinteRiga As SortedListX(Of LabelChart, Boolean), ByVal LabelChartDistinteColonna As SortedListX(Of LabelChart, Boolean))
         Dim CambiaAutomaticamente As Boolean = False
-        CambiaAutomaticamente = True
         Dim counter As Integer = 0
         For Each LC As LabelChart In LabelChartDistinteMisuraoFunzione.Keys
             ' counter stops at 20, so every label after the twentieth is hidden.
             If counter > 19 Then
                 LC.ShowLabelChart = False
+                CambiaAutomaticamente = True
             Else
                 LC.ShowLabelChart = True
                 counter += 1
             End If
         Next
-        CambiaAutomaticamente = True
         counter = 0
         For Each LC As LabelChart In LabelChartDistinteRiga.Keys
             If counter > 19 Then
                 LC.ShowLabelChart = False
+                CambiaAutomaticamente = True
             Else
                 LC.ShowLabelChart = True
                 counter += 1
             End If
         Next
-        CambiaAutomaticamente = True
         counter = 0
         For Each LC As LabelChart In LabelChartDistinteColonna.Keys
             If counter > 19 Then
                 LC.ShowLabelChart = False
+                CambiaAutomaticamente = True
             Else
                 LC.ShowLabelChart = True
                 counter += 1
