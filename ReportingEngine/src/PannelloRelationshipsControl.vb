@@ -266,16 +266,18 @@ Public Class PannelloRelationshipsControl
     Public Sub PictureBox1_MouseMove_IC(ByVal sender As Object, ByVal e As MouseEventArgs)
         Dim DBRelationship As DBRelationship = Nothing
         Dim DBRelationship1 As DBRelationship
-        For Each DBRelationship1 In Me.UniverseOfDBItemsUsed.DBRelationships.Values
-            With DBRelationship1
-                ' The hover test uses a 10 px pen, so the pointer counts as on a line within about
-                ' 5 px of it. The first matching relationship wins.
-                If Not .RelazioneGrafica Is Nothing AndAlso DBRelationship1.RelazioneGrafica.PathTracciata.IsOutlineVisible(e.X, e.Y, New Pen(Color.White, 10)) Then
-                    DBRelationship = DBRelationship1
-                    Exit For
-                End If
-            End With
-        Next
+        Using PenHitTest As New Pen(Color.White, 10)
+            For Each DBRelationship1 In Me.UniverseOfDBItemsUsed.DBRelationships.Values
+                With DBRelationship1
+                    ' The hover test uses a 10 px pen, so the pointer counts as on a line within about
+                    ' 5 px of it. The first matching relationship wins.
+                    If Not .RelazioneGrafica Is Nothing AndAlso DBRelationship1.RelazioneGrafica.PathTracciata.IsOutlineVisible(e.X, e.Y, PenHitTest) Then
+                        DBRelationship = DBRelationship1
+                        Exit For
+                    End If
+                End With
+            Next
+        End Using
         If Not DBRelationship Is Nothing Then
             MessagingSystemForWinforms.StatusLineSend(DBRelationship.RappresentazioneDBRelationship())
         Else
@@ -315,14 +317,16 @@ Public Class PannelloRelationshipsControl
 
         Dim DBRelationship As DBRelationship = Nothing
         Dim DBRelationship1 As DBRelationship
-        For Each DBRelationship1 In Me.UniverseOfDBItemsUsed.DBRelationships.Values
-            With DBRelationship1
-                If Not .RelazioneGrafica Is Nothing AndAlso DBRelationship1.RelazioneGrafica.PathTracciata.IsOutlineVisible(e.X, e.Y, New Pen(Color.White, 10)) Then
-                    DBRelationship = DBRelationship1
-                    Exit For
-                End If
-            End With
-        Next
+        Using PenHitTest As New Pen(Color.White, 10)
+            For Each DBRelationship1 In Me.UniverseOfDBItemsUsed.DBRelationships.Values
+                With DBRelationship1
+                    If Not .RelazioneGrafica Is Nothing AndAlso DBRelationship1.RelazioneGrafica.PathTracciata.IsOutlineVisible(e.X, e.Y, PenHitTest) Then
+                        DBRelationship = DBRelationship1
+                        Exit For
+                    End If
+                End With
+            Next
+        End Using
         ' In the viewer a clicked relationship opens a read-only tooltip. In design and path modes
         ' it opens the properties form, whose callbacks feed DBRelationship_Removed and the status
         ' notification.
