@@ -217,10 +217,10 @@ Public Class PortionOfReportGridVisual
                                                 ' and width 120.
                                                 Dim RectangleOfTheCellPN As New Rectangle(ColonnaLeft.XLeft, RigaBottom.YTop, Right - ColonnaLeft.XLeft + 1, Bottom - RigaBottom.YTop + 1)
                                                 Dim ContentsContainerRectanglePN As Rectangle = .FusionOfCells.CellTemplate.DrawStyleUsato.ContentsContainerDaContainerWithBorders(RectangleOfTheCellPN)
-                                                ' The td is written through the cell met first,
-                                                ' while the content rectangle comes from the
+                                                ' The td is written through the template cell,
+                                                ' and the content rectangle comes from the
                                                 ' template's draw style.
-                                                .PublishCell_TD(MessagingSystem, WebDocument, ContentsContainerRectanglePN, EnableDrillDownFunctionality, LP_RowSpan, LP_ColSpan)
+                                                .FusionOfCells.CellTemplate.PublishCell_TD(MessagingSystem, WebDocument, ContentsContainerRectanglePN, EnableDrillDownFunctionality, LP_RowSpan, LP_ColSpan)
                                                 '-- Metto in lista delle fusion stampate
                                                 LP_Fusions.Add(.FusionOfCells.CellTemplate.RowColCoordinate, False)
                                             End If
