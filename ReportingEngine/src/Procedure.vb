@@ -311,6 +311,7 @@ Public Module Procedure
                     .Show()
                 Else
                     MsgBox("Executed Ok. No fields and records returned", MsgBoxStyle.Information)
+                    .Dispose()
                 End If
             Else
                 .Dispose()
