@@ -53,7 +53,7 @@ Public Module Procedures_3D
     ''' </summary>
     Public Function Operatore3D(ParametriTrasformazione As Double(), TipoTrasformazione3D As AppBasics.PublicEnumerations.TipoTrasformazione3D) As Matrice
         Dim TmpArray As Double(,)
-        Dim Assex, Assey, Assez As Integer
+        Dim Assex, Assey, Assez As Double
         Select Case TipoTrasformazione3D
 
             ' The rotation cases read the angle from ParametriTrasformazione(0) and pass it to the
