@@ -48,6 +48,8 @@ Public Class ProgrammaticETLControl
 
     Private Sub BeginWizardStep(RestoreMode As Boolean) Implements IWizardStepControl.BeginWizardStep
 
+        Me.Initialized = False
+
         Try
 
             Call MessagingSystemForWinforms.SetNewDestinationRichTextBox(RichTextBox1)
