@@ -304,11 +304,18 @@ Public Class QuadroBlocchiFinaliReport
                 End If
                 ' In align-left mode a column index counts blocks within a row, so it can
                 ' exceed the number of column groups. For example, three blocks in one row
-                ' with two column groups give 2, which is clamped to 1. The clamp keeps
-                ' lbdColonna a valid index into ColonneQuadroBlocchiFinaliReport.
-                Me.MaxColonnaQuadro = Math.Min(Me.MaxColonnaQuadro, Me.ColonneQuadroBlocchiFinaliReport.Count - 1)
+                ' with two column groups give 2. The clamp applies only outside that mode;
+                ' in align-left mode an index past the column groups gets a column of its own.
+                If Not Me.ReportGridVisual.ReportGridPreferences.AlignLeftBidimensionalGridOfBlock Then
+                    Me.MaxColonnaQuadro = Math.Min(Me.MaxColonnaQuadro, Me.ColonneQuadroBlocchiFinaliReport.Count - 1)
+                End If
                 For lbdColonna As Integer = 0 To Me.MaxColonnaQuadro
-                    Dim TempColonna As ColonnaQuadroBlocchiFinali = Me.ColonneQuadroBlocchiFinaliReport(lbdColonna)
+                    Dim TempColonna As ColonnaQuadroBlocchiFinali
+                    If lbdColonna < Me.ColonneQuadroBlocchiFinaliReport.Count Then
+                        TempColonna = Me.ColonneQuadroBlocchiFinaliReport(lbdColonna)
+                    Else
+                        TempColonna = New ColonnaQuadroBlocchiFinali With {.Sequenziale = lbdColonna}
+                    End If
                     With TempColonna
                         Dim TempRowColCoordinateBlocco As New RowColCoordinate(TempRiga.Sequenziale, TempColonna.Sequenziale)
                         If Me.ListaBlocchiFinali.ContainsKey(TempRowColCoordinateBlocco) Then
