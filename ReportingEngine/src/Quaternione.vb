@@ -21,7 +21,7 @@ Public Class Quaternione
 
     Public Sub Renormalize()
         Dim sum As Double
-        sum = 1 / (x * x + y * y + z * z + w * w)
+        sum = 1 / Math.Sqrt(x * x + y * y + z * z + w * w)
         x *= sum
         y *= sum
         z *= sum
