@@ -56,6 +56,7 @@ Public Class LoadTaskDesignControl
 		BeginWizardStep(True)
 	End Sub
 	Public Sub BeginWizardStep(ByVal RestoreMode As Boolean) Implements IWizardStepControl.BeginWizardStep
+		Initialized = False
 		Try
             MessagingSystemForWinforms.StartMessagingLoop()
 			With PannelloRelationshipsControl1

@@ -36,6 +36,7 @@ Public Class QueryDesignControl
 
     Public Sub BeginWizardStep(ByVal RestoreMode As Boolean) Implements IWizardStepControl.BeginWizardStep
         Dim Primoresettore As Boolean
+        Initialized = False
         Try
             MessagingSystemForWinforms.StartMessagingLoop()
             With PannelloRelationshipsControl1

@@ -73,6 +73,7 @@ Public Class QueryManualRefinementsControl
     ''' With RestoreMode True the rebuild is skipped, so hand edits survive a restore.
     ''' </summary>
     Public Sub BeginWizardStep(ByVal RestoreMode As Boolean) Implements IWizardStepControl.BeginWizardStep
+        Initialized = False
         Try
 
 
