@@ -171,9 +171,13 @@ End Class
             .DrawLine(PenOfShadow, W + PenOfShadow_Width \ 2, HeightForShadow, W + PenOfShadow_Width \ 2, H + PenOfShadow_Width)
             .DrawLine(PenOfShadow, W + PenOfShadow_Width \ 2, H + PenOfShadow_Width \ 2, HeightForShadow, H + PenOfShadow_Width \ 2)
 
-            .DrawRectangle(New Pen(Color.Black, 1), 0, 0, W, H)
+            Using PenOfOutline As New Pen(Color.Black, 1)
+                .DrawRectangle(PenOfOutline, 0, 0, W, H)
+            End Using
 
         End With
+
+        PenOfShadow.Dispose()
 
     End Sub
     Sub TracciaNumeroPagina(ByVal g As Graphics)
@@ -229,13 +233,16 @@ End Class
 
         ' Drawn after the scale transform, so this caption scales with the page. Math.Round keeps
         ' one decimal, e.g. 0.666 shows as 0.7.
-        g.DrawString("Page " & Me.RowColCoordinate.ToString & ", Scale factor " & Math.Round(ScaleFactorGrafico, 1), New Font("Verdana", 11, FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Gainsboro, Point.Empty)
+        Using FontCaption As New Font("Verdana", 11, FontStyle.Regular, GraphicsUnit.Pixel)
+            g.DrawString("Page " & Me.RowColCoordinate.ToString & ", Scale factor " & Math.Round(ScaleFactorGrafico, 1), FontCaption, Brushes.Gainsboro, Point.Empty)
+        End Using
 
         With ReportDocumentContenitore.ReportPageSettings
 
             ' Margins are absolute positions, so width is right minus left and height is bottom
             ' minus top.
             g.DrawRectangle(PenUserMargins, .XMarginLeft, .YMarginTop, .XMarginRight - .XMarginLeft, .YMarginBottom - .YMarginTop)
+            PenUserMargins.Dispose()
 
         End With
 
