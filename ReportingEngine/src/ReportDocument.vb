@@ -146,7 +146,7 @@ Partial Public Class ReportDocument
 
         Dim ScaleFactor As Double
 
-        If Me.ScaleFactor_OnScreen = 10 Then Exit Sub
+        If Me.ScaleFactor_OnScreen = 10 AndAlso NewScaleFactor_OnScreen = 10 Then Exit Sub
         ' The ratio has to be taken before the field is overwritten. Example: going from 1.0 to
         ' 1.1 gives a ratio of 1.1, so a scroll maximum of 5000 becomes 5500, SmallChange becomes
         ' 5500 \ 500 = 11 and LargeChange becomes 5500 \ 100 = 55.
@@ -531,7 +531,7 @@ Partial Public Class ReportDocument
                 Exit Sub
             End If
 
-            URLServer = ServerUpload_DTM.ServerAddressWithProtocol & ServerUpload_DTM.TargetFilenameOnly
+            URLServer = ServerUpload_DTM.ServerAddressWithProtocol & TargetFilenameOnly
 
             ' The upload sends a temporary copy. The Finally block deletes it whether or not the
             ' upload succeeds.
@@ -1338,7 +1338,6 @@ Partial Public Class ReportDocument
                         If ListOfObjectInReportDocument.ListaKey_Oggetti.ContainsKey(.KeyName_ObjectInReportDocument) Then
                             ListOfObjectInReportDocument.Remove(.KeyName_ObjectInReportDocument)
                         End If
-                        Exit For
                     End If
                 End With
 
