@@ -895,7 +895,7 @@ Public Class ReportGridEngine
       End With
     Next
     ' Holds every column dimension in hierarchy order, whether it closes a group or not. It keys
-    ' the identifiers of row spacing cells.
+    ' the identifiers of row spacing and vertical section header cells.
     DimensionCombinationTotaleDiOggettiColonna = New DimensionCombination(MessagingSystem, Me.ReportGridVisual)
     For Each RF As ReportField In OggettiFieldReportDimensionsColonnaESezioniVerticali.OrderedSequence
       DimensionCombinationTotaleDiOggettiColonna.DimensionHierarchy.AddSeq(RF.KeyName)
@@ -929,8 +929,8 @@ Public Class ReportGridEngine
         End If
       End With
     Next
-    ' Holds every row dimension in hierarchy order. It keys the identifiers of section header and
-    ' column spacing cells.
+    ' Holds every row dimension in hierarchy order. It keys the identifiers of horizontal section
+    ' header and column spacing cells.
     DimensionCombinationTotaleDiOggettiRiga = New DimensionCombination(MessagingSystem, Me.ReportGridVisual)
     For Each RF As ReportField In OggettiFieldReportDimensionsRigaESezioniOrizzontali.OrderedSequence
       DimensionCombinationTotaleDiOggettiRiga.DimensionHierarchy.AddSeq(RF.KeyName)
@@ -1252,7 +1252,7 @@ Public Class ReportGridEngine
       ' Vertical section headers share one column, one row per level below the anchor. Example:
       ' anchor (2, 0) at level 1 gives (3, 0).
       .RowColCoordinate = New RowColCoordinate(BloccoFinale.LayoutBlocco.RowColCoordinateHeadersSezioniPerOggettiFieldReportDimensionColonna.Row + LivelloHeaders, BloccoFinale.LayoutBlocco.RowColCoordinateHeadersSezioniPerOggettiFieldReportDimensionColonna.Col)
-      .BlockIdentifierRigaHeaderSectionVert = New BlockIdentifier(Me.ReportGridVisual.ReportGridEngine.DimensionCombinationTotaleDiOggettiRiga)
+      .BlockIdentifierRigaHeaderSectionVert = New BlockIdentifier(Me.ReportGridVisual.ReportGridEngine.DimensionCombinationTotaleDiOggettiColonna)
       With .BlockIdentifierRigaHeaderSectionVert
         .RecordQualunque = BloccoContenitore.PoolRecords(0)
       End With
