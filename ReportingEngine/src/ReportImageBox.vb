@@ -85,16 +85,20 @@ Imports AppBasics
     Dim FileName As String = Procedures_Application.BrowseFileNameImage(MessagingSystem, False)
     ' Nothing means no file was chosen.
     If FileName Is Nothing Then Exit Sub
+    Dim LoadedImage As System.Drawing.Image = Nothing
     Try
       ' Image.FromFile keeps the file locked while the image lives. A non-bitmap image such as a
       ' metafile fails the conversion to Bitmap and ends in the Catch.
-      Dim BitmapImage As Bitmap = System.Drawing.Image.FromFile(FileName)
+      LoadedImage = System.Drawing.Image.FromFile(FileName)
+      Dim BitmapImage As Bitmap = LoadedImage
       With ReportDocument
         .AddImageBoxesForFramesImage(MessagingSystem, BitmapImage, New Point(X, Y), New RowColCoordinate(PageRow, PageCol), Me)
+        LoadedImage = Nothing
         .ReportDesignerForm.RigenerazioneSuperficiPagineConRidisegno(MessagingSystem, False, True)
         .ReportChanged_RegisterForUndoUpdateBackgroundEditors(MessagingSystem)
       End With
     Catch ex As Exception
+      If LoadedImage IsNot Nothing Then LoadedImage.Dispose()
       MsgBox("Possible invalid image format" & vbCrLf & vbCrLf & Procedures_Application.ExpandException(ex), MsgBoxStyle.Information)
     End Try
   End Sub
