@@ -55,9 +55,8 @@ Imports AppBasics
       If BitmapTesto Is Nothing Then Exit Sub
       WebDocument.PublishBitmap(BitmapTesto, New Point(X, Y), Me.Size, keyName, False, Nothing, False, Nothing, QualityForWebOutput, UserName_ObjectInReportDocument)
     Else
-      ' This branch places the table from Me.X and Me.Y; the X and Y arguments are used only by
-      ' the bitmap branch.
-      Me.ContentsContainer = Me.StringaEDrawStyle.DrawStyle.ContentsContainerDaContainerWithBorders(New Rectangle(New Point(Me.X, Me.Y), Me.Size))
+      ' This branch places the table from the X and Y arguments, as the bitmap branch does.
+      Me.ContentsContainer = Me.StringaEDrawStyle.DrawStyle.ContentsContainerDaContainerWithBorders(New Rectangle(New Point(X, Y), Me.Size))
       Dim r As Rectangle = Me.StringaEDrawStyle.DrawStyle.RettangoloTD_DaContentsContainer(Me.ContentsContainer)
       With WebDocument.sbCodeWebDocument
         .Append(vbCrLf & vbCrLf & "<table class=""" & Me.StringaEDrawStyle.DrawStyle.NameStyleComplete & """ style=""position:absolute;top:" & r.Top & "px;left:" & r.Left & "px"">")
