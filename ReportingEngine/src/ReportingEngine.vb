@@ -286,9 +286,9 @@ Public Class TotalForGridFunction
     End Function
 
     Public Sub CalcoloDiGridFunctionSuCelleTotale(ByVal MessagingSystem As MessagingSystem)
-        ' The total's own grid function key must resolve even when UseGridFunction is False.
-        ' Otherwise every total cell is set to not set before the aggregation path is reached.
-        If FunctionForGrid() Is Nothing Then
+        ' The total's own grid function key must resolve when UseGridFunction is True.
+        ' Otherwise every total cell is set to not set.
+        If UseGridFunction AndAlso FunctionForGrid() Is Nothing Then
             ReportFieldGridFunction.ReportGridVisual.ReportGridEngine.SetCellToNotSet(CelleTotali)
             Exit Sub
         End If
@@ -322,7 +322,7 @@ Public Class TotalForGridFunction
                 CalcoloDiFunzioneAggregateGridSuCellaTotale(MessagingSystem, Cella)
             Else
                 Cella.CellValueType = PublicEnumerations.CellValueType.NotApplicable
-                Exit Sub
+                Continue For
             End If
         Next
     End Sub
