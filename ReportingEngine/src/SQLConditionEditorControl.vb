@@ -880,7 +880,7 @@ Imports System.Windows.Forms
                                     If EsisteQUnionSuRigaCorrente = False Then
                                         EsisteQUnionSuRigaCorrente = True
                                         QUnionLivelloInferiorePerLivelloCorrente.Add(QUnionGruppoContenente)
-                                        IndiceLivelloVerticale += 1
+                                        IndiceLivelloVerticaleOperatore += 1
 
                                         LivelloOrizzontale = QUnionGruppoContenente.UltimoLivelloOrizzontale 'Aggiorno anche livello orizzontale di ITerazione
 
