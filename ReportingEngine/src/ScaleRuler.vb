@@ -95,8 +95,8 @@ Imports AppBasics.P_AppBasics_Constants
 
         If IsSecondary Then
             ' A secondary ruler has no centre shift of its own. It uses the primary's shift and
-            ' the average of the two line offsets, so primary 88 and secondary 0 put the ticks 22
-            ' px from centre.
+            ' the average of the two line offsets, so primary 88 and secondary 0 put the ticks 44
+            ' px from centre, on the primary's ring.
             PosizioneLineeX = CentroRettangoloRiferimento_p.X + PrimaryScaleRuler.ShiftX_p + Coseno * (PrimaryScaleRuler.Lines_OffsetW_p + Lines_OffsetW_p) / 2
             PosizioneLineeY = CentroRettangoloRiferimento_p.Y + PrimaryScaleRuler.ShiftY_p + Seno * (PrimaryScaleRuler.Lines_OffsetH_p + Lines_OffsetH_p) / 2
         Else
@@ -123,6 +123,7 @@ Imports AppBasics.P_AppBasics_Constants
                     .Y = LineeA.Y - Lines_Length_p * Seno
                 End With
                 .DrawLine(LineePennino, LineeB, LineeA)
+                LineePennino.Dispose()
             End With
         End If
 
