@@ -70,11 +70,15 @@ Public Class SequenzaElementiGrafici
                 Case TipoLabelChart.RowOfMeasure, TipoLabelChart.ColOfFunction
                     ' DrawLines needs at least two points, so a single point draws no line.
                     If Points.Length > 1 Then
-                        Graphics.DrawLines(New System.Drawing.Pen(.LabelChartDistinta.ReportFieldMeasureOFunctionForGrid.SettingsForLabelChart.DrawStyle.BackColor, LineSize), Points)
+                        Using Penna As New System.Drawing.Pen(.LabelChartDistinta.ReportFieldMeasureOFunctionForGrid.SettingsForLabelChart.DrawStyle.BackColor, LineSize)
+                            Graphics.DrawLines(Penna, Points)
+                        End Using
                     End If
                 Case TipoLabelChart.Block
                     If Points.Length > 1 Then
-                        Graphics.DrawLines(New System.Drawing.Pen(.LabelChartDistinta.BlockIdentifier.SettingsForLabelChart.DrawStyle.BackColor, LineSize), Points)
+                        Using Penna As New System.Drawing.Pen(.LabelChartDistinta.BlockIdentifier.SettingsForLabelChart.DrawStyle.BackColor, LineSize)
+                            Graphics.DrawLines(Penna, Points)
+                        End Using
                     End If
             End Select
 
