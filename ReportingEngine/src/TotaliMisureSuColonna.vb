@@ -283,9 +283,9 @@ Public Class TotalForMeasure
     ''' </summary>
     Public Sub CalcoloMeasureUserAggregateTOTAL(ByVal MessagingSystem As MessagingSystem, ByVal Cell As Cell, ByVal PoolRecords As List(Of Object()))
         Dim CustomFunctionForAggregation As FunctionForAggregation = Me.FunctionForAggregation_UserDefined
-        ' With no MethodInfo the cell is marked Errore without a message, and Cell.Value keeps
-        ' whatever it held before.
-        If CustomFunctionForAggregation.MethodInfo Is Nothing Then
+        ' With no function or no MethodInfo the cell is marked Errore without a message, and
+        ' Cell.Value keeps whatever it held before.
+        If CustomFunctionForAggregation Is Nothing OrElse CustomFunctionForAggregation.MethodInfo Is Nothing Then
             Cell.CellValueType = CellValueType.Errore
         Else
             Try
