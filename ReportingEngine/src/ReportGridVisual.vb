@@ -914,6 +914,7 @@ Imports AppBasics.PublicEnumerations
                     Porzione.DisegnaPorzione(MessagingSystem, g, True)
                 End Using
                 WebDocument.PublishBitmap(Immagine, New Point(X, Y), Dimensioni, KeyName_ObjectInReportDocument, False, Nothing, False, Nothing, 90, UserName_ObjectInReportDocument)
+                Immagine.Dispose()
             End If
         Finally
             Portions_Invalidate()

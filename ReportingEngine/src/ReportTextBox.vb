@@ -54,6 +54,7 @@ Imports AppBasics
       Dim BitmapTesto As Bitmap = CreaImageRasterizzandoTesto()
       If BitmapTesto Is Nothing Then Exit Sub
       WebDocument.PublishBitmap(BitmapTesto, New Point(X, Y), Me.Size, keyName, False, Nothing, False, Nothing, QualityForWebOutput, UserName_ObjectInReportDocument)
+      BitmapTesto.Dispose()
     Else
       ' This branch places the table from the X and Y arguments, as the bitmap branch does.
       Me.ContentsContainer = Me.StringaEDrawStyle.DrawStyle.ContentsContainerDaContainerWithBorders(New Rectangle(New Point(X, Y), Me.Size))

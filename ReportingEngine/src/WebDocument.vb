@@ -91,6 +91,8 @@ Public Class WebDocument
 
 		Me.AppendPreliminaryHTMLCode()
 
+		Me.LastRectangleWritten = Rectangle.Empty
+
 		MessagingSystem.StatusLineSend("Extracting CSS styles from ReportGrid...")
 
 		' Names are assigned fresh on every run, so the dictionary must start empty or the
@@ -192,6 +194,7 @@ Public Class WebDocument
 		End With
 
 		' Clears images from an earlier page; PublishBitmap must only be called after this.
+		Me.DisposeImmaginiPubblicate()
 		DictionaryX(Of String, ImageProperties).NewIfNothingOrElseClear(Me.ListaImageProperties, StringComparer.InvariantCultureIgnoreCase)
 
 	End Sub
@@ -215,6 +218,8 @@ Public Class WebDocument
 		End If
 
 		Me.AppendPreliminaryHTMLCode()
+
+		Me.LastRectangleWritten = Rectangle.Empty
 
 		MessagingSystem.StatusLineSend("Extracting CSS styles...")
 
@@ -399,6 +404,7 @@ Public Class WebDocument
 			InstanceID & """></div>" & vbCrLf)
 		End If
 
+		Me.DisposeImmaginiPubblicate()
 		DictionaryX(Of String, ImageProperties). _
 		NewIfNothingOrElseClear(Me.ListaImageProperties, StringComparer.InvariantCultureIgnoreCase)
 
@@ -680,6 +686,12 @@ Public Class WebDocument
 		KVPImg = Me.AddNewBitmapToWebDocument( _
 			NomeFileSenzaEstensione, BitmapDaPubblicare, ImgUsaAlphaTransparency, QualityForWebOutput)
 
+		If Me.ListaImageProperties(KVPImg.NomeFile).ImmagineOriginale Is BitmapDaPubblicare Then
+			Me.ImmaginiCreate.Add(BitmapDaPubblicare)
+		Else
+			BitmapDaPubblicare.Dispose()
+		End If
+
 		With Me.sbCodeWebDocument
 
 			.Append( _
@@ -750,6 +762,16 @@ Public Class WebDocument
 		Return KVPImg
 
 	End Function
+
+	' Only the bitmaps PublishBitmap made are disposed; cells also add images they keep drawing.
+	Private ImmaginiCreate As New List(Of Image)
+
+	Private Sub DisposeImmaginiPubblicate()
+		For Each Immagine As Image In Me.ImmaginiCreate
+			Immagine.Dispose()
+		Next
+		Me.ImmaginiCreate.Clear()
+	End Sub
 
 #End Region
 
