@@ -334,16 +334,28 @@ Public Class Pie2D
             If EqualArcMode Then
                 ' The radius is scaled by value over the maximum. A value of 30 with a maximum of
                 ' 120 draws the slice in a centred box at 25% of the full size.
-                FattoreDiRiduzione = CDbl(.CellaRappresentata.Value) / MultichartLinkedToGrid.MaxValoriRappresentati
+                If MultichartLinkedToGrid.MaxValoriRappresentati <> 0 Then
+                    FattoreDiRiduzione = CDbl(.CellaRappresentata.Value) / MultichartLinkedToGrid.MaxValoriRappresentati
+                Else
+                    FattoreDiRiduzione = 0
+                End If
                 Dim BoundingBoxSpicchio As Rectangle = RettangoloRidotto(BoundingBoxCentrale, FattoreDiRiduzione)
-                Graphics.FillPie(New SolidBrush(.CellaRappresentata.ColoreRisultanteComposizioneColoriLabels), BoundingBoxSpicchio, CSng(.AngoloStartInGradi), CSng(.AngoloSweepInGradi))
+                Using BrushSpicchio As New SolidBrush(.CellaRappresentata.ColoreRisultanteComposizioneColoriLabels)
+                    Graphics.FillPie(BrushSpicchio, BoundingBoxSpicchio, CSng(.AngoloStartInGradi), CSng(.AngoloSweepInGradi))
+                End Using
                 If DrawBorder Then
-                    Graphics.DrawPie(New Pen(Color.Black), BoundingBoxSpicchio, CSng(.AngoloStartInGradi), CSng(.AngoloSweepInGradi))
+                    Using PenBordo As New Pen(Color.Black)
+                        Graphics.DrawPie(PenBordo, BoundingBoxSpicchio, CSng(.AngoloStartInGradi), CSng(.AngoloSweepInGradi))
+                    End Using
                 End If
             Else
-                Graphics.FillPie(New SolidBrush(.CellaRappresentata.ColoreRisultanteComposizioneColoriLabels), BoundingBoxCentrale, CSng(.AngoloStartInGradi), CSng(.AngoloSweepInGradi))
+                Using BrushSpicchio As New SolidBrush(.CellaRappresentata.ColoreRisultanteComposizioneColoriLabels)
+                    Graphics.FillPie(BrushSpicchio, BoundingBoxCentrale, CSng(.AngoloStartInGradi), CSng(.AngoloSweepInGradi))
+                End Using
                 If DrawBorder Then
-                    Graphics.DrawPie(New Pen(Color.Black), BoundingBoxCentrale, CSng(.AngoloStartInGradi), CSng(.AngoloSweepInGradi))
+                    Using PenBordo As New Pen(Color.Black)
+                        Graphics.DrawPie(PenBordo, BoundingBoxCentrale, CSng(.AngoloStartInGradi), CSng(.AngoloSweepInGradi))
+                    End Using
                 End If
             End If
             If ShowLabels Then
@@ -359,6 +371,8 @@ Public Class Pie2D
                 ' This is the slice's mid-angle in radians. GDI+ angles run clockwise because y
                 ' grows downward, so a positive sine points below the centre.
                 Dim AngoloCentraleSpicchio As Double = (Math.PI * (.AngoloStartInGradi + .AngoloSweepInGradi / 2)) / 180
+                AngoloCentraleSpicchio = AngoloCentraleSpicchio Mod (2 * Math.PI)
+                If AngoloCentraleSpicchio < 0 Then AngoloCentraleSpicchio += 2 * Math.PI
                 ' The label anchor sits LabelDistance pixels beyond the ellipse edge along the
                 ' mid-angle.
                 Dim XLabelNonInterne As Integer = CInt(BoundingBoxCentrale.Left + BoundingBoxCentrale.Width / 2 + (BoundingBoxCentrale.Width / 2 + LabelDistance) * Math.Cos(AngoloCentraleSpicchio))
@@ -406,6 +420,7 @@ Public Class Pie2D
                         PenConnettore = New Pen(.CellaRappresentata.ColoreRisultanteComposizioneColoriLabels, 1)
                     End If
                     Graphics.DrawLine(PenConnettore, XPartenzaLinea, YPartenzaLinea, XArrivoLinea, YArrivoLinea)
+                    PenConnettore.Dispose()
                 End If
             End If
         End With
