@@ -60,6 +60,16 @@ Public Class AppBasicsTests
         Assert.Contains("does not exist", Ms.MultiLineTextForErrors.ToString())
     End Sub
 
+    <Fact>
+    Public Sub CaricamentoTesto_ReadsBackAUtf8Text_AndCountsItsBytes()
+        Dim Info As InformationAboutFile = InfoFile(Path.Combine(NuovaCartella(), "testo.txt"), PublicEnumerations.TypeOfFile.Text)
+        Dim Ms As New MessagingSystem
+        Assert.NotNull(CentralizzatoreIO.SalvataggioTesto(Ms, "àèìòù", False, Info, False, False))
+        Dim Letto As LettoreDaFile = CentralizzatoreIO.CaricamentoTesto(Ms, Info)
+        Assert.Equal("àèìòù", Letto.StringaLetta)
+        Assert.Equal(10L, Letto.ByteLetti)
+    End Sub
+
     Private Shared Function Evento(ByVal Giorno As Integer, ByVal Ora As Integer, ByVal Minuti As Integer) As DailyEvent
         Dim De As New DailyEvent(InfoFile("/tmp/report.dtm", PublicEnumerations.TypeOfFile.ReportDocument))
         De.Giorno = Giorno
@@ -99,7 +109,7 @@ Public Class AppBasicsTests
     End Sub
 
     <Fact>
-    Public Sub TriggeredEvent_RunsOnTheTriggerFile_AndRenamesIt()
+    Public Sub TriggeredEvent_RunsOnTheTriggerFile_AndRenamesIt_AlsoTwiceInOneSecond()
         Dim Cartella As String = NuovaCartella()
         Dim Te As New TriggeredEvent(InfoFile("/tmp/report.dtm", PublicEnumerations.TypeOfFile.ReportDocument))
         Te.Enabled = True
@@ -111,17 +121,22 @@ Public Class AppBasicsTests
         Te.FileSystemWatcher.EnableRaisingEvents = True
 
         File.WriteAllText(Path.Combine(Cartella, "other.txt"), "x")
-        File.WriteAllText(Path.Combine(Cartella, "FIRE.txt"), "x")
-        Dim Limite As DateTime = Now.AddSeconds(20)
-        While Now < Limite AndAlso (Eseguiti = 0 OrElse File.Exists(Path.Combine(Cartella, "FIRE.txt")))
-            Thread.Sleep(100)
+        ' Both trigger files come within the same second, so the second one needs a name of its own.
+        While Now.Millisecond > 200
+            Thread.Sleep(10)
         End While
+        For Volta As Integer = 1 To 2
+            File.WriteAllText(Path.Combine(Cartella, "FIRE.txt"), "x")
+            Dim Limite As DateTime = Now.AddSeconds(20)
+            While Now < Limite AndAlso (Eseguiti < Volta OrElse File.Exists(Path.Combine(Cartella, "FIRE.txt")))
+                Thread.Sleep(20)
+            End While
+        Next
         Te.FileSystemWatcher.Dispose()
 
-        Assert.Equal(1, Eseguiti)
+        Assert.Equal(2, Eseguiti)
         Assert.False(File.Exists(Path.Combine(Cartella, "FIRE.txt")))
-        Dim Rinominati As String() = Directory.GetFiles(Cartella, "FIRE_executed_*.txt")
-        Assert.Single(Rinominati)
+        Assert.Equal(2, Directory.GetFiles(Cartella, "FIRE_executed_*.txt").Length)
         Assert.True(File.Exists(Path.Combine(Cartella, "other.txt")))
     End Sub
 
@@ -134,6 +149,49 @@ Public Class AppBasicsTests
         Assert.True(Te.EnabledAndCompletelyDefinedToFire())
         Te.WatchedFolder = Path.Combine(Te.WatchedFolder, "manca")
         Assert.False(Te.EnabledAndCompletelyDefinedToFire())
+    End Sub
+
+    <Fact>
+    Public Sub ShiftClick_OnAnotherLevelThanTheFirstSelection_HighlightsTheClickedNode()
+        Using Albero As New TreeView
+            Dim Radice As TreeNode = Albero.Nodes.Add("r0")
+            Albero.Nodes.Add("r1")
+            For i As Integer = 0 To 5
+                Radice.Nodes.Add("c" & i)
+            Next
+            Dim Info As New InfoDragDrop With {.TreeViewMouseDown = Albero, .SelezioneIniziale = Radice.Nodes(5)}
+            Info.AggiornaInfoDragDropSingoleOrigini(Albero.Nodes(1))
+            Info.EvidenziaInsiemiDiShift()
+            Assert.Equal({"r1"}, Info.NodiEvidenziati.Select(Function(n) n.Text).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TreeProcedures_CheckAllReachesGrandchildren_AndExactSearchSkipsANodeWithoutTag()
+        Using Albero As New TreeView With {.CheckBoxes = True}
+            Dim Figlio As TreeNode = Albero.Nodes.Add("r").Nodes.Add("c")
+            Dim Nipote As TreeNode = Figlio.Nodes.Add("g")
+            Figlio.Checked = True
+            TreeProcedures.TreeView_ModificaStatoSelezioni(Albero, True, TreeProcedures.ModalitaDiCheck.OperaSuTutto)
+            Assert.True(Nipote.Checked)
+
+            Albero.SelectedNode = Nipote
+            Assert.Null(TreeProcedures.CercaOggettoSelectedPiuVicinoDiTipo(Albero, GetType(DailyEvent), True, True, True))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DrawStyleControl_AColourPickedInItsEditor_NotifiesTheOwnerOnce()
+        Using Finestra As New Form, Controllo As New DrawStyleControlWithOpacityTrack
+            Dim Notifiche As Integer
+            Controllo.DrawStyle = New DrawStyle
+            Controllo.DrawStyle_RemoteNotificationStatusChanged = Sub(o As Object, t As RemoteRealTimeEffectType) Notifiche += 1
+            Controllo.ColorSelectedForEdit = ColorSelectedForEdit.Forecolor
+            Finestra.Controls.Add(Controllo)
+            Controllo.Initialize_DrawStyleControlWithOpacityTrack(New MessagingSystemForWinforms(Finestra, Nothing, Nothing, Nothing, Nothing))
+            DirectCast(Controllo.Controls.Find("DrawStyleColorEditorControl1", True).Single(), DrawStyleColorEditorControl).ColorChanged(Nothing, EventArgs.Empty)
+            Assert.Equal(1, Notifiche)
+        End Using
     End Sub
 
     <Fact>

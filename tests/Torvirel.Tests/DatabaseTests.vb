@@ -93,6 +93,19 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub GetRecords_ETL_FirstFieldWithASpaceInItsName_TheSampleTransformationStillRuns()
+        Dim DataSource As DBDataSource = DataSourceSu("SELECT id AS ""order no"", name FROM " & Schema & ".customers ORDER BY id", True)
+        Dim Provider As New DBDataSourceRecordProvider With {
+            .WorkingMode = WorkingModeDBReader.Reader,
+            .DBObject_QueryResult = DataSource.DBObjectResultingFromQueryOrETL,
+            .DBDataSourceTarget = DataSource,
+            .AfterRecordRead = Sub(m As MessagingSystem, ByRef Record As Object()) Return}
+        Provider.GetRecords(Ms, Nothing, Nothing)
+
+        Assert.Equal(New Object() {2, "2, O'Brien"}, DataSource.Records(1))
+    End Sub
+
+    <Fact>
     Public Sub LoadTask_CreateDBTable_ThenGetRecordsFromDBObject_CopiesTheRows()
         Dim DataSource As DBDataSource = DataSourceOrdini()
         Dim Copia As DBObject_QueryResult = DataSource.DBObjectVirtual

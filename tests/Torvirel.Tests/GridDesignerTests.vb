@@ -195,7 +195,8 @@ Public Class GridDesignerTests
     ''' A grid function made with New among the available objects, given a function reading amount
     ''' after its first total was made, a second total added in its totals editor and set to the
     ''' predefined Mean, then placed with amount on the Vertical components: each city gets twice its
-    ''' amount, the first total twice amount's total, the second the mean of the city cells.
+    ''' amount, the first total twice amount's total, the second, with no grid function of its
+    ''' own, the mean of the city cells.
     ''' </summary>
     <Fact>
     Public Sub GridFunction_MadeWithNew_IsGeneratedWithItsTotals()
@@ -212,6 +213,7 @@ Public Class GridDesignerTests
             With Editor.ReportField.TotalForGridFunctions.OrderedSequence(1)
                 .UseGridFunction = False
                 .FunctionForAggregationKeyName = "Mean"
+                .FunctionForGridKeyName = Nothing
             End With
             Ok(Editor)
             Aggiungi(Slice, 3, "TreeViewGridFunctions", "Grid function", "ButtonAddTreeViewVariabiliColonne")
@@ -268,6 +270,28 @@ Public Class GridDesignerTests
             Griglia.ReportGridEngine.OggettiFieldReport.Values.Single(Function(F) F.UserName = "city").UnifyAdjacentCellsWithEqualValues = False
             Genera(Slice)
             Assert.DoesNotContain(Griglia.CelleReportGrid.Values, Function(C) C.FusionOfCells IsNot Nothing)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A grid function 1 / (amount - 5.25) made a percentage, placed with city and amount on the
+    ''' Vertical components: Roma's cell is infinite and stays out of the sum, so Milano's share is
+    ''' the whole, 100.
+    ''' </summary>
+    <Fact>
+    Public Sub PercentageGridFunction_WithAnInfiniteCell_GivesTheOtherItsShare()
+        Using Slice As SliceAndDiceForm = ApriSliceAndDice()
+            Aggiungi(Slice, 0, "TreeViewDimensions", "city", "ButtonAddTreeViewVariabiliColonne")
+            Aggiungi(Slice, 1, "TreeViewMeasures", "amount", "ButtonAddTreeViewVariabiliColonne")
+            Dim Editor As GridFunctionFieldEditorForm = NuovaGridFunction(Slice, "FUN1", "1 / (Cell.Field(""amount"") - 5.25)")
+            Slice.ReportGridVisual.ReportGridPreferences.FunctionForGridCollection("FUN1").IsPercentage = True
+            Ok(Editor)
+            Aggiungi(Slice, 3, "TreeViewGridFunctions", "Grid function", "ButtonAddTreeViewVariabiliColonne")
+            Genera(Slice)
+
+            Dim Celle As Cell() = Editor.ReportField.CelleValue.Keys.Select(Function(K) Editor.ReportField.CelleValue.ValueFromKey(K)).ToArray
+            Assert.Equal(New CellValueType() {CellValueType.InfinitoNonDefinito, CellValueType.Value}, Celle.Select(Function(C) C.CellValueType).OrderByDescending(Function(T) T).ToArray)
+            Assert.Equal(100D, Convert.ToDecimal(Celle.Single(Function(C) C.CellValueType = CellValueType.Value).Value))
         End Using
     End Sub
 

@@ -185,4 +185,25 @@ Public Class GridFieldTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' amount's total set to a user defined function before any user aggregate exists: the grid
+    ''' is still generated, with the sums per city, and the total cell marked as an error.
+    ''' </summary>
+    <Fact>
+    Public Sub MeasureTotal_UserDefinedWithNoAggregate_IsAnError_AndTheGridIsGenerated()
+        Dim G As ReportGridVisual = Griglia("city, amount")
+        Dim Importo As ReportFieldMeasure = DirectCast(Campo(G, "amount"), ReportFieldMeasure)
+        Dim Totale As TotalForMeasure = Importo.TotalForMeasures.OrderedSequence(0)
+        ' As the totals editor's "User defined function" button stores it.
+        Totale.UseUserFunction = True
+        G.RegenerationReportGrid(Ms)
+
+        Assert.Contains("User function not defined on Total for measure ""amount""", Ms.MultiLineTextForErrors.ToString)
+        Assert.Equal(CellValueType.Errore, Totale.CelleTotali.ValueFromKey(Totale.CelleTotali.Keys.Single).CellValueType)
+        Dim SQL As Dictionary(Of String, Double()) = PerCittaDaSQL("sum(amount)")
+        For Each Valore As KeyValuePair(Of String, Object) In PerCitta(G, Importo)
+            Assert.Equal(SQL(Valore.Key)(0), CDbl(Valore.Value), 6)
+        Next
+    End Sub
+
 End Class

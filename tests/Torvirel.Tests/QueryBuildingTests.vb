@@ -105,6 +105,41 @@ Public Class QueryBuildingTests
         Assert.Equal({"Anna|Rome|12.00", "Carla|Rome|120.00"}, Righe(Query.ToString))
     End Sub
 
+    ''' <summary>
+    ''' A nested AND group, (city = 'Rome' AND amount >= 10), ORed at level 0 with a condition after it.
+    ''' </summary>
+    <Fact>
+    Public Sub NestedGroupOredWithAConditionAfterIt_GivesTheQuery_ThatReadsOnlyTheRowsOfEither()
+        Progetta(Campo("customers", "name"), Campo("customers", "city"), Campo("order", "amount"))
+        Assert.Equal(PathGenerationResult.PathAlreadyPresent, DataSource.SelectionExaminationAndPossibleGeneration(Ms, New TreeView, New GroupBox, Nothing))
+        Dim Generatore As New GeneratorePartizioniJoinPath With {.DBDataSource = DataSource}
+        Generatore.CreaPartizioni_Visualizza(Ms, False)
+        Dim Partizione As IOggettoConQueryProcessor = Generatore.PartizioneResiduale
+
+        Dim Citta As String = Campo("customers", "city").NameFieldWithObject(False, NameUsageInSQL.SelectField)
+        DataSource.QueryBuildingInfo.RuntimeRetrievalInfo_QueryBuildingInfo = New RuntimeRetrievalInfo_QueryBuildingInfo With {.PuntiGrigliaConControlli = New List(Of PuntoGriglia) From {
+            New PuntoGriglia With {.IndiceGuidaOrizzontale = 0, .IndiceGuidaVerticale = 1, .Condizione = Citta & " = 'Rome'"},
+            New PuntoGriglia With {.IndiceGuidaOrizzontale = 1, .IndiceGuidaVerticale = 1, .OperatoreCorrente = ListaOperatori.AND_Sql},
+            New PuntoGriglia With {.IndiceGuidaOrizzontale = 2, .IndiceGuidaVerticale = 1, .Condizione = Campo("order", "amount").NameFieldWithObject(False, NameUsageInSQL.SelectField) & " >= 10"},
+            New PuntoGriglia With {.IndiceGuidaOrizzontale = 3, .IndiceGuidaVerticale = 0, .OperatoreCorrente = ListaOperatori.OR_Sql},
+            New PuntoGriglia With {.IndiceGuidaOrizzontale = 4, .IndiceGuidaVerticale = 0, .Condizione = Citta & " = 'Milan'"}}}
+        Using Finestra As New Form
+            Dim Editor As New SQLConditionEditorControl With {
+                .DBDataSource = DataSource,
+                .MessagingSystemForWinforms = New MessagingSystemForWinforms(Finestra, New ToolStripStatusLabel, New ToolStripStatusLabel, New ToolStripProgressBar, Nothing),
+                .CondizioniChanged = Sub(s, e) Return}
+            Editor.Initialize_SQLConditionEditorControl()
+            Editor.Restore_SQLConditionEditorControl()
+            Editor.AggiornaEspressioneLogicaEtIntepreta()
+        End Using
+
+        Dim Query As New StringBuilder
+        With DataSource.QueryBuildingInfo
+            Partizione.QueryProcessor.CondizionaQuerySQL(Ms, Query, .ReplicheQuerySuCondizioni, Partizione.DBQuery.QueryText, Connessione, .UniverseOfDBItemsUsed.DBRelationshipsTraCoppieDBObjects)
+        End With
+        Assert.Equal({"Anna|Rome|12.00", "Bruno|Milan|25.00", "Carla|Rome|120.00"}, Righe(Query.ToString))
+    End Sub
+
     <Fact>
     Public Sub NoObject_OrObjectsWithNoRelationship_GiveTheProgramsMessage_AndNoRelationshipSet()
         Progetta()

@@ -159,6 +159,55 @@ Public Class ReportDesignerTests
     End Sub
 
     ''' <summary>
+    ''' A bar chart with its sectors equalized draws although Roma has no lamp, so one pair of
+    ''' labels has no cell.
+    ''' </summary>
+    <Fact>
+    Public Sub BarChart_WithEqualizedSectors_DrawsAPairWithNoCell()
+        Dim Documento As ReportDocument = NuovoReport()
+        Dim Griglia As ReportGridVisual = AggiungiGriglia(Documento)
+        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(100, 500), Nothing, Griglia, Nothing)
+        Dim Grafico As MultichartLinkedToGrid = Documento.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid).Single
+        Grafico.TipoMultichartLinkedToGrid = TipoMultichartLinkedToGrid.Histogram2D
+        Grafico.CreateChartOfCurrentTypeIfNecessary(Ms)
+        Grafico.Histogram2D.EqualizeBlockSectors = True
+        Grafico.Crea_Bitmap_DaVettoriale(Ms)
+        Assert.Equal(5, Grafico.InsiemeDiCelleInChartSezionato.Count)
+    End Sub
+
+    ''' <summary>
+    ''' A pie in equal-arc mode draws amounts that are all zero.
+    ''' </summary>
+    <Fact>
+    Public Sub PieWithEqualArcs_DrawsAmountsAllZero()
+        Esegui("UPDATE " & Schema & ".orders SET amount = 0")
+        Dim Documento As ReportDocument = NuovoReport()
+        Dim Griglia As ReportGridVisual = AggiungiGriglia(Documento)
+        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(100, 500), Nothing, Griglia, Nothing)
+        Dim Grafico As MultichartLinkedToGrid = Documento.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid).Single
+        Grafico.TipoMultichartLinkedToGrid = TipoMultichartLinkedToGrid.Pie2D
+        Grafico.CreateChartOfCurrentTypeIfNecessary(Ms)
+        Grafico.Pie2D.EqualArcMode = True
+        Grafico.Crea_Bitmap_DaVettoriale(Ms)
+        Assert.Equal(5, Grafico.InsiemeDiCelleInChartSezionato.Count)
+    End Sub
+
+    ''' <summary>
+    ''' Two charts linked to the grid, and the grid brought to the front over them: the reopened
+    ''' report keeps no chart without its grid.
+    ''' </summary>
+    <Fact>
+    Public Sub ChartsBehindTheirGrid_NoneIsLeftWithoutGridInTheReopenedReport()
+        Dim Documento As ReportDocument = NuovoReport()
+        Dim Griglia As ReportGridVisual = AggiungiGriglia(Documento)
+        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(100, 500), Nothing, Griglia, Nothing)
+        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(500, 500), Nothing, Griglia, Nothing)
+        Griglia.BringToFrontOggetto()
+        Dim Riaperto As ReportDocument = SalvaERiapri(Documento)
+        Assert.DoesNotContain(Riaperto.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid), Function(G) G.ReportGridVisual Is Nothing)
+    End Sub
+
+    ''' <summary>
     ''' A meter that the meter editor leaves at None is None again in the reopened report, which
     ''' draws amount's values with no error.
     ''' </summary>
