@@ -135,8 +135,7 @@ Public Module CentralizzatoreIO
                 Return Nothing
             End If
             If Not .StringaLetta Is Nothing Then
-                Dim infoFile As New System.IO.FileInfo(.InformationAboutFile.NameOfAssociatedFile_InformationAboutFile)
-                .ByteLetti = infoFile.Length
+                .ByteLetti = New System.IO.FileInfo(.InformationAboutFile.NameOfAssociatedFile_InformationAboutFile).Length
                 MessagingSystem.StatusLineSend("Read successful")
                 Return LettoreDaFile
             Else
