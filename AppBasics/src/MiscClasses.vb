@@ -569,10 +569,7 @@ End Class
 
     Public Sub Remove(ByVal Key As Key)
         ' The cached lists are dropped, since ordinals may have gaps and need not equal positions.
-        If Me._OrderedSequence Is Nothing Then
-        Else
-            Me._OrderedSequence = Nothing
-        End If
+        Me._OrderedSequence = Nothing
         Me._OrderedSequenceAlfabeticamente = Nothing
         Me.ListaKey_Oggetti.Remove(Key)
         Me.ListaKey_Ordinali.Remove(Key)
