@@ -1,5 +1,5 @@
 ''' <summary>
-''' Databases on PostgreSQL (issue 5): connection, catalogue, reading rows, creating a table and
+''' Databases on PostgreSQL: connection, catalogue, reading rows, creating a table and
 ''' copying rows into it. Each test builds its own schema, two related tables, on the database the
 ''' connection string in TORVIREL_PG names (default: the local test database .ci/run creates), and
 ''' drops it at the end.

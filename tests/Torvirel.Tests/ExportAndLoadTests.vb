@@ -1,7 +1,7 @@
 Imports System.Xml.Linq
 
 ''' <summary>
-''' Exports and load tasks (issue 12): a grid written as an XML Spreadsheet, records written as
+''' Exports and load tasks: a grid written as an XML Spreadsheet, records written as
 ''' text, and a load task whose data source has an ETL field. Each test works in its own schema on
 ''' the database TORVIREL_PG names (see SchemaDiProva) and drops it at the end.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The grid designer (Slice and Dice, issue 8), driven through its own buttons as the program
+''' The grid designer (Slice and Dice), driven through its own buttons as the program
 ''' opens it on a new grid, on two related tables that the test makes in a schema of its own on
 ''' the database TORVIREL_PG names, and drops at the end.
 ''' </summary>

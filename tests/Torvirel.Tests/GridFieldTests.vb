@@ -1,5 +1,5 @@
 ''' <summary>
-''' Grid fields (issue 10): the aggregates of a measure on the rows of a PostgreSQL table, and the
+''' Grid fields: the aggregates of a measure on the rows of a PostgreSQL table, and the
 ''' field properties form's "All measures". Each test builds its own schema on the database
 ''' TORVIREL_PG names (see SchemaDiProva), and a plain table grid on it, as the program's "New
 ''' ReportGrid from the same Data Source" does.

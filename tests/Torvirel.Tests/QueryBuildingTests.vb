@@ -1,7 +1,7 @@
 Imports System.Text
 
 ''' <summary>
-''' The data source's query built by the wizard (issue 9): the objects and fields of the design,
+''' The data source's query built by the wizard: the objects and fields of the design,
 ''' the relationship set DBDataSource.SelectionExaminationAndPossibleGeneration finds, the
 ''' partition GeneratorePartizioniJoinPath makes of it and the conditions of SQLConditionEditorControl,
 ''' written by the partition's QueryProcessor as the Query step writes them. Each test builds its own
@@ -153,7 +153,7 @@ Public Class QueryBuildingTests
     End Sub
 
     ''' <summary>
-    ''' Issue 19: a new data source, a field ticked (the designer panel then marks it changed),
+    ''' A new data source, a field ticked (the designer panel then marks it changed),
     ''' taken to the Query step, whose start clears StatusChanged: closing still offers to save it,
     ''' and no longer once saved.
     ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The report designer (issue 11): a report with a grid, a chart linked to it and a gauge linked
+''' The report designer: a report with a grid, a chart linked to it and a gauge linked
 ''' to one of its cells, saved and opened again as the Reports tab opens it. Each test builds its
 ''' own schema with two related tables on the database TORVIREL_PG names and drops it at the end.
 ''' </summary>
