@@ -78,31 +78,25 @@ Public Class DatabaseTests
         Assert.Null(DataSource.Records)
     End Sub
 
+    Private Function LettoConETL(ByVal Query As String) As DBDataSource
+        Dim DataSource As DBDataSource = DataSourceSu(Query, True)
+        Dim Provider As New DBDataSourceRecordProvider With {
+            .WorkingMode = WorkingModeDBReader.Reader,
+            .DBObject_QueryResult = DataSource.DBObjectResultingFromQueryOrETL,
+            .DBDataSourceTarget = DataSource,
+            .AfterRecordRead = Sub(m As MessagingSystem, ByRef Record As Object()) Return}
+        Provider.GetRecords(Ms, Nothing, Nothing)
+        Return DataSource
+    End Function
+
     <Fact>
     Public Sub GetRecords_ETL_PassesEachRecordThroughTheGeneratedSampleTransformation()
-        Dim DataSource As DBDataSource = DataSourceSu("SELECT id, name FROM " & Schema & ".customers ORDER BY id", True)
-        Dim Provider As New DBDataSourceRecordProvider With {
-            .WorkingMode = WorkingModeDBReader.Reader,
-            .DBObject_QueryResult = DataSource.DBObjectResultingFromQueryOrETL,
-            .DBDataSourceTarget = DataSource,
-            .AfterRecordRead = Sub(m As MessagingSystem, ByRef Record As Object()) Return}
-        Provider.GetRecords(Ms, Nothing, Nothing)
-
+        Dim DataSource As DBDataSource = LettoConETL("SELECT id, name FROM " & Schema & ".customers ORDER BY id")
         Assert.Equal({"NewField1", "NewField2"}, DataSource.DBObject_QueryResultWithETL.DBFields.OrderedSequence.Select(Function(f) f.NameInObjectFieldList_DBField))
         Assert.Equal(New Object() {2, "2, O'Brien"}, DataSource.Records(1))
-    End Sub
 
-    <Fact>
-    Public Sub GetRecords_ETL_FirstFieldWithASpaceInItsName_TheSampleTransformationStillRuns()
-        Dim DataSource As DBDataSource = DataSourceSu("SELECT id AS ""order no"", name FROM " & Schema & ".customers ORDER BY id", True)
-        Dim Provider As New DBDataSourceRecordProvider With {
-            .WorkingMode = WorkingModeDBReader.Reader,
-            .DBObject_QueryResult = DataSource.DBObjectResultingFromQueryOrETL,
-            .DBDataSourceTarget = DataSource,
-            .AfterRecordRead = Sub(m As MessagingSystem, ByRef Record As Object()) Return}
-        Provider.GetRecords(Ms, Nothing, Nothing)
-
-        Assert.Equal(New Object() {2, "2, O'Brien"}, DataSource.Records(1))
+        ' A first field with a space in its name is read by the sample under its declared name.
+        Assert.Equal(New Object() {2, "2, O'Brien"}, LettoConETL("SELECT id AS ""order no"", name FROM " & Schema & ".customers ORDER BY id").Records(1))
     End Sub
 
     <Fact>

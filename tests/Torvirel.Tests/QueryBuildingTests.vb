@@ -72,9 +72,6 @@ Public Class QueryBuildingTests
         Dim Citta As DBField = Campo("customers", "city")
         Progetta(Campo("customers", "name"), Citta, Campo("order", "amount"))
         Assert.Equal(PathGenerationResult.PathAlreadyPresent, DataSource.SelectionExaminationAndPossibleGeneration(Ms, New TreeView, New GroupBox, Nothing))
-        Dim Generatore As New GeneratorePartizioniJoinPath With {.DBDataSource = DataSource}
-        Generatore.CreaPartizioni_Visualizza(Ms, False)
-        Dim Partizione As IOggettoConQueryProcessor = Generatore.PartizioneResiduale
 
         ' The value picked among the field's distinct values, in a condition ANDed with another.
         Dim Valori As New RichTextBox
@@ -86,6 +83,20 @@ Public Class QueryBuildingTests
             New PuntoGriglia With {.IndiceGuidaOrizzontale = 0, .Condizione = Citta.NameFieldWithObject(False, NameUsageInSQL.SelectField) & " = " & ValoriLetti(1)},
             New PuntoGriglia With {.IndiceGuidaOrizzontale = 1, .OperatoreCorrente = ListaOperatori.AND_Sql},
             New PuntoGriglia With {.IndiceGuidaOrizzontale = 2, .Condizione = Ammontare & " >= 10"}}}
+        Dim Query As String = QueryCondizionata()
+        Assert.Contains(Schema & ".""order""", Query)
+        Assert.Contains("INNER JOIN ", Query)
+        Assert.Equal({"Anna|Rome|12.00", "Carla|Rome|120.00"}, Righe(Query))
+    End Sub
+
+    ''' <summary>
+    ''' The query of the join path's partition with the conditions of the grid points, read by the
+    ''' condition editor as the Conditions step reads them.
+    ''' </summary>
+    Private Function QueryCondizionata() As String
+        Dim Generatore As New GeneratorePartizioniJoinPath With {.DBDataSource = DataSource}
+        Generatore.CreaPartizioni_Visualizza(Ms, False)
+        Dim Partizione As IOggettoConQueryProcessor = Generatore.PartizioneResiduale
         Using Finestra As New Form
             Dim Editor As New SQLConditionEditorControl With {
                 .DBDataSource = DataSource,
@@ -100,10 +111,8 @@ Public Class QueryBuildingTests
         With DataSource.QueryBuildingInfo
             Partizione.QueryProcessor.CondizionaQuerySQL(Ms, Query, .ReplicheQuerySuCondizioni, Partizione.DBQuery.QueryText, Connessione, .UniverseOfDBItemsUsed.DBRelationshipsTraCoppieDBObjects)
         End With
-        Assert.Contains(Schema & ".""order""", Query.ToString)
-        Assert.Contains("INNER JOIN ", Query.ToString)
-        Assert.Equal({"Anna|Rome|12.00", "Carla|Rome|120.00"}, Righe(Query.ToString))
-    End Sub
+        Return Query.ToString
+    End Function
 
     ''' <summary>
     ''' A nested AND group, (city = 'Rome' AND amount >= 10), ORed at level 0 with a condition after it.
@@ -112,9 +121,6 @@ Public Class QueryBuildingTests
     Public Sub NestedGroupOredWithAConditionAfterIt_GivesTheQuery_ThatReadsOnlyTheRowsOfEither()
         Progetta(Campo("customers", "name"), Campo("customers", "city"), Campo("order", "amount"))
         Assert.Equal(PathGenerationResult.PathAlreadyPresent, DataSource.SelectionExaminationAndPossibleGeneration(Ms, New TreeView, New GroupBox, Nothing))
-        Dim Generatore As New GeneratorePartizioniJoinPath With {.DBDataSource = DataSource}
-        Generatore.CreaPartizioni_Visualizza(Ms, False)
-        Dim Partizione As IOggettoConQueryProcessor = Generatore.PartizioneResiduale
 
         Dim Citta As String = Campo("customers", "city").NameFieldWithObject(False, NameUsageInSQL.SelectField)
         DataSource.QueryBuildingInfo.RuntimeRetrievalInfo_QueryBuildingInfo = New RuntimeRetrievalInfo_QueryBuildingInfo With {.PuntiGrigliaConControlli = New List(Of PuntoGriglia) From {
@@ -123,21 +129,7 @@ Public Class QueryBuildingTests
             New PuntoGriglia With {.IndiceGuidaOrizzontale = 2, .IndiceGuidaVerticale = 1, .Condizione = Campo("order", "amount").NameFieldWithObject(False, NameUsageInSQL.SelectField) & " >= 10"},
             New PuntoGriglia With {.IndiceGuidaOrizzontale = 3, .IndiceGuidaVerticale = 0, .OperatoreCorrente = ListaOperatori.OR_Sql},
             New PuntoGriglia With {.IndiceGuidaOrizzontale = 4, .IndiceGuidaVerticale = 0, .Condizione = Citta & " = 'Milan'"}}}
-        Using Finestra As New Form
-            Dim Editor As New SQLConditionEditorControl With {
-                .DBDataSource = DataSource,
-                .MessagingSystemForWinforms = New MessagingSystemForWinforms(Finestra, New ToolStripStatusLabel, New ToolStripStatusLabel, New ToolStripProgressBar, Nothing),
-                .CondizioniChanged = Sub(s, e) Return}
-            Editor.Initialize_SQLConditionEditorControl()
-            Editor.Restore_SQLConditionEditorControl()
-            Editor.AggiornaEspressioneLogicaEtIntepreta()
-        End Using
-
-        Dim Query As New StringBuilder
-        With DataSource.QueryBuildingInfo
-            Partizione.QueryProcessor.CondizionaQuerySQL(Ms, Query, .ReplicheQuerySuCondizioni, Partizione.DBQuery.QueryText, Connessione, .UniverseOfDBItemsUsed.DBRelationshipsTraCoppieDBObjects)
-        End With
-        Assert.Equal({"Anna|Rome|12.00", "Bruno|Milan|25.00", "Carla|Rome|120.00"}, Righe(Query.ToString))
+        Assert.Equal({"Anna|Rome|12.00", "Bruno|Milan|25.00", "Carla|Rome|120.00"}, Righe(QueryCondizionata()))
     End Sub
 
     <Fact>

@@ -89,6 +89,19 @@ Public Class ReportDesignerTests
         Return Designer.ReportDocument
     End Function
 
+    ''' <summary>
+    ''' A new report with the grid and a chart of the given type linked to it, added as the grid
+    ''' menu adds it.
+    ''' </summary>
+    Private Function GraficoSuGriglia(ByVal Tipo As TipoMultichartLinkedToGrid) As MultichartLinkedToGrid
+        Dim Documento As ReportDocument = NuovoReport()
+        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(100, 500), Nothing, AggiungiGriglia(Documento), Nothing)
+        Dim Grafico As MultichartLinkedToGrid = Documento.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid).Single
+        Grafico.TipoMultichartLinkedToGrid = Tipo
+        Grafico.CreateChartOfCurrentTypeIfNecessary(Ms)
+        Return Grafico
+    End Function
+
     <Fact>
     Public Sub ReportWithGridLinkedChartAndGauge_ReopensAndDraws()
         Dim Documento As ReportDocument = NuovoReport()
@@ -135,12 +148,7 @@ Public Class ReportDesignerTests
     ''' </summary>
     <Fact>
     Public Sub BarChartLinkedToGrid_WritesLabelsAndValues()
-        Dim Documento As ReportDocument = NuovoReport()
-        Dim Griglia As ReportGridVisual = AggiungiGriglia(Documento)
-        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(100, 500), Nothing, Griglia, Nothing)
-        Dim Grafico As MultichartLinkedToGrid = Documento.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid).Single
-        Grafico.TipoMultichartLinkedToGrid = TipoMultichartLinkedToGrid.Histogram2D
-        Grafico.CreateChartOfCurrentTypeIfNecessary(Ms)
+        Dim Grafico As MultichartLinkedToGrid = GraficoSuGriglia(TipoMultichartLinkedToGrid.Histogram2D)
         Grafico.Histogram2D.DrawBorder = False
         Grafico.Crea_Bitmap_DaVettoriale(Ms)
         Dim Immagine As Bitmap = DirectCast(Grafico.Image, Bitmap)
@@ -164,12 +172,7 @@ Public Class ReportDesignerTests
     ''' </summary>
     <Fact>
     Public Sub BarChart_WithEqualizedSectors_DrawsAPairWithNoCell()
-        Dim Documento As ReportDocument = NuovoReport()
-        Dim Griglia As ReportGridVisual = AggiungiGriglia(Documento)
-        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(100, 500), Nothing, Griglia, Nothing)
-        Dim Grafico As MultichartLinkedToGrid = Documento.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid).Single
-        Grafico.TipoMultichartLinkedToGrid = TipoMultichartLinkedToGrid.Histogram2D
-        Grafico.CreateChartOfCurrentTypeIfNecessary(Ms)
+        Dim Grafico As MultichartLinkedToGrid = GraficoSuGriglia(TipoMultichartLinkedToGrid.Histogram2D)
         Grafico.Histogram2D.EqualizeBlockSectors = True
         Grafico.Crea_Bitmap_DaVettoriale(Ms)
         Assert.Equal(5, Grafico.InsiemeDiCelleInChartSezionato.Count)
@@ -181,12 +184,7 @@ Public Class ReportDesignerTests
     <Fact>
     Public Sub PieWithEqualArcs_DrawsAmountsAllZero()
         Esegui("UPDATE " & Schema & ".orders SET amount = 0")
-        Dim Documento As ReportDocument = NuovoReport()
-        Dim Griglia As ReportGridVisual = AggiungiGriglia(Documento)
-        Documento.AggiungiNuovoOggetto(Ms, NuovoOggettoDaInserireSuPagina.MultichartLinkedToGrid, G_RowCol00, New Point(100, 500), Nothing, Griglia, Nothing)
-        Dim Grafico As MultichartLinkedToGrid = Documento.ListOfObjectInReportDocument.OrderedSequence.OfType(Of MultichartLinkedToGrid).Single
-        Grafico.TipoMultichartLinkedToGrid = TipoMultichartLinkedToGrid.Pie2D
-        Grafico.CreateChartOfCurrentTypeIfNecessary(Ms)
+        Dim Grafico As MultichartLinkedToGrid = GraficoSuGriglia(TipoMultichartLinkedToGrid.Pie2D)
         Grafico.Pie2D.EqualArcMode = True
         Grafico.Crea_Bitmap_DaVettoriale(Ms)
         Assert.Equal(5, Grafico.InsiemeDiCelleInChartSezionato.Count)
