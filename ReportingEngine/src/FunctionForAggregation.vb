@@ -313,17 +313,17 @@ Public Class FunctionForAggregation
         ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.SumOfSquares Then
             Return Sum_of_sqrs
         ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.VarianceWithoutFactor_N_over_N_minus_1 Then
-            If N > 0 Then Return (Sum_of_sqrs) / N Else Return 0
-        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.PopulationVariance Then
-            If N > 0 Then Return Sum_of_sqrs - Sum * Sum / N Else Return 0
-        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.SampleVariance Then
-            ' Worked example for values 2 and 4: Sum 6, Sum_of_sqrs 20, N 2, giving (40 - 36) / 4
-            ' = 1.
             If N > 0 Then Return (Sum_of_sqrs * N - Sum * Sum) / (N * N) Else Return 0
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.PopulationVariance Then
+            If N > 0 Then Return (Sum_of_sqrs - Sum * Sum / N) / N Else Return 0
+        ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.SampleVariance Then
+            ' Worked example for values 2 and 4: Sum 6, Sum_of_sqrs 20, N 2, giving (40 - 36) / 2
+            ' = 2.
+            If N > 0 Then Return (Sum_of_sqrs * N - Sum * Sum) / (N * (N - 1)) Else Return 0
         ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.PopulationStandardDeviation Then
             If N > 0 Then Return Math.Sqrt((Sum_of_sqrs * N - Sum * Sum) / (N * N)) Else Return 0
         ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.RelativeStandardDeviationPercentualeOverMean Then
-            If Sum > 0 Then Return (100 * Math.Sqrt((Sum_of_sqrs * N - Sum * Sum) / Sum)) Else Return 0
+            If Sum > 0 Then Return (100 * Math.Sqrt(Sum_of_sqrs * N - Sum * Sum) / Sum) Else Return 0
 
         ElseIf Versione = PublicEnumerations.AggregateFunctionVersion.AverageOnPositiveValues_Excluding_Zero Then
             ' Zero and negative values are left out of both the sum and the count: for 0, 4, 8 and

@@ -77,6 +77,14 @@ Public Class GridFieldTests
                 Assert.Equal(SQL(Valore.Key)(Caso.Item3), CDbl(Valore.Value), 6)
             Next
         Next
+        ' The variances and the relative standard deviation, on Roma's three amounts as the grid
+        ' read them (city is the query's first column), give what SQL gives.
+        Dim Roma As List(Of Object()) = G.ReportGridEngine.DBDataSource.Records.Where(Function(R) "Roma".Equals(R(0))).ToList
+        Dim Varianze As Double() = PerCittaDaSQL("var_pop(amount), coalesce(var_samp(amount), 0), 100 * stddev_pop(amount) / avg(amount)")("Roma")
+        For Each Caso As Tuple(Of AggregateFunctionVersion, Integer) In {Tuple.Create(AggregateFunctionVersion.PopulationVariance, 0), Tuple.Create(AggregateFunctionVersion.VarianceWithoutFactor_N_over_N_minus_1, 0),
+                                                                        Tuple.Create(AggregateFunctionVersion.SampleVariance, 1), Tuple.Create(AggregateFunctionVersion.RelativeStandardDeviationPercentualeOverMean, 2)}
+            Assert.Equal(Varianze(Caso.Item2), CDbl(New FunctionForAggregation With {.AggregateFunctionVersion = Caso.Item1}.CalcoliStat(Ms, Roma, Importo)), 6)
+        Next
 
         ' The Test of a user aggregate runs it on the records read, which the reader hands over in
         ' one buffer: every record must count, not the last one six times.
