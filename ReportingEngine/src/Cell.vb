@@ -699,7 +699,7 @@ Partial Public Class Cell
                                 Dim RowColCoordinate As New RowColCoordinate(.PosizioneAssolutaInGridPerBloccoCorrente, _
                                                                              Me.RowColCoordinate.Col)
                                 Select Case CellRole
-                                    Case PublicEnumerations.CellRole.CellColumnMeasure, _
+                                    Case PublicEnumerations.CellRole.CellRowMeasure, _
                                          PublicEnumerations.CellRole.CellRowFunctionForGrid
                                         Cella = .CelleValue.ValueFromKey(RowColCoordinate)
                                     Case PublicEnumerations.CellRole.CellRowTotal, _

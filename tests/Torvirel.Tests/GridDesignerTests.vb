@@ -228,7 +228,8 @@ Public Class GridDesignerTests
 
     ''' <summary>
     ''' A second grid function reading the first with Cell.Field, both placed with city and amount
-    ''' on the Horizontal components: its cells and its total read the first function's.
+    ''' on the Horizontal components: its cells and its total read the first function's, and so
+    ''' does each cell of amount.
     ''' </summary>
     <Fact>
     Public Sub GridFunction_ReadingAnotherOnTheHorizontalComponents_ReadsItsCellsAndItsTotal()
@@ -246,6 +247,9 @@ Public Class GridDesignerTests
             Assert.Equal(New Decimal() {11.5D, 94D}, ValoriDi(Secondo))
             Dim Totale As TotalForGridFunction = Secondo.TotalForGridFunctions.OrderedSequence(0)
             Assert.Equal({104.5D}, Totale.CelleTotali.Keys.Select(Function(K) Convert.ToDecimal(Totale.CelleTotali.ValueFromKey(K).Value)))
+            ' A cell of amount, on the same components, reads the first function's cell too.
+            Dim Importo As ReportField = Slice.ReportGridVisual.ReportGridEngine.OggettiFieldReport.Values.Single(Function(F) F.UserName = "amount")
+            Assert.Equal(New Decimal() {10.5D, 93D}, Importo.CelleValue.Keys.Select(Function(K) Convert.ToDecimal(Importo.CelleValue.ValueFromKey(K).Field("Grid function"))).OrderBy(Function(V) V))
         End Using
     End Sub
 
