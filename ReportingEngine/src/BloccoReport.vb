@@ -144,18 +144,20 @@ Public Class BloccoReport
         End With
     End Sub
     ''' <summary>
-    ''' Throws when the repository is Nothing or empty. The pool references the repository list
-    ''' itself. ApplyGrouping writes into the record arrays in place, so the saved records come out
-    ''' with substituted values.
+    ''' Throws when the repository is Nothing or empty. As from the reader, the pool takes only the
+    ''' records the filters accept, and it takes copies of them, so ApplyGrouping, which writes into
+    ''' the record arrays in place, leaves the saved records unchanged.
     ''' </summary>
     Public Sub PrimaLetturaDaRepository(ByVal MessagingSystem As MessagingSystem)
         'Nel caso sia il blocco root ed il controllo sia in modalità light (nandone i PoolRecords vuoti), i record non vengono letti DBMS come consuetudine
         'ma vengono utilizzati quelli eventualmente registrati in report preferences
         If (Me.ReportGridVisual.ReportGridPreferences.RecordRepository Is Nothing) OrElse (Me.ReportGridVisual.ReportGridPreferences.RecordRepository IsNot Nothing AndAlso Me.ReportGridVisual.ReportGridPreferences.RecordRepository.Count = 0) Then Throw New Exception("Record repository is empty. To regenerate a Reportgrid in unplugged mode the report must include a saved bag of records. If you are a user working on a remote client, ask the report manager to include some records at design time")
-        Me.PoolRecords = Me.ReportGridVisual.ReportGridPreferences.RecordRepository
+        Me.PoolRecords = New List(Of Object())
         Dim Record() As Object
-        For Each Record In Me.PoolRecords
+        For Each Record In Me.ReportGridVisual.ReportGridPreferences.RecordRepository
+            Record = DirectCast(Record.Clone, Object())
             AfterRecordRead(MessagingSystem, Record)
+            If Record IsNot Nothing Then Me.PoolRecords.Add(Record)
         Next
     End Sub
     ''' <summary>

@@ -102,6 +102,32 @@ Public Class GridFieldTests
         Ms.CloseMessagingLoop()
     End Sub
 
+    ''' <summary>
+    ''' Generated twice from the records stored with the report, with a filter keeping Roma's rows
+    ''' alone and a group showing Roma as "Sud": the one row and the total sum Roma's amounts each
+    ''' time, and the stored records keep their cities.
+    ''' </summary>
+    <Fact>
+    Public Sub GeneratedFromTheStoredRecords_WithAFilterAndAGroup_KeepsTheStoredRecordsAsTheyWere()
+        Dim G As ReportGridVisual = Griglia("city, amount")
+        Dim Citta As ReportFieldDimension = DirectCast(Campo(G, "city"), ReportFieldDimension)
+        Citta.FiltraRegexNotMatching = True
+        Citta.RegexNotMatching = "^Roma$"
+        Citta.GroupsOfValues = New List(Of GroupOfValues) From {New GroupOfValues With {.ValuesInGroup = New Dictionary(Of String, Boolean) From {{"Roma", True}}, .SubstituteValue = "Sud"}}
+        ' Stored as the designer's button stores the records read.
+        G.ReportGridPreferences.RecordRepository = G.ReportGridEngine.DBDataSource.Records
+        Dim CittaSalvate As String() = G.ReportGridPreferences.RecordRepository.Select(Function(R) CStr(R(0))).ToArray
+        For Volta As Integer = 1 To 2
+            G.RegenerationReportGrid(Ms, Nothing, True)
+            Dim Righe As Dictionary(Of String, Object) = PerCitta(G, Campo(G, "amount"))
+            Assert.Equal({"Sud"}, Righe.Keys)
+            Assert.Equal(485.2, CDbl(Righe("Sud")), 6)
+            Dim Totale As TotalForMeasure = DirectCast(Campo(G, "amount"), ReportFieldMeasure).TotalForMeasures.OrderedSequence(0)
+            Assert.Equal(485.2, CDbl(Totale.CelleTotali.Keys.Select(Function(K) Totale.CelleTotali.ValueFromKey(K).Value).Single), 6)
+        Next
+        Assert.Equal(CittaSalvate, G.ReportGridPreferences.RecordRepository.Select(Function(R) CStr(R(0))))
+    End Sub
+
     <Fact>
     Public Sub FieldPropertiesForm_AllMeasures_GivesTheDecimalsToTheOtherMeasureOnly()
         Dim G As ReportGridVisual = Griglia("city, amount, qty")
