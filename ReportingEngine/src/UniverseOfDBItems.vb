@@ -75,9 +75,6 @@ Public Class UniverseOfDBItems
     Public Sub CreateRelationshipsInformationOnObjects(ByVal MessagingSystem As AppBasics.MessagingSystem)
 
         Try
-            ' This exit is inside the Try, so WaitCursorClose still runs. The reset below is
-            ' skipped, so objects keep the values from the previous call.
-            If DBRelationships.Count = 0 Then Exit Sub
 
 
             'LAVORAZIONE SU Relationships:
@@ -91,6 +88,9 @@ Public Class UniverseOfDBItems
                 T.SoloNomiDBFieldsFK = Nothing
                 T.HasExternaRelationshipInCompleteUniverse = False
             Next
+            ' This exit is inside the Try, so WaitCursorClose still runs. It comes after the
+            ' reset, so objects keep nothing from the previous call.
+            If DBRelationships.Count = 0 Then Exit Sub
 
             For Each R In DBRelationships.Values
                 Dim F_PK As DBField = Nothing

@@ -52,6 +52,12 @@ Public Class DatabaseTests
         Assert.Same(Ordini.DBFields.ListaKey_Oggetti("customer_id"), Relazione.DBFieldFK)
         Assert.True(Ordini.HasExternaRelationshipInCompleteUniverse)
         Assert.Equal(Schema & ".customers.""id"" = " & Schema & ".orders.""customer_id""", Relazione.FinalExpression)
+
+        ' With every relationship removed, as the relationships panel removes them, orders keeps none.
+        Universo.DBRelationships.Clear()
+        Universo.CreateRelationshipsInformationOnObjects(Ms)
+        Assert.False(Ordini.HasExternaRelationshipInCompleteUniverse)
+        Assert.Null(Ordini.SoloNomiDBFieldsFK)
     End Sub
 
     <Fact>
