@@ -619,7 +619,8 @@ Public Class Form1
     End Sub
     Dim ExecuteEvent2 As New dExecuteEvent(AddressOf ExecuteEvent)
     ''' <summary>
-    ''' Runs one report or load task. Exceptions are logged here and do not propagate to the caller.
+    ''' Runs one report or load task. Exceptions are logged here and flag the event as having
+    ''' errors; they do not propagate to the caller.
     ''' Calls made before initialization are ignored.
     ''' </summary>
     Public Sub ExecuteEvent(ByVal ScheduledEvent As ScheduledEvent)
@@ -683,6 +684,7 @@ Public Class Form1
                     End With
             End Select
         Catch ex As Exception
+            ScheduledEvent.LastExecutionHasErrors = True
             Me.MessagingSystemForWinforms.StoreMultilineErrorText(AppBasics.Procedures_Application.ExpandException(ex))
         Finally
             Me.MessagingSystemForWinforms.CloseMessagingLoop()

@@ -85,6 +85,12 @@ Public Class SchedulerTests
         Assert.True(IO.File.GetLastWriteTime(P.Report.NameOfAssociatedFile_InformationAboutFile) > Prima)
         ' The lists were rebuilt from the project afterwards.
         Assert.Equal(2, P.Programma.TriggeredEvents.Count)
+
+        ' A report whose source upload is enabled with no server given fails, and is flagged.
+        Dim Rapporto As ScheduledEvent = P.Programma.TriggeredEvents.Single(Function(t) t.TypeOfScheduledEvent = TypeOfScheduledEvent.Report)
+        Rapporto.ScheduledTaskProperties.ServerUpload_ForDTM.UploadEnabled = True
+        P.Programma.ExecuteEvent(Rapporto)
+        Assert.True(Rapporto.LastExecutionHasErrors)
     End Sub
 
     <Fact>
