@@ -143,7 +143,12 @@ Public Module FormProcedures
             Exit Sub
         End If
 
-        NomeFile = Path.GetFullPath(NomeFile)
+        Try
+            NomeFile = Path.GetFullPath(NomeFile)
+        Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is NotSupportedException OrElse TypeOf ex Is PathTooLongException
+            Label.Text = "Invalid path"
+            Exit Sub
+        End Try
         Dim DirectoryName As String = Path.GetDirectoryName(NomeFile)
 
         If Directory.Exists(DirectoryName) Then

@@ -181,6 +181,14 @@ Public Class AppBasicsTests
     End Sub
 
     <Fact>
+    Public Sub ImpostaLabelFileStatus_ANameOfSpacesOnly_IsAnInvalidPath()
+        Using Etichetta As New Label
+            FormProcedures.ImpostaLabelFileStatus("   ", Etichetta)
+            Assert.Equal("Invalid path", Etichetta.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DrawStyleControl_AColourPickedInItsEditor_NotifiesTheOwnerOnce()
         Using Finestra As New Form, Controllo As New DrawStyleControlWithOpacityTrack
             Dim Notifiche As Integer
