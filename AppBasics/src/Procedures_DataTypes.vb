@@ -102,7 +102,7 @@ Public Module Procedures_DataTypes
                     Case DateFormat.USA
                         ' Example: 5 March 2024 gives "03/05/2024".
                         StringaAdattata = d.ToString("MM/dd/yyyy")
-                        If SeparatorDate <> "/"c Then
+                        If SeparatorDate <> "/"c AndAlso SeparatorDate <> ChrW(0) Then
                             StringaAdattata = StringaAdattata.Replace("/"c, SeparatorDate)
                         End If
                     Case DateFormat.Asia
@@ -113,18 +113,18 @@ Public Module Procedures_DataTypes
                                 StringaAdattata = StringaAdattata.Replace("/"c, SeparatorDate)
                         End Select
                     Case DateFormat.ISO8601
-                        ' Parts are not zero-padded and SeparatorDate is ignored: 5 March 2024
-                        ' gives "2024-3-5".
-                        StringaAdattata = d.Year & "-" & d.Month & "-" & d.Day
+                        ' Parts are zero-padded and SeparatorDate is ignored: 5 March 2024 gives
+                        ' "2024-03-05".
+                        StringaAdattata = d.ToString("yyyy-MM-dd", VariabiliGlobali.G_CultureUS)
                 End Select
 
-                ' Time parts are not zero-padded either, so 9:05:07 becomes "9:5:7". SQL Server
-                ' gets a "T" before the time, other connections a space.
+                ' Time parts are zero-padded too, so 9:05:07 stays "09:05:07". SQL Server gets a
+                ' "T" before the time, other connections a space.
                 If InsertTimeAlso Then
                     If TypeOfConnection_Inferred = TypeOfConnection.SQLServer Then
-                        StringaAdattata = StringaAdattata & "T" & d.Hour & ":" & d.Minute & ":" & d.Second 'lo "z" solo se UTC
+                        StringaAdattata = StringaAdattata & "T" & d.ToString("HH:mm:ss", VariabiliGlobali.G_CultureUS) 'lo "z" solo se UTC
                     Else
-                        StringaAdattata = StringaAdattata & " " & d.Hour & ":" & d.Minute & ":" & d.Second
+                        StringaAdattata = StringaAdattata & " " & d.ToString("HH:mm:ss", VariabiliGlobali.G_CultureUS)
                     End If
                 End If
             Case TipoSintetico.TrattabileComeNumero
@@ -135,9 +135,9 @@ Public Module Procedures_DataTypes
             Case TipoSintetico.TrattabileComeStringa ' è stringa da delimitare
                 ' stringa racchiusa tra virgolette singole, problema: tutte quelle raddoppiare
                 StringaAdattata = Dato.ToString
-                ' Single and double quotes are both doubled, so O'Brien becomes O''Brien.
+                ' Single quotes are doubled, so O'Brien becomes O''Brien; double quotes stay as
+                ' they are inside the single-quoted literal.
                 If StringaAdattata.IndexOf("'") > -1 Then StringaAdattata = StringaAdattata.Replace("'", "''")
-                If StringaAdattata.IndexOf("""") > -1 Then StringaAdattata = StringaAdattata.Replace("""", """""")
             Case TipoSintetico.Booleano
                 ' DirectCast needs a boxed Boolean, and the result is returned without delimiters.
                 Return If(DirectCast(Dato, Boolean), "1", "0")

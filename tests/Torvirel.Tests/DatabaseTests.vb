@@ -123,8 +123,12 @@ Public Class DatabaseTests
                 .DBDataSourceTarget = New DBDataSource(Ms, NuovaConnessione(StringaConnessione)),
                 .DBFieldsUpload = Campi}
             Provider.GetRecords(Ms, Nothing, Nothing)
-            Provider.DBDataSourceTarget.DBConnection.CloseConnectionIfApplicable(Ms)
             Assert.Equal(3, Conta(Copia.NameSchemaObject))
+            ' A target that takes its dates in USA order, with the default separator, gets them too.
+            Provider.DBDataSourceTarget.DBConnection.TargetDateFormat = PublicEnumerations.DateFormat.USA
+            Provider.GetRecords(Ms, Nothing, Nothing)
+            Provider.DBDataSourceTarget.DBConnection.CloseConnectionIfApplicable(Ms)
+            Assert.Equal(6, Conta(Copia.NameSchemaObject & " c JOIN " & Schema & ".orders o ON o.ordered_on = c.ordered_on"))
         Finally
             Connessione.DropDBTable(Ms, Copia.NameSchemaObject, False, False, Nothing)
         End Try
@@ -176,6 +180,7 @@ Public Class DatabaseTests
         SQLServer.TypeOfConnection_UserChoice = TypeOfConnection.SQLServerOleDB
         Assert.Equal("[order details]", SQLServer.DelimitaNome("order details", False))
         Assert.Equal("Orders", SQLServer.DelimitaNome("Orders", False))
+        Assert.Contains("2024-03-05 09:05:07", Procedures_DataTypes.AdattaDelimitaDatoSecondoTipoColonna(New Date(2024, 3, 5, 9, 5, 7), TipoSintetico.DateTime, SQLServer.TypeOfConnection_Inferred, PublicEnumerations.DateFormat.ISO8601, True, SQLServer.DelimiterUtente_Date, ChrW(0)))
         Assert.Equal(CreateTableFromQueryCommandScheme.WithSubQueryInFromInSelectStarInto, SQLServer.CreateTableFromQueryCommandScheme_User)
         Assert.Equal(CreateTableFromQueryCommandScheme.AsSubQueryInCreateTable, PostgreSQL.CreateTableFromQueryCommandScheme_User)
     End Sub

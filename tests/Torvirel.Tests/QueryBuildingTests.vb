@@ -87,6 +87,13 @@ Public Class QueryBuildingTests
         Assert.Contains(Schema & ".""order""", Query)
         Assert.Contains("INNER JOIN ", Query)
         Assert.Equal({"Anna|Rome|12.00", "Carla|Rome|120.00"}, Righe(Query))
+
+        ' A value with a double quote is picked as it is, and its condition reads its row.
+        Esegui("UPDATE " & Schema & ".customers SET city = @p0 WHERE id = 2", "Milan ""Centre""")
+        Valori.Clear()
+        Citta.ScanDistinctSuRichTextBox(Ms, Nothing, Nothing, UseOfCustomQuery.UseStandardQuery, Citta.DBObject.DBConnectionEstrazione, Connessione, Valori, False, True)
+        Dim Centro As String = Valori.Lines.Select(Function(l) l.Trim).First(Function(l) l.StartsWith("'Milan"))
+        Assert.Equal({"Bruno"}, Righe("SELECT name FROM " & Schema & ".customers WHERE city = " & Centro))
     End Sub
 
     ''' <summary>
