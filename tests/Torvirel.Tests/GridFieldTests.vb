@@ -117,12 +117,13 @@ Public Class GridFieldTests
         ' Stored as the designer's button stores the records read.
         G.ReportGridPreferences.RecordRepository = G.ReportGridEngine.DBDataSource.Records
         Dim CittaSalvate As String() = G.ReportGridPreferences.RecordRepository.Select(Function(R) CStr(R(0))).ToArray
+        Dim Importo As ReportFieldMeasure = DirectCast(Campo(G, "amount"), ReportFieldMeasure)
         For Volta As Integer = 1 To 2
             G.RegenerationReportGrid(Ms, Nothing, True)
-            Dim Righe As Dictionary(Of String, Object) = PerCitta(G, Campo(G, "amount"))
+            Dim Righe As Dictionary(Of String, Object) = PerCitta(G, Importo)
             Assert.Equal({"Sud"}, Righe.Keys)
             Assert.Equal(485.2, CDbl(Righe("Sud")), 6)
-            Dim Totale As TotalForMeasure = DirectCast(Campo(G, "amount"), ReportFieldMeasure).TotalForMeasures.OrderedSequence(0)
+            Dim Totale As TotalForMeasure = Importo.TotalForMeasures.OrderedSequence(0)
             Assert.Equal(485.2, CDbl(Totale.CelleTotali.Keys.Select(Function(K) Totale.CelleTotali.ValueFromKey(K).Value).Single), 6)
         Next
         Assert.Equal(CittaSalvate, G.ReportGridPreferences.RecordRepository.Select(Function(R) CStr(R(0))))
