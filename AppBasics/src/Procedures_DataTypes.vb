@@ -87,7 +87,9 @@ Public Module Procedures_DataTypes
         Dim StringaAdattata As String = Nothing
         Select Case TipoSinteticoDato
             Case TipoSintetico.DateTime
-                Dim d As Date = CDate(Dato)
+                ' A TimeSpan (a time column) has no date: it counts from 1 January of year 1, so in
+                ' ISO 9:05:07 gives "0001-01-01 09:05:07", which time and timestamp columns accept.
+                Dim d As Date = If(TypeOf Dato Is TimeSpan, Date.MinValue.Add(CType(Dato, TimeSpan)), CDate(Dato))
                 Select Case DateFormatDestinazione 'DateFormat) As String
                     Case DateFormat.Europa
                         ' Example: 5 March 2024 gives "05/03/2024". The "/" in the format is the

@@ -14,7 +14,7 @@ Public Class QueryBuildingTests
 
     Public Sub New()
         MyBase.New("tvquery_")
-        Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, name varchar(40), city varchar(40))")
+        Esegui("CREATE TABLE " & Schema & ".customers (id integer PRIMARY KEY, name varchar(40), city varchar(40), opens time)")
         Esegui("CREATE TABLE " & Schema & ".""order"" (id integer PRIMARY KEY, customer_id integer REFERENCES " & Schema & ".customers (id), amount numeric(10,2))")
         Esegui("CREATE TABLE " & Schema & ".products (id integer PRIMARY KEY, name varchar(40))")
         For Each Cliente As Object() In {New Object() {1, "Anna", "Rome"}, New Object() {2, "Bruno", "Milan"}, New Object() {3, "Carla", "Rome"}}
@@ -94,6 +94,13 @@ Public Class QueryBuildingTests
         Citta.ScanDistinctSuRichTextBox(Ms, Nothing, Nothing, UseOfCustomQuery.UseStandardQuery, Citta.DBObject.DBConnectionEstrazione, Connessione, Valori, False, True)
         Dim Centro As String = Valori.Lines.Select(Function(l) l.Trim).First(Function(l) l.StartsWith("'Milan"))
         Assert.Equal({"Bruno"}, Righe("SELECT name FROM " & Schema & ".customers WHERE city = " & Centro))
+
+        ' A time column's value is picked as a time, and its condition reads its row.
+        Esegui("UPDATE " & Schema & ".customers SET opens = '09:05:07' WHERE id = 1")
+        Valori.Clear()
+        Campo("customers", "opens").ScanDistinctSuRichTextBox(Ms, Nothing, Nothing, UseOfCustomQuery.UseStandardQuery, Citta.DBObject.DBConnectionEstrazione, Connessione, Valori, False, True)
+        Dim Ora As String = Valori.Lines.Select(Function(l) l.Trim).Single(Function(l) l <> String.Empty)
+        Assert.Equal({"Anna"}, Righe("SELECT name FROM " & Schema & ".customers WHERE opens = " & Ora))
     End Sub
 
     ''' <summary>
