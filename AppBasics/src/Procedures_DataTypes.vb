@@ -92,10 +92,9 @@ Public Module Procedures_DataTypes
                 Dim d As Date = If(TypeOf Dato Is TimeSpan, Date.MinValue.Add(CType(Dato, TimeSpan)), CDate(Dato))
                 Select Case DateFormatDestinazione 'DateFormat) As String
                     Case DateFormat.Europa
-                        ' Example: 5 March 2024 gives "05/03/2024". The "/" in the format is the
-                        ' current culture's date separator, so the Replace only acts when that
-                        ' separator is a slash. ChrW(0) or "/" keeps it as it is.
-                        StringaAdattata = d.ToString("dd/MM/yyyy")
+                        ' Example: 5 March 2024 gives "05/03/2024" whatever the current culture's
+                        ' separator. ChrW(0) or "/" keeps the slash.
+                        StringaAdattata = d.ToString("dd/MM/yyyy", VariabiliGlobali.G_CultureUS)
                         Select Case SeparatorDate
                             Case ChrW(0), "/"c
                             Case Else
@@ -103,12 +102,12 @@ Public Module Procedures_DataTypes
                         End Select
                     Case DateFormat.USA
                         ' Example: 5 March 2024 gives "03/05/2024".
-                        StringaAdattata = d.ToString("MM/dd/yyyy")
+                        StringaAdattata = d.ToString("MM/dd/yyyy", VariabiliGlobali.G_CultureUS)
                         If SeparatorDate <> "/"c AndAlso SeparatorDate <> ChrW(0) Then
                             StringaAdattata = StringaAdattata.Replace("/"c, SeparatorDate)
                         End If
                     Case DateFormat.Asia
-                        StringaAdattata = d.ToString("yyyy/MM/dd")
+                        StringaAdattata = d.ToString("yyyy/MM/dd", VariabiliGlobali.G_CultureUS)
                         Select Case SeparatorDate
                             Case ChrW(0), "/"c
                             Case Else

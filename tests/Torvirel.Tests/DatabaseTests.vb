@@ -181,6 +181,16 @@ Public Class DatabaseTests
         Assert.Equal("[order details]", SQLServer.DelimitaNome("order details", False))
         Assert.Equal("Orders", SQLServer.DelimitaNome("Orders", False))
         Assert.Contains("2024-03-05 09:05:07", Procedures_DataTypes.AdattaDelimitaDatoSecondoTipoColonna(New Date(2024, 3, 5, 9, 5, 7), TipoSintetico.DateTime, SQLServer.TypeOfConnection_Inferred, PublicEnumerations.DateFormat.ISO8601, True, SQLServer.DelimiterUtente_Date, ChrW(0)))
+        ' Under a culture whose date separator is a dot, the formats keep their slashes.
+        Dim Cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            For Each Atteso In {("05/03/2024", PublicEnumerations.DateFormat.Europa), ("03/05/2024", PublicEnumerations.DateFormat.USA), ("2024/03/05", PublicEnumerations.DateFormat.Asia)}
+                Assert.Equal(Atteso.Item1, Procedures_DataTypes.AdattaDatoComeStringaPerINSERT(New Date(2024, 3, 5), TipoSintetico.DateTime, SQLServer.TypeOfConnection_Inferred, Atteso.Item2, False, ChrW(0)))
+            Next
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Cultura
+        End Try
         Assert.Equal(CreateTableFromQueryCommandScheme.WithSubQueryInFromInSelectStarInto, SQLServer.CreateTableFromQueryCommandScheme_User)
         Assert.Equal(CreateTableFromQueryCommandScheme.AsSubQueryInCreateTable, PostgreSQL.CreateTableFromQueryCommandScheme_User)
     End Sub
