@@ -49,6 +49,16 @@ Public Class QueryBuildingTests
         Return Lette
     End Function
 
+    ''' <summary>
+    ''' The field's distinct values as the Conditions step lists them, one per line, delimited.
+    ''' </summary>
+    Private Function ValoriDistinti(DBField As DBField) As String()
+        Using Valori As New RichTextBox
+            DBField.ScanDistinctSuRichTextBox(Ms, Nothing, Nothing, UseOfCustomQuery.UseStandardQuery, DBField.DBObject.DBConnectionEstrazione, Connessione, Valori, False, True)
+            Return Valori.Lines.Select(Function(l) l.Trim).Where(Function(l) l <> String.Empty).ToArray
+        End Using
+    End Function
+
     Private Function Campo(Tabella As String, Nome As String) As DBField
         Dim Oggetto As DBObject = DataSource.QueryBuildingInfo.UniverseOfDBItemsComplete.DBObjects.Values.Single(Function(o) o.NomeSchema = Schema AndAlso o.Name_DBObject = Tabella)
         Return Oggetto.DBFields.ListaKey_Oggetti(Nome)
@@ -74,9 +84,7 @@ Public Class QueryBuildingTests
         Assert.Equal(PathGenerationResult.PathAlreadyPresent, DataSource.SelectionExaminationAndPossibleGeneration(Ms, New TreeView, New GroupBox, Nothing))
 
         ' The value picked among the field's distinct values, in a condition ANDed with another.
-        Dim Valori As New RichTextBox
-        Citta.ScanDistinctSuRichTextBox(Ms, Nothing, Nothing, UseOfCustomQuery.UseStandardQuery, Citta.DBObject.DBConnectionEstrazione, Connessione, Valori, False, True)
-        Dim ValoriLetti As String() = Valori.Lines.Select(Function(l) l.Trim).Where(Function(l) l <> String.Empty).ToArray
+        Dim ValoriLetti As String() = ValoriDistinti(Citta)
         Assert.Equal({"'Milan'", "'Rome'"}, ValoriLetti)
         Dim Ammontare As String = Campo("order", "amount").NameFieldWithObject(False, NameUsageInSQL.SelectField)
         DataSource.QueryBuildingInfo.RuntimeRetrievalInfo_QueryBuildingInfo = New RuntimeRetrievalInfo_QueryBuildingInfo With {.PuntiGrigliaConControlli = New List(Of PuntoGriglia) From {
@@ -90,16 +98,12 @@ Public Class QueryBuildingTests
 
         ' A value with a double quote is picked as it is, and its condition reads its row.
         Esegui("UPDATE " & Schema & ".customers SET city = @p0 WHERE id = 2", "Milan ""Centre""")
-        Valori.Clear()
-        Citta.ScanDistinctSuRichTextBox(Ms, Nothing, Nothing, UseOfCustomQuery.UseStandardQuery, Citta.DBObject.DBConnectionEstrazione, Connessione, Valori, False, True)
-        Dim Centro As String = Valori.Lines.Select(Function(l) l.Trim).First(Function(l) l.StartsWith("'Milan"))
+        Dim Centro As String = ValoriDistinti(Citta).First(Function(l) l.StartsWith("'Milan"))
         Assert.Equal({"Bruno"}, Righe("SELECT name FROM " & Schema & ".customers WHERE city = " & Centro))
 
         ' A time column's value is picked as a time, and its condition reads its row.
         Esegui("UPDATE " & Schema & ".customers SET opens = '09:05:07' WHERE id = 1")
-        Valori.Clear()
-        Campo("customers", "opens").ScanDistinctSuRichTextBox(Ms, Nothing, Nothing, UseOfCustomQuery.UseStandardQuery, Citta.DBObject.DBConnectionEstrazione, Connessione, Valori, False, True)
-        Dim Ora As String = Valori.Lines.Select(Function(l) l.Trim).Single(Function(l) l <> String.Empty)
+        Dim Ora As String = ValoriDistinti(Campo("customers", "opens")).Single
         Assert.Equal({"Anna"}, Righe("SELECT name FROM " & Schema & ".customers WHERE opens = " & Ora))
     End Sub
 
